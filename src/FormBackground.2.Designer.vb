@@ -1,0 +1,53 @@
+Partial Class FormBackground
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _Picture1_71 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_70 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_69 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_68 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_67 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_66 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_65 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_64 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_63 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_62 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_61 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_60 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_59 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_58 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_57 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_56 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_55 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_54 As System.Windows.Forms.PictureBox
+    Public WithEvents _Frame1_3 As System.Windows.Forms.Panel
+    Public WithEvents _Picture1_53 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_52 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_51 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_50 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_49 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_48 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_47 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_46 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_45 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_44 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_43 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_42 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_41 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_40 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_39 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_38 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_37 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_36 As System.Windows.Forms.PictureBox
+    Public WithEvents _Frame1_2 As System.Windows.Forms.Panel
+    Public WithEvents _Picture1_35 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_34 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_33 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_32 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_31 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_30 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_29 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_28 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_27 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_26 As System.Windows.Forms.PictureBox
+    Public WithEvents _Picture1_25 As System.Windows.Forms.PictureBox
+End Class

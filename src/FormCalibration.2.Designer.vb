@@ -1,0 +1,61 @@
+Partial Class FormCalibration
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PrimoMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuAttiva As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuCaricaH As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuCambiaH As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuAttiva As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuCambiaH As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuDimensioneY As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuAttiva As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuDimensioneY As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuAttiva As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuDimensioneY As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuAttiva As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuDimensioneY As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuAttiva As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuDimensioneY As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem56 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuCaricaV As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuCaricaH As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuCaricaH As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuCaricaH As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuCaricaH As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuCaricaH As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuCaricaV As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuCaricaV As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuCaricaV As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuCaricaV As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuCaricaV As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuCambiaV As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuCambiaV As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuCambiaH As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuCambiaV As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuCambiaH As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuCambiaV As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuCambiaH As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuCambiaV As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuCambiaH As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuCambiaV As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuManualSet As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuManualSet As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuManualSet As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuManualSet As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuManualSet As System.Windows.Forms.MenuItem
+    Friend WithEvents SestoMenuManualSet As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuDimensioneX As System.Windows.Forms.MenuItem
+    Friend WithEvents PrimoMenuDimensioneY As System.Windows.Forms.MenuItem
+    Friend WithEvents SecondoMenuDimensioneX As System.Windows.Forms.MenuItem
+    Friend WithEvents TerzoMenuDimensioneX As System.Windows.Forms.MenuItem
+    Friend WithEvents QuartoMenuDimensioneX As System.Windows.Forms.MenuItem
+    Friend WithEvents QuintoMenuDimensioneX As System.Windows.Forms.MenuItem
+
+End Class
