@@ -385,7 +385,7 @@ Partial Public Class AutoMorf
         ' This is the same reload loop as in FullClassicRenameFiles: each pass shows a new
         ' FormRenamingWizard while FlagForceReloadForm comes back True.
         Do
-            Dim FormCorrente As New FormRenamingWizard
+            Dim FormCorrente As New FormWizard1
 
             FormCorrente.ShowDialog()
             If FlagForceReloadForm = True Then

@@ -10,9 +10,6 @@ Partial Module Automorf1
     Public Const xlEdgeRight As Integer = 10
     Public Const xlInsideHorizontal As Integer = 12
     Public Const xlInsideVertical As Integer = 11
-    Public Const MB_ICONQUESTION As Integer = 32
-    Public Const MB_ICONEXCLAMATION As Integer = 48
-    Public Const MB_TYPEMASK As Integer = 15
     Private f As Short
 
     ''' <summary>

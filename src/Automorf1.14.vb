@@ -5,7 +5,6 @@ Imports Microsoft.Win32
 Partial Module Automorf1
     Public Const xlCenter As Integer = -4108
     Public Const xlTop As Integer = -4160
-    Public Const MB_ICONEXCLAMATION As Integer = &H30S
 
     Function DecodificaStringaCalibrazione(ByVal InputString As String, ByVal InputCalibration As String) As Byte
         On Error GoTo DecodificaStringaCalibrazioneErr

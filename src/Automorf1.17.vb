@@ -468,12 +468,12 @@ MyTrap:
 
         Dim pri As Integer
 ' Identifies the position of the first carriage return
-pri = InStr(1, TestoMessaggio, Chr$(&HA))
+pri = InStr(1, TestoMessaggio, Chr(&HA))
 GetRowsNumber = 1
 ' The cycle stops when no further carriage return is found or it is the last character of the text
 Do While pri <> 0 And pri < Len(TestoMessaggio)
     ' search for the next carriage return
-    pri = InStr(pri + 1, TestoMessaggio, Chr$(&HA))
+    pri = InStr(pri + 1, TestoMessaggio, Chr(&HA))
     GetRowsNumber = GetRowsNumber + 1
 Loop
 

@@ -213,7 +213,6 @@ Partial Public Module Automorf1
     Public Const MF_BYPOSITION As Integer = &H400
     Public Const MF_REMOVE As Integer = &H1000
 
-    Declare Function SetWindowPos Lib "user32" (ByVal hWnd As Integer, ByVal hWndInsertAfter As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
     ''' <summary>
     ''' The A suffix marshals the path as ANSI. The three ByRef Long arguments receive 64-bit byte
     ''' counts. The free bytes available to the caller can be lower than the total free figure when
@@ -224,14 +223,10 @@ Partial Public Module Automorf1
     ''' A bRevert of 0 returns the window's own copy of the system menu for editing. A nonzero value
     ''' restores the default menu instead.
     ''' </summary>
-    Public Declare Function GetSystemMenu Lib "user32" (ByVal hwnd As Integer, ByVal bRevert As Integer) As Integer
-    Public Declare Function GetMenuItemCount Lib "user32" (ByVal hMenu As Integer) As Integer
-    Public Declare Function RemoveMenu Lib "user32" (ByVal hMenu As Integer, ByVal nPosition As Integer, ByVal wFlags As Integer) As Integer
     ''' <summary>
     ''' Menu changes do not show until the window's menu bar is redrawn, so call this after removing
     ''' items.
     ''' </summary>
-    Public Declare Function DrawMenuBar Lib "user32" (ByVal hwnd As Integer) As Integer
     ''' <summary>
     ''' The structure's size field must hold its byte size before the call, or the call fails. On
     ''' Windows 8.1 and later, a process without a compatibility manifest is told it runs version
@@ -243,7 +238,6 @@ Partial Public Module Automorf1
     ''' that length. On success, nSize holds the name length without the terminating null, so the
     ''' name is Left(buffer, nSize). A buffer that is too small makes the call fail.
     ''' </summary>
-    Public Declare Function GetComputerName Lib "kernel32" Alias "GetComputerNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
     ''' <summary>
     ''' A return value above 31 means success; 31 or less is an error code. Being Private, this can
     ''' be called only from code in Automorf1.
@@ -253,12 +247,10 @@ Partial Public Module Automorf1
     ''' This returns -1 when the path cannot be read, otherwise a set of attribute bits. Check for
     ''' -1 before testing a flag with And, because -1 has every bit set and would match any flag.
     ''' </summary>
-    Public Declare Function GetFileAttributes Lib "kernel32" Alias "GetFileAttributesA" (ByVal lpFileName As String) As Integer
     ''' <summary>
     ''' This returns 0 on failure. The value replaces the whole attribute set, so to change one
     ''' flag, read the current set first and adjust that bit.
     ''' </summary>
-    Public Declare Function SetFileAttributes Lib "kernel32" Alias "SetFileAttributesA" (ByVal lpFileName As String, ByVal dwFileAttributes As Integer) As Integer
     '*********************************************************************************************************************************************************
     '*********************************************************************************************************************************************************
 
@@ -397,7 +389,6 @@ Partial Public Module Automorf1
     ''' until BlockInput(0) is called from the same thread or that thread exits. Every call with 1
     ''' needs a matching call with 0.
     ''' </summary>
-    Public Declare Function BlockInput Lib "user32" Alias "BlockInput" (ByVal fBlock As Integer) As Integer
 
     Public MemoriaAutomaticDetectionAlgorithm As Byte
 

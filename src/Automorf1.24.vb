@@ -1,7 +1,7 @@
 Imports System.Drawing.Imaging
 Imports System.Runtime.InteropServices
 
-Public Module Automorf1
+Partial Public Module Automorf1
 
 #Region "Structures"
 

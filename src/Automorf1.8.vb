@@ -6,7 +6,6 @@ Imports System.IO
 
 Partial Module Automorf1
 
-    Public Const MB_TYPEMASK As Integer = 15
 
     ''' <summary>
     ''' Shifts all three channels down by one common amount, so their differences are kept. On an

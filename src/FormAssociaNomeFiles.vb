@@ -96,7 +96,7 @@ Public Class FormAssociaNomeFiles
                 AltezzaPxDest = CInt(AltezzaPx * PercentualeDownsizeNow / 100)
             End If
 
-            ImgResize = ResizeImageAndConvertTo24bpp(Img, LarghezzaPxDest, AltezzaPxDest, RisoluzioneOrizzontaleDpi, RisoluzioneVerticaleDpi)
+            ImgResize = MyFileResize.ResizeImageAndConvertTo24bpp(Img, LarghezzaPxDest, AltezzaPxDest, RisoluzioneOrizzontaleDpi, RisoluzioneVerticaleDpi)
             ' Image.FromFile keeps the file locked until the image is disposed, so this must come
             ' before the file is deleted and saved again under the same name.
             Img.Dispose()

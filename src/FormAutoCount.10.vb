@@ -173,7 +173,7 @@ Partial Public Class FormAutoCount
 
         Automorf1.FlagIlluminazione = 1
         ButtonAreaWindows.BackColor = ColorTranslator.FromOle(Automorf1.BackFormLight2)
-        ButtonAreaWindows.ForeColor = Black
+        ButtonAreaWindows.ForeColor = Color.Black
         MenuItem23.Checked = True
         MenuItem24.Checked = False
 

@@ -20,6 +20,7 @@ Partial Class FormCalibration
         End Try
     End Sub
 
+    Private components As System.ComponentModel.IContainer
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Public WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents MenuItem33 As System.Windows.Forms.MenuItem

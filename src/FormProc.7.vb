@@ -294,7 +294,7 @@ FileInesistente:
             ' 0..2999 by 0..799.
             ReDim DifferentialMap(OriginalBitmap.Width * 3 - 1, OriginalBitmap.Height - 1)
 
-            InfoImmagine = Automorf1.GetInfoImmagine
+            Automorf1.GetInfoImmagine()
 
             NomeFileElaborazione = TempNomeFile
             NomeFileSequenzaDiElaborazione(R, Q) = NomeFileElaborazione

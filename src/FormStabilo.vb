@@ -69,6 +69,8 @@ Partial Public Class FormStabilo
     Dim RettangoloSelezionato As Rectangle
     Dim m_Start As Point
     Dim SourceBitmap As Bitmap
+    Const OFF As Byte = 0
+    Const [ON] As Byte = 1
     Dim PrivateX As Integer
     Dim PrivateY As Integer
     Dim PixelInizioCampionamentoX As Integer

@@ -189,7 +189,7 @@ ErrorHandler:
         Reset()
 
         TestoMessaggio = UCase(ErrorToString(Err.Number)) & " (ModDateFile.GetDateFile) " & sData
-        rit = DisplayMessaggio(TestoMessaggio, vbOKOnly + vbCritical + vbMsgBoxSetForeground)
+        rit = DisplayMessaggio(TestoMessaggio, vbOKOnly + vbCritical)
         End
     End Function
 

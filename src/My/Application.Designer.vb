@@ -1,0 +1,26 @@
+Option Strict On
+Option Explicit On
+
+Namespace My
+
+    ' The start: the main form is AutoMorf's default instance, which the code reaches as
+    ' AutoMorf.MenuItemNNN.
+    Partial Friend Class MyApplication
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = True
+            Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.DRABEMEX.AutoMorf
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,4 @@
+' SKELETON: to be written (see the issue that names this form).
+Public Class Viewer
+    Inherits System.Windows.Forms.Form
+End Class
