@@ -1,0 +1,51 @@
+Imports System.IO
+
+''' <summary>Job 1: the start writes the settings folder, and a second start reads it back.</summary>
+Public Class StartTests
+
+    Private Shared Function SettingsFolder() As String
+        Return Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
+    End Function
+
+    ''' <summary>
+    ''' Seeds the local settings with a data drive on this machine, as the user's answer to the
+    ''' first start's drive prompt does, so that the start goes on to CaricaAutomorf.
+    ''' </summary>
+    Private Shared Sub SeedDataDrive(ByVal Drive As String)
+        AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
+        Automorf1.PathSetupMyProgram = SettingsFolder()
+        Directory.CreateDirectory(Automorf1.PathSetupMyProgram)
+        Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
+        Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
+        Automorf1.CommonDrive = Drive & "\"
+        Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+    End Sub
+
+    Private Shared Function StartProgram(ByVal Answers As DialogAnswerer) As Form
+        Dim Main As Form = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
+        Main.Show()
+        Application.DoEvents()
+        Return Main
+    End Function
+
+    <Fact>
+    Public Sub FirstStartCreatesSettingsAndSecondStartReadsThemBack()
+        If Directory.Exists(SettingsFolder()) Then Directory.Delete(SettingsFolder(), True)
+        Dim Drive As String = Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Drive)
+        SeedDataDrive(Drive)
+
+        Dim Main As Form
+        Using Answers As New DialogAnswerer()
+            Main = StartProgram(Answers)
+            Assert.Contains(Answers.Seen, Function(s) s.Contains("YOU NEED TO INITIALIZE"))
+        End Using
+        Assert.Equal("Onco-Immuno-Quantifier (DRABEMEX)", Main.Text.Substring(0, 33))
+        For Each Name In {"DRABEMEXStartup.log", "DRABEMEX_LocalSettings.dat", "DRABEMEX_ActivationCodes.txt", "DRABEMEX_Labels.dat", "DRABEMEX_Files.dat", "DRABEMEX_Paths.dat", "DRABEMEX_Setup.dat"}
+            Assert.True(File.Exists(Path.Combine(SettingsFolder(), Name)), Name)
+        Next
+        Assert.Contains("STEP 18", File.ReadAllText(Path.Combine(SettingsFolder(), "DRABEMEXStartup.log")))
+        Assert.True(Directory.Exists(Path.Combine(Drive, "DRABEMEX")))
+    End Sub
+
+End Class

@@ -1,0 +1,91 @@
+Imports System.IO
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the tests share: a settings and data folder of their own for the program, and an
+''' answerer that plays the user at the program's modal windows.
+''' </summary>
+Public Module TestSupport
+
+    ''' <summary>
+    ''' Points the program's settings folder (PathSetupMyProgram) and data drive (CommonDrive) at
+    ''' new empty folders, as AutoMorf_Load would for a new user, and returns the data root.
+    ''' </summary>
+    Public Function NewUserFolders() As String
+        Dim Root As String = Path.Combine(Path.GetTempPath(), "drabemex-tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(Root, "Documents", "DRABEMEX"))
+        Directory.CreateDirectory(Path.Combine(Root, "Drive"))
+        Automorf1.PathSetupMyProgram = Path.Combine(Root, "Documents", "DRABEMEX")
+        Automorf1.CommonDrive = Path.Combine(Root, "Drive") & "/"
+        Return Root
+    End Function
+
+    ''' <summary>Clicks the button of a window whose caption starts with the given text.</summary>
+    Public Function Click(ByVal Caption As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim b As Button = FindAll(Of Button)(f).First(Function(x) x.Visible AndAlso x.Text.Trim().StartsWith(Caption, StringComparison.OrdinalIgnoreCase))
+                   b.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Types into the window's first visible text box, then presses its OK button.</summary>
+    Public Function Type(ByVal Text As String, Optional ByVal Button As String = "OK") As Action(Of Form)
+        Return Sub(f)
+                   FindAll(Of TextBox)(f).First(Function(x) x.Visible).Text = Text
+                   Click(Button)(f)
+               End Sub
+    End Function
+
+    Public Function FindAll(Of T As Control)(ByVal Parent As Control) As List(Of T)
+        Dim Found As New List(Of T)
+        For Each c As Control In Parent.Controls
+            If TypeOf c Is T Then Found.Add(DirectCast(c, T))
+            Found.AddRange(FindAll(Of T)(c))
+        Next
+        Return Found
+    End Function
+
+    ''' <summary>All the texts a window shows, joined, to tell what it said.</summary>
+    Public Function Texts(ByVal f As Control) As String
+        Return f.Text & " | " & String.Join(" | ", FindAll(Of Control)(f).Where(Function(c) TypeOf c Is Label OrElse TypeOf c Is TextBox).Select(Function(c) c.Text))
+    End Function
+
+End Module
+
+''' <summary>
+''' Answers the modal windows that the program opens while a test runs, in order: each step gets
+''' the window; a window beyond the given steps is closed. What each window said is kept in Seen.
+''' </summary>
+Public Class DialogAnswerer
+    Implements IDisposable
+
+    Private WithEvents Ticker As New System.Windows.Forms.Timer With {.Interval = 150}
+    Private ReadOnly Steps As New Queue(Of Action(Of Form))
+    Private ReadOnly Handled As New HashSet(Of Form)
+    Public ReadOnly Seen As New List(Of String)
+
+    Public Sub New(ByVal ParamArray Answers() As Action(Of Form))
+        For Each a In Answers
+            Steps.Enqueue(a)
+        Next
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.Modal AndAlso f.Visible AndAlso Not Handled.Contains(f) Then
+                Handled.Add(f)
+                Seen.Add(Texts(f))
+                If Steps.Count > 0 Then Steps.Dequeue()(f) Else f.Close()
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+        Ticker.Dispose()
+    End Sub
+
+End Class
