@@ -52,7 +52,7 @@ Partial Class MyInputBox
         Me.GroupBox1.Controls.Add(Me.TastoReset)
         Me.GroupBox1.Controls.Add(Me.TastoOk)
         Me.GroupBox1.Controls.Add(Me.TastoCancel)
-        Me.GroupBox1.Location = New System.Drawing.Point(103, 105)
+        Me.GroupBox1.Location = New System.Drawing.Point(103, 98)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(315, 65)
         Me.GroupBox1.TabIndex = 2
@@ -90,9 +90,8 @@ Partial Class MyInputBox
         '
         Me.AcceptButton = Me.TastoOk
         Me.CancelButton = Me.TastoCancel
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(515, 185)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.ClientSize = New System.Drawing.Size(515, 200)
         Me.ControlBox = False
         Me.Controls.Add(Me.TextBox1)
         Me.Controls.Add(Me.GroupBox1)
