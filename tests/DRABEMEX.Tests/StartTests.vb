@@ -46,6 +46,15 @@ Public Class StartTests
         Next
         Assert.Contains("STEP 18", File.ReadAllText(Path.Combine(SettingsFolder(), "DRABEMEXStartup.log")))
         Assert.True(Directory.Exists(Path.Combine(Drive, "DRABEMEX")))
+
+        Main.Close()
+        Main.Dispose()
+        Using Answers As New DialogAnswerer()
+            Main = StartProgram(Answers)
+            Assert.Empty(Answers.Seen)
+        End Using
+        Assert.True(Main.Visible)
+        Main.Close()
     End Sub
 
 End Class
