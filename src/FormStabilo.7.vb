@@ -47,7 +47,7 @@ Partial Public Class FormStabilo
 	End Sub
 
 
-	Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button22.Click
     If FlagDisabilitaTutto Then Exit Sub
     ' Loading the stored set replaces the current masks, so a snapshot for undo is taken first,
     ' but only when there are masks to keep.
@@ -64,7 +64,7 @@ Partial Public Class FormStabilo
   End Sub
 
 
-	Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
     If FlagDisabilitaTutto Then Exit Sub
     System.Windows.Forms.Application.DoEvents()
     ' Copies the working masks into slot 2, which Button22 later restores.
@@ -77,7 +77,7 @@ Partial Public Class FormStabilo
 	End Sub
 	
 	
-	Private Sub Button4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Button4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button4.Click
         If FlagDisabilitaTutto Then Exit Sub
         If Automorf1.ContaSelezioniColori > 0 Then
             ' The undo snapshot is taken before the dialog, so a deletion made there can be
@@ -270,7 +270,7 @@ Partial Public Class FormStabilo
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
-	Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged
         Dim Selection As Int32
 
         If FlagDisabilitaTutto = True Then
@@ -1001,15 +1001,15 @@ Partial Public Class FormStabilo
         ConteggiaAreeTrovate(0)
     End Sub
 
-    Private Sub Label12_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Label12_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label12.Click
 
     End Sub
 
-    Private Sub Label9_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Label9_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label9.Click
 
     End Sub
 
-    Private Sub Label15_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Label15_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label15.Click
 
     End Sub
 
