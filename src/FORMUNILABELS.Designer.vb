@@ -180,7 +180,7 @@ Partial Class FormUniLabel
         Me.LabelTextBox8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LabelTextBox8.Location = New System.Drawing.Point(16, 19)
         Me.LabelTextBox8.Name = "LabelTextBox8"
-        Me.LabelTextBox8.Size = New System.Drawing.Size(400, 13)
+        Me.LabelTextBox8.Size = New System.Drawing.Size(400, 16)
         Me.LabelTextBox8.TabIndex = 31
         Me.LabelTextBox8.Text = "LabelTextBox8"
         '
@@ -237,7 +237,7 @@ Partial Class FormUniLabel
         Me.LabelTextBox6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LabelTextBox6.Location = New System.Drawing.Point(16, 19)
         Me.LabelTextBox6.Name = "LabelTextBox6"
-        Me.LabelTextBox6.Size = New System.Drawing.Size(400, 13)
+        Me.LabelTextBox6.Size = New System.Drawing.Size(400, 16)
         Me.LabelTextBox6.TabIndex = 30
         Me.LabelTextBox6.Text = "LabelTextBox6"
         '
@@ -294,7 +294,7 @@ Partial Class FormUniLabel
         Me.LabelTextBox4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LabelTextBox4.Location = New System.Drawing.Point(16, 19)
         Me.LabelTextBox4.Name = "LabelTextBox4"
-        Me.LabelTextBox4.Size = New System.Drawing.Size(400, 13)
+        Me.LabelTextBox4.Size = New System.Drawing.Size(400, 16)
         Me.LabelTextBox4.TabIndex = 29
         Me.LabelTextBox4.Text = "LabelTextBox4"
         '
@@ -351,7 +351,7 @@ Partial Class FormUniLabel
         Me.LabelTextBox2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LabelTextBox2.Location = New System.Drawing.Point(16, 19)
         Me.LabelTextBox2.Name = "LabelTextBox2"
-        Me.LabelTextBox2.Size = New System.Drawing.Size(400, 13)
+        Me.LabelTextBox2.Size = New System.Drawing.Size(400, 16)
         Me.LabelTextBox2.TabIndex = 28
         Me.LabelTextBox2.Text = "LabelTextBox2"
         '
@@ -1234,7 +1234,7 @@ Partial Class FormUniLabel
         'FormUniLabel
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(1014, 606)
         Me.Controls.Add(Me.Button18)
         Me.Controls.Add(Me.GroupBox21)

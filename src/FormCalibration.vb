@@ -152,7 +152,7 @@ Partial Friend Class FormCalibration
 
 			NascondiScrollBar()
 
-			MenuItem56.Visible = False		' NASCONDE LA VOCE DI MENU' <Export cropped image>
+			MenuItem56.Visible = False		' NASCONDE LA VOCE DI MENU' <Update calibration file>
 
 			' dimensiona il form
 			FormCalibrationWidth = 520
