@@ -48,7 +48,9 @@ Public Class MyFileResize
 
         ' This is set after drawing so the resolution does not affect how the image is drawn. The
         ' caller owns and disposes the result.
-        NewImage.SetResolution(OldHorizontalResolution, OldVerticalResolution)
+        ' On Mono a file without a resolution reads 0 dpi (GDI+ gives 96), which SetResolution
+        ' refuses; the new bitmap then keeps its own 96 dpi.
+        If OldHorizontalResolution > 0 And OldVerticalResolution > 0 Then NewImage.SetResolution(OldHorizontalResolution, OldVerticalResolution)
 
         Return NewImage
     End Function

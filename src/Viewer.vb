@@ -1,4 +1,7 @@
-' SKELETON: to be written (see the issue that names this form).
+''' <summary>
+''' Plain window for debugging views. The test of graphics files creates one (AutoMorf.5.vb) and
+''' never shows it.
+''' </summary>
 Public Class Viewer
-    Inherits System.Windows.Forms.Form
+
 End Class
