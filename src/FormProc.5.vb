@@ -87,12 +87,12 @@ Partial Friend Class FormProc
 		
 	End Function
 	
-	<System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2202:Non eliminare gli oggetti più volte")>
 	' The test of graphics files of File > Test of graphics files.
 	Private Sub TastoTest_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TastoTest.Click
 		AutoMorf.MenuItem52.PerformClick()
 	End Sub
 	
+	<System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2202:Non eliminare gli oggetti più volte")>
 	Private Sub TastoCan_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TastoCan.Click
 		
 		ImpostaColoriAttivi(1)
