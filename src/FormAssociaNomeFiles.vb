@@ -17,7 +17,7 @@ Public Class FormAssociaNomeFiles
         Dim i As Integer
 
         For i = 1 To NumeroFilesDaRinominareGlob
-            ArrayNomeFilesRenameInput(i) = UCase(ArrayNomeFilesRenameInput(i))
+            ' Input paths keep their case: OK opens them, and file names are case-sensitive off Windows.
             ArrayNomeFilesRenameOutput(i) = UCase(ArrayNomeFilesRenameOutput(i))
         Next i
 
