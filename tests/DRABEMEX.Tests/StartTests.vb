@@ -54,7 +54,6 @@ Public Class StartTests
             Assert.Empty(Answers.Seen)
         End Using
         Assert.True(Main.Visible)
-        Main.Close()
     End Sub
 
 End Class
