@@ -1,17 +1,11 @@
 Imports VB = Microsoft.VisualBasic
 Imports System.IO
 
-Module ModuloDataFile
+Partial Module ModuloDataFile
     ''' <summary>
     ''' The ANSI entry point is used, so the path is passed as ANSI text. The three functions below
     ''' share the handle it returns and must close it.
     ''' </summary>
-    Public Declare Function CreateFile Lib "kernel32" Alias "CreateFileA" (ByVal lpFileName As String, ByVal dwDesiredAccess As Integer, ByVal dwShareMode As Integer, ByVal lpSecurityAttributes As Integer, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As Integer
-    Public Declare Function GetFileTime Lib "kernel32" (ByVal hFile As Integer, ByRef lpCreationTime As FILETIME, ByRef lpLastAccessTime As FILETIME, ByRef lpLastWriteTime As FILETIME) As Integer
-    Public Declare Function SetFileTime Lib "kernel32" (ByVal hFile As Integer, ByRef lpCreationTime As FILETIME, ByRef lpLastAccessTime As FILETIME, ByRef lpLastWriteTime As FILETIME) As Integer
-    Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
-    Public Declare Function FileTimeToLocalFileTime Lib "kernel32" (ByRef lpFileTime As FILETIME, ByRef lpLocalFileTime As FILETIME) As Integer
-    Public Declare Function FileTimeToSystemTime Lib "kernel32" (ByRef lpFileTime As FILETIME, ByRef lpSystemTime As SYSTEMTIME) As Integer
     Public Structure SYSTEMTIME
         Public wYear As Short
         Public wMonth As Short
@@ -204,7 +198,7 @@ ErrorHandler:
                                  ByVal PPD3 As Integer, ByVal SPD3 As Integer) As Boolean
         ' Write access is requested because SetFileTime needs it on the handle.
         Dim rr As Integer = CreateFile(NomeFileLoc, GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, 0, 0)
-        Dim r As Integer = SetFileAttributes(Ct, Attributi)
+        Dim r As Integer = SetFileAttributes(NomeFileLoc, Attributi)
         Dim creation As FILETIME, lastaccess As FILETIME, lastwrite As FILETIME
 
         creation.dwLowDateTime = PPD1
@@ -228,7 +222,7 @@ ErrorHandler:
                                  ByRef PPD2 As Integer, ByRef SPD2 As Integer, _
                                  ByRef PPD3 As Integer, ByRef SPD3 As Integer)
         Dim rr As Integer = CreateFile(NomeFileLoc, GENERIC_READ, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, 0, 0)
-        Attributi = GetFileAttributes(Ct)
+        Attributi = GetFileAttributes(NomeFileLoc)
         Dim creation As FILETIME, lastaccess As FILETIME, lastwrite As FILETIME, r As Integer
         r = GetFileTime(rr, creation, lastaccess, lastwrite)
         CloseHandle(rr)
