@@ -77,9 +77,16 @@ Public Class ArchiveTests
         For n As Integer = 0 To Names.Length - 1
             Contents(Names(n)) = MakeFile(Names(n), n)
         Next
-        Dim Attributes As FileAttributes = File.GetAttributes(Path.Combine(Analysis, Names(0)))
+        ' The .ARE file is read-only: the archive keeps that. The store's check that the originals
+        ' can be opened for writing would stop at it, so it is made writable before that check.
+        Dim Are As String = Path.Combine(Analysis, Names(3))
+        File.SetAttributes(Are, FileAttributes.ReadOnly)
+        Dim Attributes = Names.ToDictionary(Function(n) n, Function(n) File.GetAttributes(Path.Combine(Analysis, n)))
 
-        Dim Seen = RunFormProc(4, {Click("OK"), Click("YES")}, Function(f) f.Button7)
+        Dim Seen = RunFormProc(4, {Sub(f)
+                                       File.SetAttributes(Are, FileAttributes.Normal)
+                                       Click("OK")(f)
+                                   End Sub, Click("YES")}, Function(f) f.Button7)
         Assert.Contains("DO YOU WANT TO DELETE INPUT FILES?", Seen(1))
         Assert.Empty(Directory.GetFiles(Analysis))
         Assert.True(File.Exists(Path.Combine(Captured, "CASE0000001.ARC.DRABEMEX")))
@@ -93,7 +100,7 @@ Public Class ArchiveTests
             Dim Restored As String = Path.Combine(Analysis, Names(n))
             Assert.Equal(Contents(Names(n)), File.ReadAllBytes(Restored))
             Assert.Equal(New DateTime(2020, 3, 5 + n, 15, 7, 9, 250, DateTimeKind.Utc), File.GetLastWriteTimeUtc(Restored))
-            Assert.Equal(Attributes, File.GetAttributes(Restored))
+            Assert.Equal(Attributes(Names(n)), File.GetAttributes(Restored))
         Next
         Assert.Equal({"CASE0000001"}, Listed(4))
     End Sub
