@@ -533,9 +533,9 @@ LocalError:
         ' once the form is gone.
         Automorf1.ResponseFormMessage = 1
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
     'Control Command2
@@ -544,9 +544,9 @@ LocalError:
 
         Automorf1.ResponseFormMessage = 2
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 
@@ -570,9 +570,9 @@ LocalError:
 
         Automorf1.ResponseFormMessage = 3
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 
@@ -585,9 +585,9 @@ LocalError:
 
             Automorf1.ResponseFormMessage = 2
 
-            Me.Dispose()
-
             Close()
+
+            Me.Dispose()
 
             Exit Sub
 
@@ -609,9 +609,9 @@ LocalError:
 
         ' Chr(10) breaks the notice into two lines.
         MsgBox("Help has been copied to Windows clipboard." & Chr(10) & "Paste it into a text editor (e.g. NotePad) before closing " & Automorf1.ProgramGlobalString & ".")
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 

@@ -1,0 +1,131 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Jobs 15 and 16: a Help menu page, Help > Copy help to Windows clipboard, FormRegistration
+''' refusing a wrong activation key and FormPassw's empty entry. No key is made here.
+''' </summary>
+Public Class HelpTests
+
+    Public Sub New()
+        Cursor.Position = New Point(0, 0)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The help windows justify their lines with extra spaces: compare with single ones.</summary>
+    Private Shared Function OneSpace(ByVal Text As String) As String
+        Return Regex.Replace(Text, "\s+", " ")
+    End Function
+
+    ''' <summary>
+    ''' The main form as the user sees it. The help items hide and show it again, and the first show
+    ''' runs the start, so a data drive is seeded first as the first start's drive prompt would.
+    ''' </summary>
+    Private Shared Function StartedMain() As AutoMorf
+        Dim Main As AutoMorf = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
+        If Not Main.Visible Then
+            AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
+            Automorf1.PathSetupMyProgram = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
+            Directory.CreateDirectory(Automorf1.PathSetupMyProgram)
+            Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
+            Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
+            Automorf1.CommonDrive = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))).FullName & "\"
+            Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+            Using Answers As New DialogAnswerer()
+                Main.Show()
+                Application.DoEvents()
+            End Using
+        End If
+        Return Main
+    End Function
+
+    <Fact>
+    Public Sub HelpPageShowsItsText()
+        Dim Main As AutoMorf = StartedMain()
+        Using Answers As New DialogAnswerer(Click("OK"))
+            Main.MenuItem280.PerformClick()
+            Assert.Contains(Answers.Seen, Function(s) OneSpace(s).Contains("DRABEMEX works by analyzing the graphics files captured by your system."))
+        End Using
+        Assert.True(Main.Visible)
+    End Sub
+
+    ''' <summary>The activation section is left out while the activation check is skipped.</summary>
+    <Fact>
+    Public Sub CopyHelpPutsEveryPageOnTheClipboard()
+        Dim Main As AutoMorf = StartedMain()
+        Automorf1.FlagJumpCheckActivation = True
+        Using Answers As New DialogAnswerer()
+            Main.MenuItem190.PerformClick()
+        End Using
+        Dim Text As String = Clipboard.GetText()
+        Assert.StartsWith("PRELIMINARY TEST OF GRAPHICS FILES" & vbCrLf & "DRABEMEX works by analyzing", Text)
+        For Each Title In {"FIRST STEPS", "IMAGE CAPTURE: CAPTURE WIZARD", "A.O.I.", "LEGAL STATEMENT"}
+            Assert.Contains(vbCrLf & vbCrLf & Title & vbCrLf, Text)
+        Next
+        Assert.DoesNotContain("ENABLE ANALYSIS", Text)
+    End Sub
+
+    ''' <summary>
+    ''' After the start, a new installation key and an empty activation key in a new settings folder,
+    ''' as a first start stores them.
+    ''' </summary>
+    Private Shared Function NewActivationFile() As String
+        StartedMain()
+        NewUserFolders()
+        Automorf1.InstallationKey = ModKey.CreateInstallationKey()
+        Automorf1.ActivationKey = ""
+        ModKey.WriteACT("")
+        Dim FileName As String = Automorf1.PathSetupMyProgram & "\" & Automorf1.NomeFileAttivazione
+        ModKey.LoadACT(FileName)
+        Automorf1.FlagRegistration = False
+        Return FileName
+    End Function
+
+    <Fact>
+    Public Sub RegistrationRefusesAWrongActivationKey()
+        Dim FileName As String = NewActivationFile()
+        Dim Stored As String = File.ReadAllText(FileName)
+        Dim Reg As New FormRegistration
+        Using Answers As New DialogAnswerer(Sub(f)
+                                                Reg.TextBox3.Text = "ABC" : Reg.TextBox4.Text = "DEF"
+                                                Reg.TextBox5.Text = "GHI" : Reg.TextBox6.Text = "JKL"
+                                                Reg.BeginInvoke(Sub() Reg.Button2.PerformClick())
+                                            End Sub, Click("YES"), Click("OK"))
+            Reg.ShowDialog()
+            Assert.Contains(Answers.Seen, Function(s) s.Contains("ERROR:  ACTIVATION CODE IS INVALID!"))
+        End Using
+        ' ACTIVATE with no code is refused before anything is written.
+        Reg = New FormRegistration
+        Using Answers As New DialogAnswerer(Sub(f) Reg.BeginInvoke(Sub()
+                                                                       Reg.ButtonRegister.PerformClick()
+                                                                       Reg.Close()
+                                                                   End Sub), Click("OK"))
+            Reg.ShowDialog()
+            Assert.Contains(Answers.Seen, Function(s) s.Contains("WARNING:  SOFTWARE CODE IS WRONG."))
+        End Using
+        Assert.Equal(New String("0"c, 12), Automorf1.ActivationKey)
+        Assert.Equal(Stored, File.ReadAllText(FileName))
+        Assert.False(Automorf1.FlagRegistration)
+    End Sub
+
+    ''' <summary>
+    ''' The administrator item asks for the password in FormPassw: OK on an empty entry and Cancel
+    ''' both give an empty EnteredPassword, and the administrator items stay hidden.
+    ''' </summary>
+    <Fact>
+    Public Sub EmptyOrCancelledPasswordGivesEmptyEnteredPassword()
+        NewActivationFile()
+        Dim Reg As New FormRegistration
+        For Each Answer In {Type("", "OK"), Type("typed", "Cancel")}
+            Automorf1.EnteredPassword = "stale"
+            Using Answers As New DialogAnswerer(Answer)
+                Reg.MenuItem8.PerformClick()
+                Assert.Contains(Answers.Seen, Function(s) s.Contains("Enter password:"))
+            End Using
+            Assert.Equal("", Automorf1.EnteredPassword)
+            Assert.False(Reg.MenuItem3.Visible)
+        Next
+        Reg.Close()
+    End Sub
+
+End Class
