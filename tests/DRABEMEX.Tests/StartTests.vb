@@ -30,6 +30,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub FirstStartCreatesSettingsAndSecondStartReadsThemBack()
+        Dim Earlier As Form = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
+        If Earlier.Visible Then
+            Earlier.Close()
+            Earlier.Dispose()
+        End If
         If Directory.Exists(SettingsFolder()) Then Directory.Delete(SettingsFolder(), True)
         Dim Drive As String = Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Drive)
