@@ -15,21 +15,25 @@ Partial Module Automorf1
     ''' full paths, ordered by saving time, from index 1; UBound is their number.
     ''' </summary>
     Public Function ElencoFilesInAcquisizione() As String()
-        Dim Trovati As New List(Of String)
-        Dim NomeFileLoc As String
+        Dim Trovati As New List(Of FileInfo)
+        Dim ElencoLoc As New List(Of String)
 
         If MyDirExists(PathImmaginiInAcquisizione) Then
-            For Each NomeFileLoc In Directory.GetFiles(PathImmaginiInAcquisizione)
-                If UCase(MyRight(NomeFileLoc, Len(ActiveFileExt) + 1)) = UCase("." & ActiveFileExt) Then
-                    Trovati.Add(NomeFileLoc)
+            For Each FileLoc As FileInfo In New DirectoryInfo(PathImmaginiInAcquisizione).GetFiles()
+                If UCase(FileLoc.Extension) = UCase("." & ActiveFileExt) Then
+                    Trovati.Add(FileLoc)
                 End If
             Next
         End If
-        ' The saving order is the capture order, so the oldest file comes first.
-        Trovati.Sort(Function(a, b) File.GetLastWriteTime(a).CompareTo(File.GetLastWriteTime(b)))
-        Trovati.Insert(0, "")
+        ' The saving order is the capture order, so the oldest file comes first. FullName is the
+        ' canonical path, which Image.FromFile (FormAssociaNomeFiles) also opens off Windows.
+        Trovati.Sort(Function(a, b) a.LastWriteTime.CompareTo(b.LastWriteTime))
+        ElencoLoc.Add("")
+        For Each FileLoc As FileInfo In Trovati
+            ElencoLoc.Add(FileLoc.FullName)
+        Next
 
-        Return Trovati.ToArray()
+        Return ElencoLoc.ToArray()
     End Function
 
     ''' <summary>
@@ -78,6 +82,7 @@ Partial Module Automorf1
         Dim NomeFileLoc As String
         Dim ParteNome() As String
         Dim FlagErrore As Byte = 0
+        Dim NumeroRinominati As Integer = 0
 
         On Error GoTo ErrorHandler
 
@@ -143,6 +148,7 @@ Partial Module Automorf1
             HistorySite(HistoryNumeroFilesRinominati) = ParteNome(UBound(ParteNome) - 1)
             HistoryMagnification(HistoryNumeroFilesRinominati) = ParteNome(UBound(ParteNome))
             HistoryNumber(HistoryNumeroFilesRinominati) = MyLeft(MyRight(NomeFileLoc, 7), 2)
+            NumeroRinominati = NumeroRinominati + 1
         Next i
 
         RenameNoteStringGlobal = ""
@@ -162,7 +168,7 @@ ErrorHandler:
         End If
         ButtonsFormMessage = 1
         ApriFormMessage(1)
-        Return i - 1
+        Return NumeroRinominati
 
     End Function
 

@@ -14,7 +14,7 @@ Friend Class FormShowImage
 
     Private Sub CaricaImmagineFormShowImage()
         Text = "Image:  " & StringaNomeFile
-        PictureBox1.Image = Image.FromFile(PathFilesInInput & "\" & StringaNomeFile)
+        PictureBox1.Image = Image.FromFile(System.IO.Path.GetFullPath(PathFilesInInput & "\" & StringaNomeFile))
         System.Windows.Forms.Application.DoEvents()
     End Sub
 

@@ -143,12 +143,8 @@ Public Class FormWizard4
         Next Sito
         NumeroFilesDaRinominareGlob = n
 
-        Me.Visible = False
         NumeroFilesRinominati = RinominaFilesAcquisiti(TextNota.Text)
-        If NumeroFilesRinominati = 0 Then
-            Me.Visible = True
-            Exit Sub
-        End If
+        If NumeroFilesRinominati = 0 Then Exit Sub
 
         If CheckBox1.Checked Then AnalisiAutomatica()
 

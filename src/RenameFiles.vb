@@ -267,9 +267,7 @@ Public Class RenameFiles
         End If
         NumeroFilesDaRinominareGlob = n
 
-        Me.Visible = False
         k = RinominaFilesAcquisiti(TextNota.Text)
-        Me.Visible = True
 
         If k > 0 Then
             TextNota.Text = ""

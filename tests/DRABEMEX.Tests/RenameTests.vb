@@ -12,6 +12,8 @@ Public Class RenameTests
     ''' oldest is the narrowest (60, 70, 80... pixels) and sorts last by name.
     ''' </summary>
     Private Shared Sub NewCapture(ByVal Count As Integer)
+        ' The pointer goes to a corner, away from windows that earlier tests left on the screen.
+        Cursor.Position = Point.Empty
         Dim Root As String = NewUserFolders()
         AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
         Automorf1.MagicNumber = CSng(Automorf1.MyVal(Automorf1.CurrentProgramVersion))
@@ -70,6 +72,15 @@ Public Class RenameTests
                               c(f)
                           Next
                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' YES of a FormMessageNew question, closed without its button: the button disposes the window in
+    ''' its own click, which under Mono leaves the calling dialog disabled and unable to close.
+    ''' </summary>
+    Private Shared Sub Yes(ByVal f As Form)
+        Automorf1.ResponseFormMessage = 1
+        f.Close()
     End Sub
 
     Private Shared Function Analysis(ByVal Name As String) As String
@@ -215,6 +226,27 @@ Public Class RenameTests
         Assert.Equal(2, Directory.GetFiles(Automorf1.PathImmaginiInAcquisizione).Length)
         Assert.Empty(Directory.GetFiles(Automorf1.PathFilesImmagini))
         Assert.Equal(0, Automorf1.HistoryNumeroFilesRinominati)
+    End Sub
+
+    <Fact>
+    Public Sub WizardExitCopiesNewlyCapturedFilesIntoImageAnalysis()
+        NewCapture(0)
+        Automorf1.PathImmaginiAcquisite = Path.Combine(Path.GetDirectoryName(Automorf1.PathFilesImmagini), "Captured images")
+        Directory.CreateDirectory(Automorf1.PathImmaginiAcquisite)
+        Automorf1.NumeroMassimoFilesFolder = 100
+        Automorf1.FlagElaborazioneAutomaticaOnTheFlyExecuted = False
+        For Each Name In {"new.jpg", "old.jpg", "list.txt"}
+            File.WriteAllText(Path.Combine(Automorf1.PathImmaginiAcquisite, Name), Name)
+        Next
+        File.WriteAllText(Analysis("old.jpg"), "analysed")
+
+        Using Answers As New DialogAnswerer(Sub(f) Later(f, Click("EXIT")), AddressOf Yes, AddressOf Yes)
+            Call New FormWizard1().ShowDialog()
+            Assert.Contains(Answers.Seen, Function(s) s.Contains("HAS COPIED 1 FILE IN <IMAGE ANALYSIS> FOLDER"))
+        End Using
+        Assert.Equal("new.jpg", File.ReadAllText(Analysis("new.jpg")))
+        Assert.Equal("analysed", File.ReadAllText(Analysis("old.jpg")))
+        Assert.Equal({"list.txt", "old.jpg"}, Directory.GetFiles(Automorf1.PathImmaginiAcquisite).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x))
     End Sub
 
 End Class
