@@ -245,10 +245,9 @@ Gestore:
         Dim f As Integer
         Dim OldLen As Integer = Len(sf)
 
-        ' Scans from the end for the last backslash (or slash, which GetFiles puts before the name off
-        ' Windows); OldLen - f is the number of characters after
-        ' it. For example, "C:\img\a.bmp" gives 12 - 7 = 5, i.e. "a.bmp". With no backslash the
-        ' trimmed input is returned.
+        ' Scans from the end for the last backslash, or slash (GetFiles puts one before the name off
+        ' Windows); OldLen - f is the number of characters after it. For example, "C:\img\a.bmp"
+        ' gives 12 - 7 = 5, i.e. "a.bmp". With no backslash the trimmed input is returned.
         For f = OldLen To 1 Step -1
             If Mid(sf, f, 1) = "\" Or Mid(sf, f, 1) = "/" Then
                 Outputstring = MyRight(sf, OldLen - f)
