@@ -532,12 +532,12 @@ Partial Public Class AutoMorf
 
             ' The working copy is now the file that is measured. The file picked in the dialog is
             ' not changed.
-            ImgOriginale1 = Image.FromFile(MyDestinationFile)
+            ImgOriginale1 = Image.FromFile(IO.Path.GetFullPath(MyDestinationFile))
 
             SourceWidth = ImgOriginale1.Width
             SourceHeight = ImgOriginale1.Height
-            SourceDPIX = ImgOriginale1.HorizontalResolution
-            SourceDPIY = ImgOriginale1.VerticalResolution
+            SourceDPIX = RisoluzioneDpi(ImgOriginale1, MyDestinationFile, False)
+            SourceDPIY = RisoluzioneDpi(ImgOriginale1, MyDestinationFile, True)
             PercentageResize = 100
             ' Only images wider than the cutoff shrink, keeping the aspect ratio. With a cutoff of
             ' 1600 and a 3200 x 2400 image, PercentageResize is 50 and the result is 1600 x 1200.
@@ -560,7 +560,7 @@ Partial Public Class AutoMorf
             FileIO.FileSystem.DeleteFile(MyDestinationFile)
             ' Saved as BMP under the original name, so the file keeps its original extension even
             ' when that is .jpg or .tif.
-            NewImage.Save(MyDestinationFile, System.Drawing.Imaging.ImageFormat.Bmp)
+            NewImage.Save(IO.Path.GetFullPath(MyDestinationFile), System.Drawing.Imaging.ImageFormat.Bmp)
 
 
             NewImage.Dispose()
@@ -570,7 +570,7 @@ Partial Public Class AutoMorf
             automorf1.TitoloCaso = MyFileName
             automorf1.ContaVideateMisurate = 1  'questa variabile serve solo nell'acquisizione immagine
             Fragment = MyDestinationFile
-            automorf1.OriginalBitmap = New Bitmap(Fragment)
+            automorf1.OriginalBitmap = New Bitmap(IO.Path.GetFullPath(Fragment))
             ' This is automorf1.PercentageResize, a separate setting from the local
             ' PercentageResize used above. It applies a second scaling to the bitmap already
             ' written to disk.

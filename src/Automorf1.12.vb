@@ -463,9 +463,9 @@ Partial Module Automorf1
                     ' calibration's DPI. Both sides are rounded to whole numbers first, so 299.6
                     ' and 300 match.
                     If PercentualeDownsizeGlobal = 100 Then
-                        TmpImage = Bitmap.FromFile(NameOfFile)
-                        xdpi = TmpImage.HorizontalResolution
-                        ydpi = TmpImage.VerticalResolution
+                        TmpImage = Bitmap.FromFile(IO.Path.GetFullPath(NameOfFile))
+                        xdpi = RisoluzioneDpi(TmpImage, NameOfFile, False)
+                        ydpi = RisoluzioneDpi(TmpImage, NameOfFile, True)
                         ' Disposed at once because an image from Bitmap.FromFile keeps its file
                         ' locked until it is disposed.
                         TmpImage.Dispose()

@@ -429,11 +429,11 @@ MyTrap:
             'DRABEMEX Rel 3.8
             Select Case UCase(ActiveFileExt)
                 Case "BMP"
-                    Bit.Save(NomeFileImmagineElaborataGlobal, System.Drawing.Imaging.ImageFormat.Bmp)
+                    Bit.Save(IO.Path.GetFullPath(NomeFileImmagineElaborataGlobal), System.Drawing.Imaging.ImageFormat.Bmp)
                 Case "JPG"
-                    Bit.Save(NomeFileImmagineElaborataGlobal, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    Bit.Save(IO.Path.GetFullPath(NomeFileImmagineElaborataGlobal), System.Drawing.Imaging.ImageFormat.Jpeg)
                 Case "TIF"
-                    Bit.Save(NomeFileImmagineElaborataGlobal, System.Drawing.Imaging.ImageFormat.Tiff)
+                    Bit.Save(IO.Path.GetFullPath(NomeFileImmagineElaborataGlobal), System.Drawing.Imaging.ImageFormat.Tiff)
             End Select
         End If
     End Sub

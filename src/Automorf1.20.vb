@@ -162,7 +162,7 @@ Partial Public Module Automorf1
 
         On Error GoTo L0           'START ERROR MANAGEMENT
 
-        BmpTemp = Bitmap.FromFile(InputFile)
+        BmpTemp = Bitmap.FromFile(IO.Path.GetFullPath(InputFile))
         OutputFlag = 0
         FormatoPixel = BmpTemp.PixelFormat
         BmpTemp.Dispose()
@@ -240,14 +240,14 @@ L0:
         ' return 254 for a load failure. Any error after loading leaves 0 or 1, and the function
         ' ends with 255.
         CheckImageDetailsGlobal = 2
-        BmpGenericoThumb = Bitmap.FromFile(InputFile)
+        BmpGenericoThumb = Bitmap.FromFile(IO.Path.GetFullPath(InputFile))
         CheckImageDetailsGlobal = 0
 
         ImageWidth = BmpGenericoThumb.Width
         ImageHeight = BmpGenericoThumb.Height
 
-        ImageHorizontalResolution = BmpGenericoThumb.HorizontalResolution
-        ImageVerticalResolution = BmpGenericoThumb.VerticalResolution
+        ImageHorizontalResolution = RisoluzioneDpi(BmpGenericoThumb, InputFile, False)
+        ImageVerticalResolution = RisoluzioneDpi(BmpGenericoThumb, InputFile, True)
 
         ' Values are copied into locals before disposing, which releases the lock GDI+ keeps on a
         ' file opened with FromFile.

@@ -884,11 +884,11 @@ GotoSaveDirectly:
         Select Case EstensioneFile
 
             Case "BMP"
-                bmp.Save(OutputFileName, Imaging.ImageFormat.Bmp)
+                bmp.Save(IO.Path.GetFullPath(OutputFileName), Imaging.ImageFormat.Bmp)
             Case "TIF"
-                bmp.Save(OutputFileName, Imaging.ImageFormat.Tiff)
+                bmp.Save(IO.Path.GetFullPath(OutputFileName), Imaging.ImageFormat.Tiff)
             Case "JPG"
-                bmp.Save(OutputFileName, Imaging.ImageFormat.Jpeg)
+                bmp.Save(IO.Path.GetFullPath(OutputFileName), Imaging.ImageFormat.Jpeg)
 
         End Select
 

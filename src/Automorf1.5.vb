@@ -41,7 +41,7 @@ Partial Module Automorf1
                 End If
             Next y
         Next x
-        FileBitmapTmp.Save(OutputFileName, Imaging.ImageFormat.Bmp)
+        FileBitmapTmp.Save(IO.Path.GetFullPath(OutputFileName), Imaging.ImageFormat.Bmp)
         Exit Function
 errHand:
         ' Any error, including a failed Save, ends the whole application after this message.
@@ -386,7 +386,7 @@ errHand:
         Dim PixColor As Drawing.Color
         Cursor.Current = Cursors.WaitCursor
         NumberOfError = 1
-        OriginalBitmap = New System.Drawing.Bitmap(NomeFileElaborazione)
+        OriginalBitmap = New System.Drawing.Bitmap(IO.Path.GetFullPath(NomeFileElaborazione))
         NumberOfError = 0
         ' These sizes are taken before resizing, so they keep the file's own dimensions.
         LarghezzaImmagineOriginale = OriginalBitmap.Width
@@ -492,7 +492,7 @@ errHand:
         Dim valoreRed, valoreGreen, valoreBlue As Byte
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
-        OriginalBitmap = New System.Drawing.Bitmap(NomeImmagineContatoreAutomatico)
+        OriginalBitmap = New System.Drawing.Bitmap(IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
         LarghezzaImmagineOriginale = OriginalBitmap.Width
         AltezzaImmagineOriginale = OriginalBitmap.Height
         LarghezzaImmagineRidimensionata = OriginalBitmap.Width
@@ -507,8 +507,8 @@ errHand:
         AltezzaImmaginePrincipale = LocHeight   '15/04/06
         LarghezzaImmagineFormAutoCount = LocWidth
         AltezzaImmagineFormAutoCount = LocHeight
-        HorizontalDPIResolutionFormAutocount = CInt(OriginalBitmap.HorizontalResolution)
-        VerticalDPIResolutionFormAutocount = CInt(OriginalBitmap.VerticalResolution)
+        HorizontalDPIResolutionFormAutocount = CInt(RisoluzioneDpi(OriginalBitmap, NomeImmagineContatoreAutomatico, False))
+        VerticalDPIResolutionFormAutocount = CInt(RisoluzioneDpi(OriginalBitmap, NomeImmagineContatoreAutomatico, True))
         InitialWidth = LocWidth
         InitialHeight = LocHeight
         ' A blank rectangle counts as set when any of its four coordinates is non-zero.
@@ -621,7 +621,7 @@ errHand:
         Dim valoreRed, valoreGreen, valoreBlue As Byte
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
-        OriginalBitmap = New System.Drawing.Bitmap(NomeImmagineContatoreAutomatico)
+        OriginalBitmap = New System.Drawing.Bitmap(IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
         LarghezzaImmagineOriginale = OriginalBitmap.Width
         AltezzaImmagineOriginale = OriginalBitmap.Height
         LarghezzaImmagineRidimensionata = OriginalBitmap.Width
@@ -697,7 +697,7 @@ errHand:
         Dim LocWidth, LocHeight As Integer
         Dim valoreRed, valoreGreen, valoreBlue As Byte
         Cursor.Current = Cursors.WaitCursor
-        OriginalBitmap = New System.Drawing.Bitmap(NomeImmagineFormDiameter)
+        OriginalBitmap = New System.Drawing.Bitmap(IO.Path.GetFullPath(NomeImmagineFormDiameter))
         LarghezzaImmagineOriginale = OriginalBitmap.Width
         LarghezzaImmagineRidimensionata = OriginalBitmap.Width
         If PercentageResize <> 100 Then

@@ -57,7 +57,7 @@ Public Class FormAOI
         TopMost = True
 
         '------------------------------------------
-        BitmapFormAOI = New Bitmap(NomeImmagineContatoreAutomatico)
+        BitmapFormAOI = New Bitmap(IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
         '------------------------------------------
 
         AltezzaTmp = BitmapFormAOI.Height
@@ -970,7 +970,7 @@ Public Class FormAOI
 
 
         '----------------------------------------------------------------------------------------------
-        BitmapFormAOI = New Bitmap(NomeImmagineContatoreAutomatico)
+        BitmapFormAOI = New Bitmap(IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
         '----------------------------------------------------------------------------------------------
 
         If (ContaAOI = 0) Then

@@ -73,11 +73,11 @@ Public Class FormAssociaNomeFiles
         For i = 1 To ListBox1.Items.Count
 
             NomeFile = ListBox1.Items(i - 1)
-            Img = Image.FromFile(NomeFile)
+            Img = Image.FromFile(IO.Path.GetFullPath(NomeFile))
             LarghezzaPx = Img.Width
             AltezzaPx = Img.Height
-            RisoluzioneOrizzontaleDpi = Img.HorizontalResolution
-            RisoluzioneVerticaleDpi = Img.VerticalResolution
+            RisoluzioneOrizzontaleDpi = RisoluzioneDpi(Img, NomeFile, False)
+            RisoluzioneVerticaleDpi = RisoluzioneDpi(Img, NomeFile, True)
             PercentualeDownsizeNow = 100.0
 
             ' Only images wider than the cutoff are shrunk. For example, with a cutoff of 1000 and
@@ -104,7 +104,7 @@ Public Class FormAssociaNomeFiles
             ' The original is deleted and replaced under the same path, always as BMP whatever the
             ' extension says. If the save fails, the original is already gone.
             Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(NomeFile)
-            ImgResize.Save(NomeFile, System.Drawing.Imaging.ImageFormat.Bmp)
+            ImgResize.Save(IO.Path.GetFullPath(NomeFile), System.Drawing.Imaging.ImageFormat.Bmp)
 
             ArrayNomeFilesRenameInput(i) = NomeFile
             ArrayPercentualeDownsizeRename(i) = PercentualeDownsizeNow

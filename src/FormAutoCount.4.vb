@@ -483,7 +483,7 @@ Partial Public Class FormAutoCount
         ' the bitmap releases the file opened by the Bitmap constructor.
         If LarghezzaImmagineOriginale = 0 Then
 
-            Dim Bmp As New Bitmap(NomeImmagineContatoreAutomatico)
+            Dim Bmp As New Bitmap(IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
             LarghezzaImmagineOriginale = Bmp.Width
             If PercentageResize <> 100 Then
                 Bmp = RidimensionaBitmap(Bmp, PercentageResize)

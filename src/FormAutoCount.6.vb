@@ -92,7 +92,7 @@ Partial Public Class FormAutoCount
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-        BitmapIn = New System.Drawing.Bitmap(NomeFileLoc)
+        BitmapIn = New System.Drawing.Bitmap(IO.Path.GetFullPath(NomeFileLoc))
         ' At any size other than 100% the bitmap is scaled by PercentageResize before it is
         ' returned.
         If Automorf1.PercentageResize <> 100 Then
@@ -279,7 +279,7 @@ Partial Public Class FormAutoCount
             Dim BitmapTemp As System.Drawing.Bitmap
             ' The white image file must be at least LarghezzaImmagineFormAutoCount by
             ' AltezzaImmagineFormAutoCount pixels, or GetPixel goes out of range.
-            BitmapTemp = New System.Drawing.Bitmap(Automorf1.NomeFileImmagineBianca) ' LABORATORIO 2 : CON BITMAP SENZA SOGLIA
+            BitmapTemp = New System.Drawing.Bitmap(IO.Path.GetFullPath(Automorf1.NomeFileImmagineBianca)) ' LABORATORIO 2 : CON BITMAP SENZA SOGLIA
 
             For I = 0 To Automorf1.LarghezzaImmagineFormAutoCount - 1
                 For J = 0 To Automorf1.AltezzaImmagineFormAutoCount - 1

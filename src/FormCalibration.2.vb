@@ -604,13 +604,13 @@ Partial Friend Class FormCalibration
 		Application.DoEvents()
 		' The image is hidden while it is replaced, and the wait message stays open until the end
 		' of loading.
-		Automorf1.MyBitmapOutput = Image.FromFile(NomeCompletoFileImmagineFormCalibration)
+		Automorf1.MyBitmapOutput = Image.FromFile(IO.Path.GetFullPath(NomeCompletoFileImmagineFormCalibration))
 		ImmagineRetinoWidth = Automorf1.MyBitmapOutput.Width
 		ImmagineRetinoHeight = Automorf1.MyBitmapOutput.Height
 		ImmagineRidimensionataWidth = Automorf1.MyBitmapOutput.Width
 		ImmagineRidimensionataHeight = Automorf1.MyBitmapOutput.Height
-		RisoluzioneOrizzontaleImmagineRetino = Automorf1.MyBitmapOutput.HorizontalResolution
-		RisoluzioneVerticaleImmagineRetino = Automorf1.MyBitmapOutput.VerticalResolution
+		RisoluzioneOrizzontaleImmagineRetino = Automorf1.RisoluzioneDpi(Automorf1.MyBitmapOutput, NomeCompletoFileImmagineFormCalibration, False)
+		RisoluzioneVerticaleImmagineRetino = Automorf1.RisoluzioneDpi(Automorf1.MyBitmapOutput, NomeCompletoFileImmagineFormCalibration, True)
 		
 		'Aggiunta il 5/2/2007 (INIZIO)
 		RisoluzioneXImmagineNuovaLoc = RisoluzioneOrizzontaleImmagineRetino

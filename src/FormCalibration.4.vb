@@ -210,7 +210,7 @@ Partial Friend Class FormCalibration
 	
 	Private Sub RicaricaBitmapFormCalibration()
 		
-		Automorf1.MyBitmapOutput = System.Drawing.Image.FromFile(NomeCompletoFileImmagineFormCalibration)
+		Automorf1.MyBitmapOutput = System.Drawing.Image.FromFile(IO.Path.GetFullPath(NomeCompletoFileImmagineFormCalibration))
 		PictureBox1.Image = Automorf1.MyBitmapOutput
 		
 	End Sub
@@ -220,7 +220,7 @@ Partial Friend Class FormCalibration
 		' Reloading from the file wipes the previous markers and line before they are redrawn. The
 		' line is drawn last, and its length goes to LineaTracciata, which
 		' PassoSuccessivoMisurazione reads.
-		Automorf1.MyBitmapOutput = System.Drawing.Image.FromFile(NomeCompletoFileImmagineFormCalibration)
+		Automorf1.MyBitmapOutput = System.Drawing.Image.FromFile(IO.Path.GetFullPath(NomeCompletoFileImmagineFormCalibration))
 		PictureBox1.Image = Automorf1.MyBitmapOutput
 		
 		SegnaUnPunto(MemX1, MemY1, 1, FlagDirezione)

@@ -188,8 +188,8 @@ Partial Friend Class FormCalibration
 		ImmagineLoc = System.Drawing.Image.FromFile(OFD1.FileName)
 		Automorf1.ImageWidthCalibration(IndiceLoc) = ImmagineLoc.Width
 		Automorf1.ImageHeightCalibration(IndiceLoc) = ImmagineLoc.Height
-		Automorf1.ImageHorizontalDPIResolution(IndiceLoc) = ImmagineLoc.HorizontalResolution
-		Automorf1.ImageVerticalDPIResolution(IndiceLoc) = ImmagineLoc.VerticalResolution
+		Automorf1.ImageHorizontalDPIResolution(IndiceLoc) = Automorf1.RisoluzioneDpi(ImmagineLoc, OFD1.FileName, False)
+		Automorf1.ImageVerticalDPIResolution(IndiceLoc) = Automorf1.RisoluzioneDpi(ImmagineLoc, OFD1.FileName, True)
 		ImmagineLoc.Dispose()
 
 		Return 0

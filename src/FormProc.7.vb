@@ -285,7 +285,7 @@ FileInesistente:
             Automorf1.ContaVideateMisurate = NumeroFileTrovati(R)
             Q = 1
             TempNomeFile = PathFilesImmagini & "\" & FileTrovato(R, Q)
-            OriginalBitmap = New Bitmap(TempNomeFile)
+            OriginalBitmap = New Bitmap(IO.Path.GetFullPath(TempNomeFile))
             If PercentageResize < 100.0 Then
                 OriginalBitmap = Automorf1.RidimensionaBitmap(OriginalBitmap, PercentageResize)
             End If

@@ -59,7 +59,7 @@ Partial Public Class FormStabilo
 		
 		
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-        Dim BitmapLoc As New System.Drawing.Bitmap(NomeFileLoc)
+        Dim BitmapLoc As New System.Drawing.Bitmap(IO.Path.GetFullPath(NomeFileLoc))
 
 		' Resizing happens only for analysis type 1, and a percentage of 100 leaves the bitmap as
 		' loaded.
@@ -161,7 +161,7 @@ Partial Public Class FormStabilo
 		' stored original matrices.
 		If FlagClickOnWhiteImage = True Then
 			Dim Bitmap1 As System.Drawing.Bitmap
-			Bitmap1 = New System.Drawing.Bitmap(Automorf1.NomeFileImmagineBianca)
+			Bitmap1 = New System.Drawing.Bitmap(IO.Path.GetFullPath(Automorf1.NomeFileImmagineBianca))
             For XCoord = 0 To Automorf1.LarghezzaImmagineFormAutoCount - 1
                 For YCoord = 0 To Automorf1.AltezzaImmagineFormAutoCount - 1
 
