@@ -119,13 +119,8 @@ Public Class RenameTests
         Assert.True(File.Exists(Analysis("24-B-000123-CD3-TUMOR-20X.03M.JPG")))
         Assert.Equal({"img7.jpg"}, Directory.GetFiles(Automorf1.PathImmaginiInAcquisizione).Select(Function(x) Path.GetFileName(x)))
 
-        ' The trailer carries the calibration and the note, as Analysis reads it back. The renamed
-        ' file is saved as BMP, whose dpi libgdiplus reads as 0, so the calibration takes the dpi
-        ' the platform reports for it.
-        Using b As Image = Image.FromFile(Renamed)
-            Automorf1.ImageHorizontalDPIResolution(1) = b.HorizontalResolution
-            Automorf1.ImageVerticalDPIResolution(1) = b.VerticalResolution
-        End Using
+        ' The trailer carries the calibration and the note, as Analysis reads it back, and the
+        ' renamed file keeps the resolution of the calibration.
         Assert.Equal(0, CInt(Automorf1.ReadGraphicsFilePostHeaderAndResolution(Renamed)))
         Assert.Equal("slide note", Automorf1.RenameNoteStringGlobal)
         Assert.Equal(100.0!, Automorf1.PercentualeDownsizeGlobal)
