@@ -1083,7 +1083,7 @@ Partial Class AutoMorf
         Me.Menu = Me.MainMenu1
         Me.Name = "AutoMorf"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.ShowInTaskbar = False
+        Me.ShowInTaskbar = True
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.TopMost = True
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()

@@ -546,7 +546,7 @@ LoopFile:
         SalvaSetup()
     End Sub
 
-    Private Sub MenuItem185_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MenuItem185_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem185.Click
         ExportBackupSetup()
     End Sub
 

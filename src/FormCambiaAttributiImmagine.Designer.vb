@@ -382,8 +382,8 @@ Partial Class FormCambiaAttributiImmagine
         '
         'FormCambiaAttributiImmagine
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(14!, 29!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(224!, 214!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.BackColor = System.Drawing.SystemColors.ActiveCaption
         Me.ClientSize = New System.Drawing.Size(1610, 832)
         Me.ControlBox = false

@@ -533,9 +533,9 @@ LocalError:
         ' once the form is gone.
         Automorf1.ResponseFormMessage = 1
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
     'Control Command2
@@ -544,9 +544,9 @@ LocalError:
 
         Automorf1.ResponseFormMessage = 2
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 

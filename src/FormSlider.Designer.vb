@@ -40,12 +40,12 @@ Partial Class FormSlider
         Me.TrackBar1.BackColor = System.Drawing.SystemColors.Control
         Me.TrackBar1.Location = New System.Drawing.Point(3, 91)
         Me.TrackBar1.Maximum = 20000
-        Me.TrackBar1.Minimum = 2048
+        Me.TrackBar1.Minimum = 0
         Me.TrackBar1.Name = "TrackBar1"
         Me.TrackBar1.Size = New System.Drawing.Size(510, 45)
         Me.TrackBar1.TabIndex = 0
         Me.TrackBar1.TickFrequency = 1000
-        Me.TrackBar1.Value = 2048
+        Me.TrackBar1.Value = 0
         '
         'Label1
         '

@@ -171,7 +171,7 @@ Public Class FormTestImageFileSimpleDisplay
                     Else
                         ObjectFileName = PathImmaginiAcquisite & "\" & BaseFileName & ".BMP"
                     End If
-                    OriginalBitmap.Save(ObjectFileName, ImageFormat.Bmp)
+                    OriginalBitmap.Save(Replace(ObjectFileName, "\", "/"), ImageFormat.Bmp)
 
                 Case ".JPG"
                     If UCase$(MyRight(BaseFileName, 4)) = ".JPG" Then
@@ -179,7 +179,7 @@ Public Class FormTestImageFileSimpleDisplay
                     Else
                         ObjectFileName = PathImmaginiAcquisite & "\" & BaseFileName & ".JPG"
                     End If
-                    OriginalBitmap.Save(ObjectFileName, ImageFormat.Jpeg)
+                    OriginalBitmap.Save(Replace(ObjectFileName, "\", "/"), ImageFormat.Jpeg)
 
                 Case ".TIF"
                     If UCase$(MyRight(BaseFileName, 4)) = ".TIF" Then
@@ -187,7 +187,7 @@ Public Class FormTestImageFileSimpleDisplay
                     Else
                         ObjectFileName = PathImmaginiAcquisite & "\" & BaseFileName & ".TIF"
                     End If
-                    OriginalBitmap.Save(ObjectFileName, ImageFormat.Tiff)
+                    OriginalBitmap.Save(Replace(ObjectFileName, "\", "/"), ImageFormat.Tiff)
 
                 ' Any other extension leaves without saving and without a message.
                 Case Else
