@@ -349,6 +349,7 @@ Partial Public Module Automorf1
         SaturationMaxBasic = SatMaxSetup
         LightnessMinBasic = LitMinSetup
         LightnessMaxBasic = LitMaxSetup
+        CaricaDefaultDirezionali_1()
         CaricaDefaultDirezionali_2()
         ' Fit-to-screen at 100% is forced on every load, whatever the file held.
         FlagFitToScreen = 1 'item 7

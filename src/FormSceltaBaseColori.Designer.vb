@@ -438,8 +438,8 @@ Partial Class FormSceltaBaseColori
         '
         'FormSceltaBaseColori
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(14.0!, 29.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(224.0!, 214.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.ClientSize = New System.Drawing.Size(938, 1245)
         Me.ControlBox = False
         Me.Controls.Add(Me.Button3)

@@ -80,6 +80,9 @@ Public Class SetupTests
 
     <Fact>
     Public Sub LymphocyteAreaTakesAValueInRangeKeepsItOnCancelAndResets()
+        ' A later start reads the setup file instead of loading the defaults: the range comes from it.
+        Automorf1.MinValueRangeLymphocyteArea = 0 : Automorf1.MaxValueRangeLymphocyteArea = 0 : Automorf1.DefaultLymphocyteRangeMin = 0
+        Automorf1.CaricaSetup()
         Using New DialogAnswerer(Type("45"), Type("999"), Click("Cancel"), Click("Reset"))
             For Each Answer As Single In {45, 45, 45}       ' OK, above the 20-320 range, Cancel
                 Main.MenuItem224.PerformClick()
@@ -89,7 +92,7 @@ Public Class SetupTests
             Automorf1.CaricaSetup()
             Assert.Equal(45.0F, Automorf1.LymphocyteRangeMin)
             Main.MenuItem224.PerformClick()
-            Assert.Equal(Automorf1.DefaultLymphocyteRangeMin, Automorf1.LymphocyteRangeMin)
+            Assert.Equal(38.0F, Automorf1.LymphocyteRangeMin)
         End Using
     End Sub
 
