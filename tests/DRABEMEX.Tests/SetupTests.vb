@@ -132,7 +132,7 @@ Public Class SetupTests
     <Fact>
     Public Sub AutomaticAnalysisSettingsAndPresetsGoToTheLocalSettingsAndTheSetup()
         Dim Loaded As String = ""
-        Dim Settings = Later(Of FormSceltaBaseColori)(
+        Dim Answer = Later(Of FormSceltaBaseColori)(
             Sub(f)
                 f.Text6.Text = "160" : f.Text7.Text = "365"
                 f.Button6.PerformClick()                    ' Save preset
@@ -141,7 +141,7 @@ Public Class SetupTests
                 Loaded = f.Text6.Text
                 f.Button5.PerformClick()                    ' OK
             End Sub)
-        Using New DialogAnswerer(Settings, Type("2"), Click("OK"), Type("2"))
+        Using New DialogAnswerer(Answer, Type("2"), Click("OK"), Type("2"))
             Main.MenuItem258.PerformClick()
         End Using
         Assert.Equal("160", Loaded)
