@@ -127,6 +127,12 @@ Public Class SetupTests
         Assert.Equal(20, CInt(Automorf1.FlagLarghezzaCropBordo))
         Main.MenuItem219.PerformClick()                     ' Options > Reset to default
         Assert.False(Main.MenuCropBorders.Checked)
+
+        Automorf1.BlankTopX = 5 : Automorf1.SalvaSetup()    ' a rectangle removed in the counting window
+        Assert.True(Main.MenuItem56.Enabled)
+        Main.MenuItem56.PerformClick()                      ' Options > Undo rectangle removal
+        Automorf1.CaricaSetup()
+        Assert.False(Main.MenuItem56.Enabled Or Automorf1.BlankTopX <> 0)
     End Sub
 
     <Fact>
