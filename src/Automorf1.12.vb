@@ -463,7 +463,7 @@ Partial Module Automorf1
                     ' calibration's DPI. Both sides are rounded to whole numbers first, so 299.6
                     ' and 300 match.
                     If PercentualeDownsizeGlobal = 100 Then
-                        TmpImage = Bitmap.FromFile(NameOfFile)
+                        TmpImage = Bitmap.FromFile(System.IO.Path.GetFullPath(NameOfFile))
                         xdpi = TmpImage.HorizontalResolution
                         ydpi = TmpImage.VerticalResolution
                         ' Disposed at once because an image from Bitmap.FromFile keeps its file

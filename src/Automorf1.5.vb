@@ -492,7 +492,7 @@ errHand:
         Dim valoreRed, valoreGreen, valoreBlue As Byte
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
-        OriginalBitmap = New System.Drawing.Bitmap(NomeImmagineContatoreAutomatico)
+        OriginalBitmap = New System.Drawing.Bitmap(System.IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
         LarghezzaImmagineOriginale = OriginalBitmap.Width
         AltezzaImmagineOriginale = OriginalBitmap.Height
         LarghezzaImmagineRidimensionata = OriginalBitmap.Width

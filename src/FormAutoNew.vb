@@ -195,7 +195,7 @@ Partial Public Class FormAutoNew
         ' The original size is read from the file only the first time. The resized width is
         ' measured separately, and the main width and height stay at the original size.
         If LarghezzaImmagineOriginale = 0 Then
-            Dim bmMem As New Bitmap(NomeImmagineContatoreAutomatico)
+            Dim bmMem As New Bitmap(System.IO.Path.GetFullPath(NomeImmagineContatoreAutomatico))
             LarghezzaImmagineOriginale = bmMem.Width
             AltezzaImmagineOriginale = bmMem.Height
             If PercentageResize <> 100 Then
@@ -352,7 +352,7 @@ ErrorHandler:
         Dim bmMem As Bitmap
         Dim L1, L2 As Integer
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor 'metti la clessidra
-        bmMem = New Bitmap(NomeFileLoc)
+        bmMem = New Bitmap(System.IO.Path.GetFullPath(NomeFileLoc))
         If PercentageResize <> 100 Then
             bmMem = RidimensionaBitmap(bmMem, PercentageResize)
         End If
@@ -2122,7 +2122,7 @@ ErrorHandler:
             TextStringDaElaborareMemory = PathFilesImmagini & "\" & FileTrovato(i, b)
             ' Only the first image of each sample (b = 1) is opened here. A Bitmap created
             ' from a path keeps that file locked until it is disposed.
-            OriginalBitmap = New Bitmap(TextStringDaElaborareMemory)
+            OriginalBitmap = New Bitmap(System.IO.Path.GetFullPath(TextStringDaElaborareMemory))
             If PercentageResize <> 100 Then
                 OriginalBitmap = RidimensionaBitmap(OriginalBitmap, PercentageResize)
             End If

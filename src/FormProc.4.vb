@@ -679,7 +679,7 @@ Partial Friend Class FormProc
                 ProgressiveFilePrg = 1
                 NomeFileImageDataImage = PathFilesImmagini & "\" & FileTrovato(ProgressiveCampo, ProgressiveFilePrg)
                 ' A Bitmap built from a path keeps that file locked while the bitmap is alive.
-                OriginalBitmap = New Bitmap(NomeFileImageDataImage)
+                OriginalBitmap = New Bitmap(System.IO.Path.GetFullPath(NomeFileImageDataImage))
 
                 ' Only reductions are applied. A value of 100 or more keeps the original size.
                 If PercentageResize < 100 Then
