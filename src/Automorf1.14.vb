@@ -173,7 +173,8 @@ InizializzaOutputExcelErr:
             ' write the bottom-right cell last or later cells are cut from the text file.
             UltimaColonnaInserita = Colonna
             UltimaRigaInserita = Riga
-            If IsNumeric(Dato) = True Then
+            ' A number may come with either separator (ArrotondaADueCifre gives ",06" for 0.06).
+            If IsNumeric(DaVirgolaAPunto(Dato)) = True Then
                 ' Only numeric text is converted. 0 turns commas into dots, 1 turns dots into
                 ' commas, and other values leave the text as is.
                 Select Case SeparatoreNumerico

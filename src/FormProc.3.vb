@@ -153,7 +153,9 @@ Partial Friend Class FormProc
                     Me.Close()
                     Exit Sub
                 Else
-                    lstFileList0.DataSource = My.Computer.FileSystem.GetFiles(PathFilesImmagini)
+                    ' In name order, as Windows lists a folder: the file counts are kept in scan order and
+                    ' read back by the position of the sorted list (AggiornaTitoloeRigheFormProc).
+                    lstFileList0.DataSource = My.Computer.FileSystem.GetFiles(PathFilesImmagini).OrderBy(Function(NomeLoc) NomeLoc, StringComparer.OrdinalIgnoreCase).ToList()
                 End If
 
         End Select

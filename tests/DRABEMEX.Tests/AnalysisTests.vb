@@ -34,7 +34,6 @@ Public Class AnalysisTests
                 Application.DoEvents()
             End Using
         End If
-        Console.WriteLine("MARK started")
         Automorf1.CommonDrive = Drive & "\"
         Dim Dati As String = Path.Combine(Drive, "DRABEMEX")
         For Each Cartella In {"Capture in progress", "Captured images", "Image analysis", "Results"}
@@ -57,12 +56,9 @@ Public Class AnalysisTests
         Automorf1.ImageWidthCalibration(1) = Larghezza : Automorf1.ImageHeightCalibration(1) = Altezza
         Automorf1.ImageHorizontalDPIResolution(1) = 0 : Automorf1.ImageVerticalDPIResolution(1) = 0
         Automorf1.SalvaCalibrazione()
-        Console.WriteLine("MARK seeded")
         Main.CaricaAutomorf(EventArgs.Empty)
-        Console.WriteLine("MARK reloaded")
         Main.MenuItem66.Checked = False
         Main.MenuItem66.PerformClick()
-        Console.WriteLine("MARK calibrated")
         Return Dati
     End Function
 
@@ -89,28 +85,34 @@ Public Class AnalysisTests
         Return Nome
     End Function
 
+    ''' <summary>
+    ''' Opens Analysis as the menu does. Mono's X11 driver may throw on a WM_SETCURSOR queued
+    ''' for the waiting window that the scan has just closed (XplatUIX11.SetCursor); without a
+    ''' handler Mono then exits the application loop and closes every form.
+    ''' </summary>
     Private Shared Function AnalisiAperta() As FormProc
         Automorf1.TipoSelezioneFormProc = 13
         Dim Analisi As New FormProc()
-        Using r As New DialogAnswerer(Sub(f) Console.WriteLine("MSG " & f.GetType().FullName & String.Join(";", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f))))))
-            Analisi.Show()
-            Application.DoEvents()
-        End Using
+        Dim Cursore As System.Threading.ThreadExceptionEventHandler = Sub(o, e) Assert.Contains("XplatUIX11.SetCursor", e.Exception.StackTrace)
+        AddHandler Application.ThreadException, Cursore
+        Analisi.Show()
+        Application.DoEvents()
+        RemoveHandler Application.ThreadException, Cursore
         Return Analisi
     End Function
 
-    Private Shared Sub Spunta(ByVal Analisi As FormProc, ByVal Caso As String)
+    Private Shared Sub Spunta(ByVal Analisi As FormProc, ByVal ParamArray Casi() As String)
         For Each Riga As ListViewItem In Analisi.ListView1.Items
-            Riga.Checked = Riga.Text.StartsWith(Caso)
+            Riga.Checked = Casi.Any(Function(c) Riga.Text.StartsWith(c))
         Next
     End Sub
 
     ''' <summary>
     ''' With FlagElaborazioneAutomaticaOnTheFly set, FormAutoNew closes itself at the end of its
-    ''' Load instead of ending the program; Mono's Show then fails on the closed form. While this
-    ''' lives, the batch window is kept open through its Load (FormProc disposes it afterwards).
+    ''' Load instead of ending the program, and Mono's Show then fails on the closed form. While
+    ''' this lives, that window is kept open through its Load (FormProc disposes it afterwards).
     ''' </summary>
-    Private Class FinestraBatchTenuta
+    Private Class BatchSenzaFine
         Implements IDisposable
         Private WithEvents Orologio As New System.Windows.Forms.Timer With {.Interval = 50}
         Private ReadOnly Tenute As New HashSet(Of Form)
@@ -120,9 +122,7 @@ Public Class AnalysisTests
         End Sub
         Private Sub Orologio_Tick(sender As Object, e As EventArgs) Handles Orologio.Tick
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If TypeOf f Is FormAutoNew AndAlso Tenute.Add(f) Then
-                    AddHandler f.FormClosing, Sub(o, a) a.Cancel = True
-                End If
+                If TypeOf f Is FormAutoNew AndAlso Tenute.Add(f) Then AddHandler f.FormClosing, Sub(o, a) a.Cancel = True
             Next
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -132,49 +132,185 @@ Public Class AnalysisTests
         End Sub
     End Class
 
-    Private Shared Function Dbg(ByVal c As String) As Action(Of Form)
-        Return Sub(f)
-                   Console.WriteLine("DLG " & f.GetType().FullName & " " & Texts(f) & String.Join(";", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))))
-                   Try
-                       Click(c)(f)
-                   Catch ex As Exception
-                       Console.WriteLine("DLGEX " & ex.Message)
-                       f.Close()
-                   End Try
-               End Sub
+    ''' <summary>Runs the batch of the checked cases through the button and answers its questions.</summary>
+    Private Shared Function Batch(ByVal Pulsante As Button, ByVal ParamArray Risposte() As Action(Of Form)) As List(Of String)
+        Using Risposta As New DialogAnswerer(Risposte), Tenuta As New BatchSenzaFine()
+            Pulsante.PerformClick()
+            Application.DoEvents()
+            Return Risposta.Seen
+        End Using
+    End Function
+
+    Private Shared Function Risultato(ByVal Dati As String, ByVal Inizio As String) As String
+        Return File.ReadAllText(Directory.GetFiles(Path.Combine(Dati, "Results"), Inizio & "*").Single())
     End Function
 
     <Fact>
-    Public Sub FullBatchAnalysisWritesCountsAndDensitiesOfTheCase()
+    Public Sub FullBatchAnalysisWritesTheCasesDensitiesAndTheirStatistics()
         Dim Dati As String = NuovoUtenteCalibrato()
+        Automorf1.FlagPresenzaInstallazioneExcel = False
+        Automorf1.SeparatoreNumerico = 0
+        For Caso As Integer = 1 To 10
+            ImmagineFatta("24-B-0001" & Caso.ToString("00"), "CD3", "A", 1, Caso)
+        Next
+        ImmagineFatta("24-B-000111", "CD8", "B", 1, 5)
+        ImmagineFatta("24-B-000111", "CD8", "B", 2, 5)
+        Dim Analisi As FormProc = AnalisiAperta()
+        Assert.Equal(11, Analisi.ListView1.Items.Count)
+        Assert.Contains("11 cases (No. 12 files)", Analisi.Text)
+        Assert.True(Analisi.GroupBox1.Enabled AndAlso Analisi.Button3.Enabled AndAlso Analisi.Button7.Enabled)
+        Analisi.TextBox1.Text = "CD3"
+        Analisi.Button5.PerformClick()
+        Assert.Contains("(10 cases - 10 files selected)", Analisi.Text)
+
+        Dim Visti = Batch(Analisi.Button3, Click("OK"), Click("YES"), Click("YES"), Click("OK"))
+        Assert.Contains(Visti, Function(v) v.Contains("AUTOMATIC ANALYSIS WILL BE PERFORMED IN 10 GRAPHICS FILES"))
+        Assert.Contains(Visti, Function(v) v.Contains("MEAN, MEDIAN, TERTILES, AND QUARTILES"))
+        Assert.Contains(Visti, Function(v) v.Contains("RESULTS WILL BE SAVED IN TXT FILE FORMAT"))
+
+        ' 1 to 10 cells of 100 µm² in 0.06 mm²: 16.67 to 166.67 cells per mm². The text file
+        ' holds one column of the sheet a line.
+        Dim Colonne() As String = Risultato(Dati, "Overall CD3-A ").Split({vbLf & vbCrLf}, StringSplitOptions.None)
+        Assert.StartsWith("Sample" & vbTab & "24-B-000101-CD3-A-20X" & vbTab & "24-B-000102-CD3-A-20X", Colonne(0))
+        Assert.Equal("Overall analyzed" & vbLf & "area (mm²)" & vbTab & String.Join(vbTab, Enumerable.Repeat(".06", 10)) & vbTab, Colonne(2))
+        Assert.Equal("Overall cellular" & vbLf & "density per mm²" & vbTab & "16.67" & vbTab & "33.33" & vbTab & "50" & vbTab & "66.67" & vbTab & "83.33" & vbTab & "100" & vbTab & "116.67" & vbTab & "133.33" & vbTab & "150" & vbTab & "166.67" & vbTab, Colonne(3))
+        Assert.Empty(Directory.GetFiles(Path.Combine(Dati, "Results"), "Overall CD8*"))
+
+        ' Densities 1 to 10 (x 16.67): mean and median 91.67, internal tertiles 61.11 and 122.22,
+        ' quartiles 45.83 and 137.5.
+        Dim Righe() As String = Risultato(Dati, "Stats_CD3-A_Overall_").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal(11, Righe.Length)
+        Assert.Equal("24-B-000103-CD3-A-20X" & vbTab & "50" & vbTab & "1" & vbTab & "1" & vbTab & "1" & vbTab & "2", Righe(3))
+        Assert.Equal("24-B-000106-CD3-A-20X" & vbTab & "100" & vbTab & "2" & vbTab & "2" & vbTab & "2" & vbTab & "3", Righe(6))
+        Assert.Equal("24-B-000108-CD3-A-20X" & vbTab & "133.33" & vbTab & "2" & vbTab & "2" & vbTab & "3" & vbTab & "3", Righe(8))
+        Assert.Single(Directory.GetFiles(Path.Combine(Dati, "Results"), "Stats_CD3-A_No. 6 tiles_*"))
+    End Sub
+
+    <Fact>
+    Public Sub BatchAnalysisThroughExcelWritesTheCountsOfEveryImage()
+        Dim Dati As String = NuovoUtenteCalibrato()
+        Automorf1.FlagPresenzaInstallazioneExcel = True
         ImmagineFatta("24-B-000101", "CD3", "A", 1, 6)
         ImmagineFatta("24-B-000101", "CD3", "A", 2, 12)
         ImmagineFatta("24-B-000102", "CD8", "B", 1, 3)
-        Automorf1.FlagElaborazioneAutomaticaOnTheFly = True
-        Console.WriteLine("MARK images mask=" & Automorf1.SetMyMASK(110, 60, 30) & " rgbbasic=" & Automorf1.RGBSumBasic & " hue " & Automorf1.HueMinSetup & "-" & Automorf1.HueMaxSetup & " sat " & Automorf1.SatMinSetup & "-" & Automorf1.SatMaxSetup & " lit " & Automorf1.LitMinSetup & "-" & Automorf1.LitMaxSetup & " type " & Automorf1.FlagAnalysisType & " speed " & Automorf1.FlagAutomaticAnalysisSpeed)
         Dim Analisi As FormProc = AnalisiAperta()
-        Console.WriteLine("MARK listed " & Analisi.ListView1.Items.Count)
-        For Each r As ListViewItem In Analisi.ListView1.Items
-            Console.WriteLine("ITEM [" & r.Text & "]")
-        Next
-        Console.WriteLine("TITLE " & Analisi.Text)
-        Assert.Equal(2, Analisi.ListView1.Items.Count)
         Spunta(Analisi, "24-B-000101")
-        Using Risposte As New DialogAnswerer(Dbg("OK"), Dbg("YES"), Dbg("OK"), Dbg("OK"), Dbg("OK"), Dbg("OK")), Tenuta As New FinestraBatchTenuta()
-            Analisi.Button3.PerformClick()
-            Application.DoEvents()
-            For Each s In Risposte.Seen
-                Console.WriteLine("SEEN: " & s)
-            Next
+        Dim Visti = Batch(Analisi.Button3, Click("OK"), Click("YES"), Click("YES"), Click("OK"))
+        Assert.Contains(Visti, Function(v) v.Contains("DO YOU ALSO WANT TO SAVE THE RESULTS OF EVERY CASE?"))
+        Assert.Contains(Visti, Function(v) v.Contains("RESULTS WILL BE SAVED IN EXCEL FILE FORMAT"))
+        Automorf1.FlagPresenzaInstallazioneExcel = False
+
+        ' The workbooks of the stand-in: one line a row. 6 and 12 cells in two images of 0.06 mm².
+        Dim Caso As String = Risultato(Dati, "24-B-000101-CD3-A-20X ")
+        Assert.Contains("IMAGE no. 01: Overall no. of positive cells" & vbTab & "6" & vbCrLf, Caso)
+        Assert.Contains("IMAGE no. 01: Overall no. of positive cells per mm²" & vbTab & "100" & vbCrLf, Caso)
+        Assert.Contains("IMAGE no. 02: Overall no. of positive cells" & vbTab & "12" & vbCrLf, Caso)
+        Assert.Contains("TOTAL: Overall no. of positive cells" & vbTab & "18" & vbCrLf, Caso)
+        Assert.Contains("TOTAL: Overall no. of positive cells per mm²" & vbTab & "150" & vbCrLf, Caso)
+        Dim Totale() As String = Risultato(Dati, "Overall CD3-A ").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal(2, Totale.Length)
+        Assert.StartsWith("24-B-000101-CD3-A-20X" & vbTab & "2" & vbTab & ".12" & vbTab & "150" & vbTab, Totale(1))
+    End Sub
+
+    ''' <summary>
+    ''' The density scores of ten cases by both routes: the internal percentiles take rank p (n + 1),
+    ''' the spreadsheet's PERCENTILE rank 1 + p (n - 1): second tertile 7.33 or 7.00, quartiles
+    ''' 2.75/8.25 or 3.25/7.75. Codes follow the cases' order.
+    ''' </summary>
+    <Theory>
+    <InlineData(False, "2131231322", "3241241332")>
+    <InlineData(True, "3131231322", "3141241432")>
+    Public Sub DensityScoresByMeanMedianTertilesAndQuartiles(ByVal ConExcel As Boolean, ByVal Terzili As String, ByVal Quartili As String)
+        Dim Densità() As Double = {0, 7, 3, 10, 1, 5, 9, 2, 8, 6, 4}
+        Automorf1.ArraySortDensitàGeneraleBackgroundOFF = Densità
+        ReDim Automorf1.ArrayMediaCodificata(10)
+        ReDim Automorf1.ArrayMedianaCodificata(10)
+        ReDim Automorf1.ArrayTerziliCodificati(10)
+        ReDim Automorf1.ArrayQuartiliCodificati(10)
+        Automorf1.FlagPresenzaInstallazioneExcel = ConExcel
+        Automorf1.SubSortMediana(10, 1, 0)
+        Assert.Equal(ConExcel, Automorf1.FlagPresenzaInstallazioneExcel)
+        Automorf1.FlagPresenzaInstallazioneExcel = False
+        Dim Codici = Function(a As Object) String.Join("", CType(a, IEnumerable).Cast(Of Object)().Skip(1).Select(Function(c) CStr(c)))
+        Assert.Equal("2121121221", Codici(Automorf1.ArrayMediaCodificata))
+        Assert.Equal("2121121221", Codici(Automorf1.ArrayMedianaCodificata))
+        Assert.Equal(Terzili, Codici(Automorf1.ArrayTerziliCodificati))
+        Assert.Equal(Quartili, Codici(Automorf1.ArrayQuartiliCodificati))
+    End Sub
+
+    <Fact>
+    Public Sub ResultsTakeTheDecimalSeparatorOfTheSetup()
+        NuovoUtenteCalibrato()
+        Automorf1.FlagPresenzaInstallazioneExcel = False
+        Dim Nome As String = Path.Combine(Automorf1.PathFilesRisultati, "Separatore.xlsx")
+        For Each Separatore In {1, 0}
+            Automorf1.SeparatoreNumerico = Separatore
+            Automorf1.InizializzaOutputExcel()
+            Automorf1.InserisciCellaExcel(1, 1, "Density", 0)
+            Automorf1.InserisciCellaExcel(1, 2, "12.5", 1)
+            Automorf1.SalvaFileExcel(Nome)
+            Assert.Equal("Density" & vbTab & If(Separatore = 1, "12,5", "12.5") & vbTab & vbLf & vbCrLf, File.ReadAllText(Path.ChangeExtension(Nome, "txt")))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAnalysesRemovesTheDataFilesOfTheCheckedCases()
+        NuovoUtenteCalibrato()
+        Dim Originale As String = ImmagineFatta("24-B-000101", "CD3", "A", 1, 2)
+        ImmagineFatta("24-B-000102", "CD3", "A", 1, 2)
+        For Each NomeDato As String In {"24-B-000101-CD3-A-20X.01M.LMA", "24-B-000101-CD3-A-20X.01M.ARE", "24-B-000102-CD3-A-20X.01M.LMA"}
+            File.WriteAllText(Path.Combine(Automorf1.PathFilesImmagini, NomeDato), "data")
+        Next
+        Dim Analisi As FormProc = AnalisiAperta()
+        Assert.True(Analisi.Button2.Visible)
+        Assert.Equal("Delete analyses", Analisi.Button2.Text)
+        Spunta(Analisi, "24-B-000101")
+        Using Risposta As New DialogAnswerer(Click("YES"))
+            Analisi.Button2.PerformClick()
+            Assert.Contains(Risposta.Seen, Function(v) v.Contains("DO YOU WANT TO DELETE SELECTED PREVIOUS ANALYSES?"))
         End Using
-        Console.WriteLine("AFTER mask=" & Automorf1.SetMyMASK(110, 60, 30) & " rgbbasic=" & Automorf1.RGBSumBasic & " hue " & Automorf1.HueMinSetup & "-" & Automorf1.HueMaxSetup & " sat " & Automorf1.SatMinSetup & "-" & Automorf1.SatMaxSetup & " lit " & Automorf1.LitMinSetup & "-" & Automorf1.LitMaxSetup & " type " & Automorf1.FlagAnalysisType & " bianco " & Automorf1.CorrezioneBiancoRed & "," & Automorf1.CorrezioneBiancoGreen & "," & Automorf1.CorrezioneBiancoBlue & " clean " & Automorf1.FlagLayerMaskCleaning & " alg " & Automorf1.AutomaticDetectionAlgorithm & " px " & Automorf1.PixelX)
-        For Each f In Directory.GetFiles(Automorf1.PathFilesImmagini)
-            Console.WriteLine("IMG: " & f)
+        Assert.False(File.Exists(Path.Combine(Automorf1.PathFilesImmagini, "24-B-000101-CD3-A-20X.01M.LMA")))
+        Assert.False(File.Exists(Path.Combine(Automorf1.PathFilesImmagini, "24-B-000101-CD3-A-20X.01M.ARE")))
+        Assert.True(File.Exists(Path.Combine(Automorf1.PathFilesImmagini, "24-B-000102-CD3-A-20X.01M.LMA")))
+        Assert.True(File.Exists(Originale))
+    End Sub
+
+    <Fact>
+    Public Sub ViewNoteSelectionsAndCopyOfTheList()
+        NuovoUtenteCalibrato()
+        For Caso As Integer = 1 To 4
+            ImmagineFatta("24-B-00010" & Caso, "CD3", "A", 1, 1, If(Caso = 2, "Slide stained twice", ""))
         Next
-        For Each f In Directory.GetFiles(Path.Combine(Dati, "Results"))
-            Console.WriteLine("FILE: " & f)
-            Console.WriteLine(File.ReadAllText(f))
-        Next
+        Dim Analisi As FormProc = AnalisiAperta()
+        Assert.EndsWith("(Note +)", Analisi.ListView1.Items(1).Text)
+        Spunta(Analisi, "24-B-000102")
+        Assert.True(Analisi.Button4.Visible)
+        Assert.Equal("View note", Analisi.Button4.Text)
+        Dim Nota As String = ""
+        Using Risposta As New DialogAnswerer(Sub(f)
+                                                 Nota = Texts(f) & FindAll(Of RichTextBox)(f).Single().Text
+                                                 f.Close()
+                                             End Sub)
+            Analisi.Button4.PerformClick()
+        End Using
+        Assert.Contains("Note: 24-B-000102-CD3-A-20X.01M.BMP", Nota)
+        Assert.EndsWith("Slide stained twice", Nota)
+
+        Spunta(Analisi, "24-B-000101", "24-B-000103")
+        Analisi.Button6.PerformClick()
+        Assert.Equal({True, True, True, False}, Analisi.ListView1.Items.Cast(Of ListViewItem).Select(Function(r) r.Checked).ToArray())
+        Assert.Contains("(3 cases - 3 files selected)", Analisi.Text)
+        Analisi.DeselezioneGlobale.PerformClick()
+        Assert.DoesNotContain(Analisi.ListView1.Items.Cast(Of ListViewItem), Function(r) r.Checked)
+        Analisi.SelezioneGlobale.PerformClick()
+        Assert.True(Analisi.ListView1.Items.Cast(Of ListViewItem).All(Function(r) r.Checked))
+
+        Using Risposta As New DialogAnswerer()
+            Analisi.Button1.PerformClick()
+        End Using
+        Assert.Equal(String.Join("", Analisi.ListView1.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & vbCrLf)), Clipboard.GetText())
+        Analisi.TastoCan.PerformClick()
+        Assert.True(Analisi.IsDisposed)
     End Sub
 
 End Class
