@@ -98,7 +98,7 @@ Partial Friend Class FormCalibration
         Automorf1.PixelY = Automorf1.PixelYAttivo
         Automorf1.FlagCalibrazioneAttiva = IndiceLoc
 
-        Windows.Forms.Form.ActiveForm.Visible = True
+        Me.Visible = True
         ' The resize percentage is restored before TrovaValoreAssolutoIngrandimento runs, so that
         ' call sees the restored value.
         Automorf1.PercentageResize = Automorf1.MemoriaPercentageResize

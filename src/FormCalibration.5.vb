@@ -174,6 +174,7 @@ Partial Friend Class FormCalibration
 		On Error GoTo GestioneErrori
 
 		Dim ImmagineLoc As System.Drawing.Image
+		Dim sr1 As System.IO.Stream
 
 		Dim OFD1 As OpenFileDialog = New OpenFileDialog()
 		OFD1.InitialDirectory = Automorf1.PathImmaginiInAcquisizione
@@ -185,12 +186,15 @@ Partial Friend Class FormCalibration
 			Return 1
 		End If
 
-		ImmagineLoc = System.Drawing.Image.FromFile(OFD1.FileName)
+		' Letta da stream: il file non resta bloccato
+		sr1 = OFD1.OpenFile()
+		ImmagineLoc = System.Drawing.Image.FromStream(sr1)
 		Automorf1.ImageWidthCalibration(IndiceLoc) = ImmagineLoc.Width
 		Automorf1.ImageHeightCalibration(IndiceLoc) = ImmagineLoc.Height
 		Automorf1.ImageHorizontalDPIResolution(IndiceLoc) = ImmagineLoc.HorizontalResolution
 		Automorf1.ImageVerticalDPIResolution(IndiceLoc) = ImmagineLoc.VerticalResolution
 		ImmagineLoc.Dispose()
+		sr1.Close()
 
 		Return 0
 
@@ -449,24 +453,25 @@ GestioneErrori:
 	' ------------------------------------
 
 	''' <summary>
-	''' Theme colours from Automorf1 (OLE values). DisplayGroupBox then marks the active slot.
+	''' Theme colours from Automorf1 (OLE values). The six labels are the slots to click: always white
+	''' with black text, so DisplayGroupBox can then mark the active slot on any theme.
 	''' </summary>
 	Private Sub SettaColoriFormCalibration()
 		Me.BackColor = ColorTranslator.FromOle(Automorf1.ColoreComuneSfondoForms)
 
-		Label1.BackColor = ColorTranslator.FromOle(Automorf1.ColoreSfondoLabels)
-		Label2.BackColor = ColorTranslator.FromOle(Automorf1.ColoreSfondoLabels)
-		Label3.BackColor = ColorTranslator.FromOle(Automorf1.ColoreSfondoLabels)
-		Label4.BackColor = ColorTranslator.FromOle(Automorf1.ColoreSfondoLabels)
-		Label5.BackColor = ColorTranslator.FromOle(Automorf1.ColoreSfondoLabels)
-		Label6.BackColor = ColorTranslator.FromOle(Automorf1.ColoreSfondoLabels)
+		Label1.BackColor = Automorf1.ColoreBianco
+		Label2.BackColor = Automorf1.ColoreBianco
+		Label3.BackColor = Automorf1.ColoreBianco
+		Label4.BackColor = Automorf1.ColoreBianco
+		Label5.BackColor = Automorf1.ColoreBianco
+		Label6.BackColor = Automorf1.ColoreBianco
 
-		Label1.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
-		Label2.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
-		Label3.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
-		Label4.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
-		Label5.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
-		Label6.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
+		Label1.ForeColor = Automorf1.ColoreNero
+		Label2.ForeColor = Automorf1.ColoreNero
+		Label3.ForeColor = Automorf1.ColoreNero
+		Label4.ForeColor = Automorf1.ColoreNero
+		Label5.ForeColor = Automorf1.ColoreNero
+		Label6.ForeColor = Automorf1.ColoreNero
 
 		GroupBox1.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
 		GroupBox2.ForeColor = ColorTranslator.FromOle(Automorf1.ColoreCaratteriLabels)
