@@ -5,6 +5,12 @@ Imports System.Windows.Forms
 ''' designer layout, and colours are still applied.
 ''' </summary>
 Public Class FormAttendereNew
+    ' On Mono a form refuses WM_CLOSE while another, modal form is active, so this window,
+    ' closed from code under the modal FormAutoCount, would stay on screen; it is disposed.
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg = &H10 And Not Me.Modal Then Me.Dispose() : Exit Sub
+        MyBase.WndProc(m)
+    End Sub
     Private Sub FormAttendereNew_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim TestoDaVisualizzare As String
         ' Case 1 centres on the primary screen's bounds. Cases 2 to 4 centre on

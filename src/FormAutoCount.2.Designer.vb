@@ -1775,7 +1775,7 @@ Partial Class FormAutoCount
         Me.Name = "FormAutoCount"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.WindowState = System.Windows.Forms.FormWindowState.Minimized
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
         Me.FrameLabels.ResumeLayout(False)
         Me.GroupBoxTuning.ResumeLayout(False)
         Me.GroupBoxRettangoli.ResumeLayout(False)

@@ -39,6 +39,7 @@ Partial Public Class FormAutoCount
 				ResettaProgramma()
 				' The disposals below are unguarded in this branch and depend entirely on the
 				' Resume Next above for images that are Nothing.
+				ImmagineFormAutoCount.Visible = False ' on Mono a late repaint would draw the image disposed below
 				TempNullReferenceBitmapErrorStato = 1
 				ImmagineFormAutoCount.Image.Dispose()
 				ImmagineSolaVisualizzazione.Image.Dispose()
@@ -120,6 +121,7 @@ Partial Public Class FormAutoCount
 				ResettaProgramma()
 				ChiudiFormMessage()
 				System.Windows.Forms.Application.DoEvents()
+				ImmagineFormAutoCount.Visible = False ' on Mono a late repaint would draw the image disposed below
 				TempNullReferenceBitmapErrorStato = 1
 				' The branches from here on check for Nothing before disposing. The error flag
 				' still covers other disposal errors.
@@ -258,6 +260,7 @@ Partial Public Class FormAutoCount
 				ResettaProgramma() ' Programma di utilita ResettaProgramma
 				ChiudiFormMessage()
 				System.Windows.Forms.Application.DoEvents()
+				ImmagineFormAutoCount.Visible = False ' on Mono a late repaint would draw the image disposed below
 				TempNullReferenceBitmapErrorStato = 1
 				If TrapNullReferenceImage(ImmagineFormAutoCount.Image) = False Then ImmagineFormAutoCount.Image.Dispose()
 				If TrapNullReferenceImage(ImmagineSolaVisualizzazione.Image) = False Then ImmagineSolaVisualizzazione.Image.Dispose()

@@ -9,6 +9,12 @@ Option Strict On
 ''' for Command3.
 ''' </summary>
 Public Class FormMessageNew
+    ' On Mono a form refuses WM_CLOSE while another, modal form is active, so this window,
+    ' closed from code under the modal FormAutoCount, would stay on screen; it is disposed.
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg = &H10 And Not Me.Modal Then Me.Dispose() : Exit Sub
+        MyBase.WndProc(m)
+    End Sub
 
 #Region "Dichiarazioni"
 
@@ -530,12 +536,13 @@ LocalError:
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
 
         ' The answer must be stored before Dispose, because the caller reads it from Automorf1
-        ' once the form is gone.
+        ' once the form is gone. Close comes before Dispose: on Mono only Close enables again the
+        ' windows that ShowDialog disabled.
         Automorf1.ResponseFormMessage = 1
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
     'Control Command2
@@ -544,9 +551,9 @@ LocalError:
 
         Automorf1.ResponseFormMessage = 2
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 
@@ -570,9 +577,9 @@ LocalError:
 
         Automorf1.ResponseFormMessage = 3
 
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 
@@ -585,9 +592,9 @@ LocalError:
 
             Automorf1.ResponseFormMessage = 2
 
-            Me.Dispose()
-
             Close()
+
+            Me.Dispose()
 
             Exit Sub
 
@@ -609,9 +616,9 @@ LocalError:
 
         ' Chr(10) breaks the notice into two lines.
         MsgBox("Help has been copied to Windows clipboard." & Chr(10) & "Paste it into a text editor (e.g. NotePad) before closing " & Automorf1.ProgramGlobalString & ".")
-        Me.Dispose()
-
         Close()
+
+        Me.Dispose()
 
     End Sub
 
