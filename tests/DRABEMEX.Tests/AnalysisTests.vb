@@ -54,7 +54,7 @@ Public Class AnalysisTests
         Automorf1.SalvaFileConversione()
         Automorf1.PixelXCal1 = 1 : Automorf1.PixelYCal1 = 1
         Automorf1.ImageWidthCalibration(1) = Larghezza : Automorf1.ImageHeightCalibration(1) = Altezza
-        Automorf1.ImageHorizontalDPIResolution(1) = 0 : Automorf1.ImageVerticalDPIResolution(1) = 0
+        Automorf1.ImageHorizontalDPIResolution(1) = 96 : Automorf1.ImageVerticalDPIResolution(1) = 96
         Automorf1.SalvaCalibrazione()
         Main.CaricaAutomorf(EventArgs.Empty)
         Main.MenuItem66.Checked = False

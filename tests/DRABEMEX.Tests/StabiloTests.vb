@@ -61,7 +61,7 @@ Public Class StabiloTests
                     g.FillEllipse(New SolidBrush(Marrone), c.X - Diametro \ 2, c.Y - Diametro \ 2, Diametro, Diametro)
                 Next
             End Using
-            Bmp.Save(Nome, ImageFormat.Tiff)
+            Bmp.Save(Path.GetFullPath(Nome), ImageFormat.Tiff)
         End Using
         ReDim Automorf1.NomeFileSequenzaDiElaborazione(Automorf1.NumeroMassimoFilesFolder, 99)
         ReDim Automorf1.NomeFileImageDataContatoreAutomatico(Automorf1.NumeroMassimoFilesFolder, 99)
@@ -84,7 +84,7 @@ Public Class StabiloTests
         Automorf1.DimXMatriceImSoglia = 200
         Automorf1.DimYMatriceImSoglia = 200
         Automorf1.RidimensionaArraysContaRegioni()
-        Using Bmp As New Bitmap(Nome)
+        Using Bmp As New Bitmap(Path.GetFullPath(Nome))
             Dim n As Integer = 0
             For x = 0 To 69
                 For y = 0 To 69
