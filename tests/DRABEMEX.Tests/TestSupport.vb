@@ -63,6 +63,7 @@ Public Class DialogAnswerer
     Private WithEvents Ticker As New System.Windows.Forms.Timer With {.Interval = 150}
     Private ReadOnly Steps As New Queue(Of Action(Of Form))
     Private ReadOnly Handled As New HashSet(Of Form)
+    Private ReadOnly Waiting As New HashSet(Of Form)
     Public ReadOnly Seen As New List(Of String)
 
     Public Sub New(ByVal ParamArray Answers() As Action(Of Form))
@@ -75,6 +76,8 @@ Public Class DialogAnswerer
     Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.Modal AndAlso f.Visible AndAlso Not Handled.Contains(f) Then
+                ' A window is answered on the tick after it shows, once its Load has run.
+                If Waiting.Add(f) Then Continue For
                 Handled.Add(f)
                 Seen.Add(Texts(f))
                 If Steps.Count > 0 Then Steps.Dequeue()(f) Else f.Close()
