@@ -524,6 +524,7 @@ LocalError:
         ' while it waits.
         System.Threading.Thread.Sleep(TempoAttesaLoc)
 
+        DialogResult = DialogResult.OK ' on Mono, Close alone is ignored while another modal form is the active one
         Close()
 
     End Sub
