@@ -608,6 +608,7 @@ Partial Public Class FormAutoCount
 		Automorf1.FlagJumpLetturaParteInizialeFile = True
 		Automorf1.SaveImageData(0)
 		Automorf1.FlagJumpLetturaParteInizialeFile = False
+		Automorf1.SaveImageData(1)
 		
 		BitmapAOI = CaricaBitmapImmagineFormAutocount(Automorf1.NomeImmagineContatoreAutomatico)
 		
