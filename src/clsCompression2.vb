@@ -1,24 +1,20 @@
 ''' <summary>
 ''' Packs the items of the program's setup and data files (HF.EncodeData2 before MyPut) and
-''' unpacks them (HF.DecodeData2 after MyGet): deflate, one ANSI character per byte.
+''' unpacks them (HF.DecodeData2 after MyGet): each ANSI character as two upper-case hex digits,
+''' so that the codes ModKey draws from three packings keep their digits and letters.
 ''' </summary>
 Public Class clsCompression2
 
     Public Function EncodeData2(ByVal InputString As String) As String
-        Dim Output As New System.IO.MemoryStream()
-        Using Packer As New System.IO.Compression.DeflateStream(Output, System.IO.Compression.CompressionMode.Compress)
-            Dim Bytes() As Byte = AnsiBytes(InputString)
-            Packer.Write(Bytes, 0, Bytes.Length)
-        End Using
-        Return AnsiString(Output.ToArray())
+        Return BitConverter.ToString(AnsiBytes(InputString)).Replace("-", "")
     End Function
 
     Public Function DecodeData2(ByVal InputString As String) As String
-        Dim Output As New System.IO.MemoryStream()
-        Using Unpacker As New System.IO.Compression.DeflateStream(New System.IO.MemoryStream(AnsiBytes(InputString)), System.IO.Compression.CompressionMode.Decompress)
-            Unpacker.CopyTo(Output)
-        End Using
-        Return AnsiString(Output.ToArray())
+        Dim Bytes(Len(InputString) \ 2 - 1) As Byte
+        For i As Integer = 0 To Bytes.Length - 1
+            Bytes(i) = Convert.ToByte(InputString.Substring(2 * i, 2), 16)
+        Next
+        Return AnsiString(Bytes)
     End Function
 
     Private Shared Function AnsiBytes(ByVal InputString As String) As Byte()

@@ -134,14 +134,7 @@ Public Class CountTests
                                                                    End Sub
                                            Attesa.Start()
                                        End Sub
-        Dim Dbg As Func(Of String, Action(Of Form), Action(Of Form)) = Function(n, a) Sub(f) 'DBGT
-                                                                                         Console.WriteLine("DBGT " & n & " " & Texts(f) & " enabled=" & f.Enabled & " active=" & If(Form.ActiveForm Is Nothing, "none", Form.ActiveForm.Name & Form.ActiveForm.Modal) & " open=" & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(x) x.Name & ":" & x.Enabled & ":" & x.Visible & ":" & x.Modal))) 'DBGT
-                                                                                         For Each fi In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) : If fi.FieldType Is GetType(String) Then Console.WriteLine("DBGT   field " & fi.Name & "=" & CStr(fi.GetValue(f))) 'DBGT
-                                                                                         Next 'DBGT
-                                                                                         a(f) 'DBGT
-                                                                                         Console.WriteLine("DBGT after " & n & " visible=" & f.Visible & " disposed=" & f.IsDisposed) 'DBGT
-                                                                                     End Sub 'DBGT
-        Using Answers As New DialogAnswerer(Dbg("file", ChooseFile(FilePath)), Dbg("count", Conta), Dbg("yes", Click("YES")), Dbg("no", Click("NO")))
+        Using Answers As New DialogAnswerer(ChooseFile(FilePath), Conta, Click("YES"), Click("NO"))
             DirectCast(Main, AutoMorf).MenuItem52.PerformClick()
             Assert.Contains(Answers.Seen, Function(s) s.Contains("DO YOU WANT TO CONTINUE WITH THE TEST?"))
         End Using

@@ -81,6 +81,20 @@ Public Class HelpTests
         Return FileName
     End Function
 
+    ''' <summary>
+    ''' The code of zeros that a new activation file holds activates no installation: the code
+    ''' drawn from an installation key always keeps its own digits and letters.
+    ''' </summary>
+    <Fact>
+    Public Sub ZeroActivationCodeActivatesNoInstallation()
+        Automorf1.GA = "DRABEMEX" ' as the main window's Load sets it
+        Dim Caso As New Random(1)
+        For i = 1 To 500
+            Dim Chiave As String = New String(Enumerable.Range(1, 12).Select(Function(c) "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"(Caso.Next(36))).ToArray())
+            Assert.False(ModKey.CheckActivationKey(Chiave, New String("0"c, 12)), Chiave)
+        Next
+    End Sub
+
     <Fact>
     Public Sub RegistrationRefusesAWrongActivationKey()
         Dim FileName As String = NewActivationFile()
