@@ -16,19 +16,12 @@ Public Class AnalysisTests
     ''' saved by the program's own routines and read back by a start. Returns the data folder.
     ''' </summary>
     Friend Shared Function NuovoUtenteCalibrato() As String
-        Dim Impostazioni As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
         Dim Drive As String = Path.Combine(Path.GetTempPath(), "drabemex-analysis-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Drive)
         Dim Main As AutoMorf = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
         If Not Main.Created Then
-            If Directory.Exists(Impostazioni) Then Directory.Delete(Impostazioni, True)
-            AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
-            Automorf1.PathSetupMyProgram = Impostazioni
-            Directory.CreateDirectory(Impostazioni)
-            Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
-            Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
-            Automorf1.CommonDrive = Drive & "\"
-            Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+            If Directory.Exists(SettingsFolder()) Then Directory.Delete(SettingsFolder(), True)
+            SeedDataDrive(Drive)
             Using New DialogAnswerer()
                 Main.Show()
                 Application.DoEvents()

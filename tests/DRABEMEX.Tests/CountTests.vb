@@ -33,15 +33,8 @@ Public Class CountTests
     Private Function MainForm() As Form
         Dim Main As Form = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
         If Not Main.Visible Then
-            Dim Drive As String = Path.Combine(NewUserFolders(), "Drive") & "/"
-            Automorf1.PathSetupMyProgram = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
-            If Directory.Exists(Automorf1.PathSetupMyProgram) Then Directory.Delete(Automorf1.PathSetupMyProgram, True)
-            Directory.CreateDirectory(Automorf1.PathSetupMyProgram)
-            AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
-            Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
-            Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
-            Automorf1.CommonDrive = Drive
-            Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+            If Directory.Exists(SettingsFolder()) Then Directory.Delete(SettingsFolder(), True)
+            SeedDataDrive(Path.Combine(NewUserFolders(), "Drive"))
             Using New DialogAnswerer()
                 Main.Show()
                 Application.DoEvents()

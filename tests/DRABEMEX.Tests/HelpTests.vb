@@ -24,13 +24,7 @@ Public Class HelpTests
     Private Shared Function StartedMain() As AutoMorf
         Dim Main As AutoMorf = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
         If Not Main.Visible Then
-            AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
-            Automorf1.PathSetupMyProgram = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
-            Directory.CreateDirectory(Automorf1.PathSetupMyProgram)
-            Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
-            Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
-            Automorf1.CommonDrive = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))).FullName & "\"
-            Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+            SeedDataDrive(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))).FullName)
             Using Answers As New DialogAnswerer()
                 Main.Show()
                 Application.DoEvents()

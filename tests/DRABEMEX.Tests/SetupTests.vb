@@ -10,19 +10,12 @@ Public Class SetupTests
     Implements IDisposable
 
     Private ReadOnly Main As AutoMorf
-    Private ReadOnly Settings As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
 
     Public Sub New()
-        If Directory.Exists(Settings) Then Directory.Delete(Settings, True)
+        If Directory.Exists(SettingsFolder()) Then Directory.Delete(SettingsFolder(), True)
         Dim Drive As String = Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Drive)
-        Directory.CreateDirectory(Settings)
-        AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
-        Automorf1.PathSetupMyProgram = Settings
-        Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
-        Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
-        Automorf1.CommonDrive = Drive & "\"
-        Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+        SeedDataDrive(Drive)
         Main = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
         Using New DialogAnswerer()
             Main.Show()
@@ -173,7 +166,7 @@ Public Class SetupTests
             Main.MenuItemImageAdjustments.PerformClick()
         End Using
         Assert.Equal(150, Loaded)
-        Assert.Equal(150, File.ReadAllBytes(Path.Combine(Settings, "DRABEMEX_ImageAdjustments.dat"))(12))
+        Assert.Equal(150, File.ReadAllBytes(Path.Combine(SettingsFolder(), "DRABEMEX_ImageAdjustments.dat"))(12))
         Automorf1.BrightnessTransform = 100
         Automorf1.CaricaSetup()
         Assert.Equal(150, CInt(Automorf1.BrightnessTransform))
@@ -225,7 +218,7 @@ Public Class SetupTests
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "drabemex-backup-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Automorf1.InputPath = Folder                        ' where the folder dialog opens
-        Dim SetupFile As Byte() = File.ReadAllBytes(Path.Combine(Settings, "DRABEMEX_Setup.dat"))
+        Dim SetupFile As Byte() = File.ReadAllBytes(Path.Combine(SettingsFolder(), "DRABEMEX_Setup.dat"))
         Using New DialogAnswerer(Click("YES"), Click("OK"), Click("OK"))
             Main.MenuItem185.PerformClick()                 ' File > Backup setup files
         End Using
@@ -240,7 +233,7 @@ Public Class SetupTests
         End Using
         Assert.Empty(Records(0))                            ' no calibration yet
         Assert.Equal(SetupFile, Records(5))
-        Assert.Equal(File.ReadAllBytes(Path.Combine(Settings, "DRABEMEX_LocalSettings.dat")), Records(6))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(SettingsFolder(), "DRABEMEX_LocalSettings.dat")), Records(6))
 
         ' Import offers each file that exists; refusing them all ends without the restart.
         Dim Offered As Integer = Records.Where(Function(r) r.Length > 0).Count()

@@ -20,17 +20,10 @@ Public Class StabiloTests
     ''' active, 0.5 micron per pixel.
     ''' </summary>
     Private Shared Sub StartProgram()
-        Dim Settings As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
-        If Directory.Exists(Settings) Then Directory.Delete(Settings, True)
+        If Directory.Exists(SettingsFolder()) Then Directory.Delete(SettingsFolder(), True)
         Dim Drive As String = Path.Combine(Path.GetTempPath(), "drabemex-drive-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Drive)
-        AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
-        Automorf1.PathSetupMyProgram = Settings
-        Directory.CreateDirectory(Settings)
-        Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
-        Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
-        Automorf1.CommonDrive = Drive & "\"
-        Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+        SeedDataDrive(Drive)
         Using Answers As New DialogAnswerer()
             Global.DRABEMEX.My.MyProject.Forms.AutoMorf.AutoMorf_Load(Nothing, EventArgs.Empty)
         End Using

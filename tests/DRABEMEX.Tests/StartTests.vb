@@ -3,24 +3,6 @@ Imports System.IO
 ''' <summary>Job 1: the start writes the settings folder, and a second start reads it back.</summary>
 Public Class StartTests
 
-    Private Shared Function SettingsFolder() As String
-        Return Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
-    End Function
-
-    ''' <summary>
-    ''' Seeds the local settings with a data drive on this machine, as the user's answer to the
-    ''' first start's drive prompt does, so that the start goes on to CaricaAutomorf.
-    ''' </summary>
-    Private Shared Sub SeedDataDrive(ByVal Drive As String)
-        AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
-        Automorf1.PathSetupMyProgram = SettingsFolder()
-        Directory.CreateDirectory(Automorf1.PathSetupMyProgram)
-        Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
-        Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
-        Automorf1.CommonDrive = Drive & "\"
-        Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
-    End Sub
-
     Private Shared Function StartProgram(ByVal Answers As DialogAnswerer) As Form
         Dim Main As Form = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
         Main.Show()

@@ -21,6 +21,25 @@ Public Module TestSupport
         Return Root
     End Function
 
+    ''' <summary>The program's settings folder, Documents/DRABEMEX of the test's home.</summary>
+    Public Function SettingsFolder() As String
+        Return Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
+    End Function
+
+    ''' <summary>
+    ''' Seeds the local settings with a data drive on this machine, as the user's answer to the
+    ''' first start's drive prompt does, so that the start goes on to CaricaAutomorf.
+    ''' </summary>
+    Public Sub SeedDataDrive(ByVal Drive As String)
+        AutomorfIntestazione.AssegnazioneGeneraleNomiProgramma()
+        Automorf1.PathSetupMyProgram = SettingsFolder()
+        Directory.CreateDirectory(Automorf1.PathSetupMyProgram)
+        Automorf1.NomeFileSettingsDriveDatiElaborazioniColore = Automorf1.ProgramGlobalString & "_LocalSettings.dat"
+        Automorf1.CaricaDefaultSettingsDriveDatiElaborazioniColore(0)
+        Automorf1.CommonDrive = Drive & "\"
+        Automorf1.SalvaFileSettingsDriveDatiElaborazioniColore()
+    End Sub
+
     ''' <summary>Clicks the button of a window whose caption starts with the given text.</summary>
     Public Function Click(ByVal Caption As String) As Action(Of Form)
         Return Sub(f)
