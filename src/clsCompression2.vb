@@ -17,7 +17,7 @@ Public Class clsCompression2
         Return AnsiString(Bytes)
     End Function
 
-    Private Shared Function AnsiBytes(ByVal InputString As String) As Byte()
+    Friend Shared Function AnsiBytes(ByVal InputString As String) As Byte()
         Dim Bytes(Len(InputString) - 1) As Byte
         For i As Integer = 0 To Bytes.Length - 1
             Bytes(i) = CByte(Asc(InputString.Chars(i)) And 255)
@@ -25,7 +25,7 @@ Public Class clsCompression2
         Return Bytes
     End Function
 
-    Private Shared Function AnsiString(ByVal Bytes() As Byte) As String
+    Friend Shared Function AnsiString(ByVal Bytes() As Byte) As String
         Dim sb As New System.Text.StringBuilder(Bytes.Length)
         For Each b As Byte In Bytes
             sb.Append(Chr(b))

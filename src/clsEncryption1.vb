@@ -5,19 +5,11 @@
 Public Class clsEncryption1
 
     Public Function EncryptData1(ByVal InputString As String, ByVal KeyString As String) As String
-        Dim Bytes(Len(InputString) - 1) As Byte
-        For i As Integer = 0 To Bytes.Length - 1
-            Bytes(i) = CByte(Asc(InputString.Chars(i)) And 255)
-        Next
+        Dim Bytes() As Byte = clsCompression2.AnsiBytes(InputString)
         Using Hash As New System.Security.Cryptography.MD5CryptoServiceProvider(), Cipher As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
             Cipher.Key = Hash.ComputeHash(System.Text.Encoding.UTF8.GetBytes(KeyString))
             Cipher.IV = New Byte(7) {}
-            Dim Encrypted() As Byte = Cipher.CreateEncryptor().TransformFinalBlock(Bytes, 0, Bytes.Length)
-            Dim sb As New System.Text.StringBuilder(Encrypted.Length)
-            For Each b As Byte In Encrypted
-                sb.Append(Chr(b))
-            Next
-            Return sb.ToString()
+            Return clsCompression2.AnsiString(Cipher.CreateEncryptor().TransformFinalBlock(Bytes, 0, Bytes.Length))
         End Using
     End Function
 
