@@ -85,8 +85,8 @@ Public Class FormHistory
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2202:Non eliminare gli oggetti più volte")> _
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
 
-        MyBase.Dispose()
         Me.Close()
+        MyBase.Dispose()
 
     End Sub
 

@@ -102,9 +102,9 @@ Partial Friend Class FormProc
 		NomeFileSelezionato(1) = ""
 		ContaFileSelezionati = 0
 		ListView1.Items.Clear()
-		Me.Dispose()
 		Me.Close()
 		System.Windows.Forms.Application.DoEvents()
+		Me.Dispose()
 		
 	End Sub
 	
@@ -162,7 +162,7 @@ Partial Friend Class FormProc
 			Exit Sub
 		End If
 		
-		' The form is hidden before the chosen mode runs. It is disposed and closed only after
+		' The form is hidden before the chosen mode runs. It is closed and disposed only after
 		' that returns.
 		Me.Visible = False
 		
@@ -204,14 +204,14 @@ Partial Friend Class FormProc
 		End Select
 		ListView1.Items.Clear()
 		' While Protezione is 1, the handler resumes at the next line. An error while disposing
-		' the list, the list boxes or the form therefore still reaches Close.
+		' the list or the list boxes therefore still reaches Close.
 		Protezione = 1
 		ListView1.Dispose()
 		lstFileList0.Dispose()
 		lstFileList1.Dispose()
+		Close()
 		Me.Dispose()
 		Protezione = 0
-		Close()
 		
 		Exit Sub
 Gestione_Errore: 
@@ -293,8 +293,8 @@ Gestione_Errore:
 					NomeFileCliptemp = PathImmaginiAcquisite & "\" & NomeFileSelezionato(LoopE) & ExtFilesArchivi
 					OnlyKill(1, NomeFileCliptemp)
 				Next LoopE
-				Me.Dispose()
 				Me.Close()
+				Me.Dispose()
 			End If
 			Exit Sub
 		End If

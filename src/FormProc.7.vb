@@ -496,14 +496,14 @@ exitsub:
         ' analysis checks below.
         If TipoSelezioneFormProc = 4 Then
             Archivia()
-            Dispose()
             Close()
+            Dispose()
             GoTo exitsub
         End If
         If TipoSelezioneFormProc = 5 Then
             Recupera()
-            Dispose()
             Close()
+            Dispose()
             GoTo exitsub
         End If
 

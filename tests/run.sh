@@ -1,6 +1,6 @@
 #!/bin/bash
 # Builds the program and its tests, then runs the tests under Mono and Xvfb with a home folder
-# of their own (the program keeps its settings in Documents/DRABEMEX). Each test class runs in
+# of their own (the program keeps its settings in $HOME/DRABEMEX under Mono). Each test class runs in
 # a process of its own, as the program keeps its state in module globals; a class can be named:
 # bash tests/run.sh StartTests
 set -e

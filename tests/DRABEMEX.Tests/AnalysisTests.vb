@@ -78,19 +78,12 @@ Public Class AnalysisTests
         Return Nome
     End Function
 
-    ''' <summary>
-    ''' Opens Analysis as the menu does. Mono's X11 driver may throw on a WM_SETCURSOR queued
-    ''' for the waiting window that the scan has just closed (XplatUIX11.SetCursor); without a
-    ''' handler Mono then exits the application loop and closes every form.
-    ''' </summary>
+    ''' <summary>Opens Analysis as the menu does.</summary>
     Private Shared Function AnalisiAperta() As FormProc
         Automorf1.TipoSelezioneFormProc = 13
         Dim Analisi As New FormProc()
-        Dim Cursore As System.Threading.ThreadExceptionEventHandler = Sub(o, e) Assert.Contains("XplatUIX11.SetCursor", e.Exception.StackTrace)
-        AddHandler Application.ThreadException, Cursore
         Analisi.Show()
         Application.DoEvents()
-        RemoveHandler Application.ThreadException, Cursore
         Return Analisi
     End Function
 

@@ -33,16 +33,9 @@ Public Class AoiTests
                 Maschere = Automorf1.ContaSelezioniColori
                 Finestra.MenuItem1.PerformClick()
             End Sub
-        ' The counting window is used once no routine of its own runs below (its count has ended).
         Dim Risposta As Action(Of Form) = Sub(f)
                                               If TypeOf f Is FormAutoCount Then
-                                                  Dim Attesa As New Timer With {.Interval = 200}
-                                                  AddHandler Attesa.Tick, Sub()
-                                                                              If New StackTrace().GetFrames().Any(Function(x) x.GetMethod().DeclaringType Is GetType(FormAutoCount)) Then Exit Sub
-                                                                              Attesa.Dispose()
-                                                                              Conta(DirectCast(f, FormAutoCount))
-                                                                          End Sub
-                                                  Attesa.Start()
+                                                  WhenFree(f, Sub() Conta(DirectCast(f, FormAutoCount)))
                                               ElseIf TypeOf f Is FormAOI Then
                                                   Click("Exit")(f)
                                               ElseIf Texts(f).Contains("DO YOU WANT TO EXIT?") Then

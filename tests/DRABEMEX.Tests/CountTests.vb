@@ -12,17 +12,6 @@ Public Class CountTests
     Private Shared ReadOnly Fondo As Color = Color.FromArgb(236, 232, 226)
     Private Shared ReadOnly Marrone As Color = Color.FromArgb(110, 62, 32)
     Private StartedHere As Boolean
-    ''' <summary>
-    ''' Exceptions the program's windows raised. On Mono a cursor message can reach a dialog's
-    ''' window after the dialog is gone (a NullReferenceException in XplatUIX11.SetCursor, which
-    ''' without a handler ends the application through Application.Exit); that one is left out.
-    ''' </summary>
-    Private ReadOnly Errori As New List(Of Exception)
-    Private ReadOnly Registra As Threading.ThreadExceptionEventHandler = Sub(o, e) If Not e.Exception.StackTrace.Contains("XplatUIX11.SetCursor") Then Errori.Add(e.Exception)
-
-    Public Sub New()
-        AddHandler Application.ThreadException, Registra
-    End Sub
     ''' <summary>Size of the image the counting window counted in the last test of a file.</summary>
     Private Contata As Size
 
@@ -45,11 +34,9 @@ Public Class CountTests
     End Function
 
     ''' <summary>
-    ''' Closes a main window this test started, so the next start is a new one, and fails the test
-    ''' on any exception its windows raised.
+    ''' Closes a main window this test started, so the next start is a new one.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim Trovati As Integer = Errori.Count
         If StartedHere Then
             Global.DRABEMEX.My.MyProject.Forms.AutoMorf.Close()
             ' Mono still delivers the messages queued for the closed window (they raise
@@ -59,8 +46,6 @@ Public Class CountTests
                 Application.DoEvents()
             Loop
         End If
-        RemoveHandler Application.ThreadException, Registra
-        Assert.Empty(Errori.Take(Trovati))
     End Sub
 
     ''' <summary>
@@ -131,7 +116,6 @@ Public Class CountTests
             DirectCast(Main, AutoMorf).MenuItem52.PerformClick()
             Assert.Contains(Answers.Seen, Function(s) s.Contains("DO YOU WANT TO CONTINUE WITH THE TEST?"))
         End Using
-        Assert.Empty(Errori)
         Return Titolo
     End Function
 

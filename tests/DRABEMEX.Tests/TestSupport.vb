@@ -21,7 +21,7 @@ Public Module TestSupport
         Return Root
     End Function
 
-    ''' <summary>The program's settings folder, Documents/DRABEMEX of the test's home.</summary>
+    ''' <summary>The program's settings folder, DRABEMEX in the test's home (Mono's Personal folder).</summary>
     Public Function SettingsFolder() As String
         Return Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/DRABEMEX"
     End Function
@@ -55,6 +55,20 @@ Public Module TestSupport
                    Click(Button)(f)
                End Sub
     End Function
+
+    ''' <summary>
+    ''' Runs the action from a timer once no routine of the window's class is on the stack, i.e.
+    ''' once the window's own work below (its Load, a count) has ended.
+    ''' </summary>
+    Public Sub WhenFree(ByVal Window As Form, ByVal Action As Action)
+        Dim Attesa As New Timer With {.Interval = 200}
+        AddHandler Attesa.Tick, Sub()
+                                    If New StackTrace().GetFrames().Any(Function(x) x.GetMethod().DeclaringType Is Window.GetType()) Then Exit Sub
+                                    Attesa.Dispose()
+                                    Action()
+                                End Sub
+        Attesa.Start()
+    End Sub
 
     Public Function FindAll(Of T As Control)(ByVal Parent As Control) As List(Of T)
         Dim Found As New List(Of T)
