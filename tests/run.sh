@@ -13,7 +13,7 @@ set +e
 STATUS=0; PASSED=0; FAILED=0
 : > tests/out/results.txt
 for CLASS in $CLASSES; do
-    HOME=$(mktemp -d) timeout 900 xvfb-run -a -s "-screen 0 1600x1000x24" mono "$RUNNER" tests/out/DRABEMEX.Tests.dll \
+    HOME=$(mktemp -d) timeout 900 xvfb-run -a -s "-screen 0 1600x1000x24 -extension MIT-SHM" mono "$RUNNER" tests/out/DRABEMEX.Tests.dll \
         -noshadow -verbose -class "DRABEMEX.Tests.$CLASS" > tests/out/$CLASS.txt 2>&1
     [ $? -eq 0 ] || STATUS=1
     cat tests/out/$CLASS.txt >> tests/out/results.txt

@@ -98,6 +98,35 @@ Public Class CalibrationTests
         Assert.Equal(96.0F, Automorf1.ImageHorizontalDPIResolution(1))
     End Sub
 
+    ''' <summary>
+    ''' Load image for horizontal calibration at the screen size the program's start reads: once
+    ''' the form's message is closed, a white point of the image is on the screen. Under Xvfb this
+    ''' takes a server without MIT-SHM (README).
+    ''' </summary>
+    <Fact>
+    Public Sub TheLoadedImageIsDrawnOnTheScreen()
+        Dim Image As String = Micrometer(NewCalibrationUser("10x"), 96)
+        Automorf1.LarghezzaSchermoGlobale = Screen.PrimaryScreen.Bounds.Width
+        Automorf1.AltezzaSchermoGlobale = Screen.PrimaryScreen.Bounds.Height
+        Dim Form As New FormCalibration, Pixel As Color
+        Dim Load As Action(Of Form) = Sub(f) f.BeginInvoke(Sub()
+                                                               Form.PrimoMenuCaricaH.PerformClick()
+                                                               Dim Fine As Date = Now.AddSeconds(1)
+                                                               Do While Now < Fine
+                                                                   Application.DoEvents()
+                                                               Loop
+                                                               Using Shot As New Bitmap(1, 1), G As Graphics = Graphics.FromImage(Shot)
+                                                                   G.CopyFromScreen(Form.PictureBox1.PointToScreen(New Point(100, 100)), Point.Empty, Shot.Size)
+                                                                   Pixel = Shot.GetPixel(0, 0)
+                                                               End Using
+                                                               Form.Close()
+                                                           End Sub)
+        Using Answers As New DialogAnswerer(Load, OpenFile(Image), Click("OK"))
+            Form.ShowDialog()
+        End Using
+        Assert.Equal(Color.White.ToArgb(), Pixel.ToArgb())
+    End Sub
+
     <Fact>
     Public Sub DataEnteredManuallyWithTheirResolutionAreActivated()
         Dim Image As String = Micrometer(NewCalibrationUser("10x"), 72)
