@@ -179,11 +179,11 @@ Public Class FormUniLabel
         NomePath = MyBrowseForFolder("Capture in progress")
         Me.Visible = True
         If NomePath = "" Then Exit Sub
-        ' Only "X:\..." paths pass; shorter paths and paths without a drive letter are refused
+        ' Only full paths ("X:\..." on Windows) pass; shorter paths and relative ones are refused
         ' with a beep. The drive must also match CommonDrive, ignoring case.
         If Len(NomePath) < 3 Then Beep() : Exit Sub
 
-        If Mid(NomePath, 2, 2) <> ":\" Then Beep() : Exit Sub
+        If Not IO.Path.IsPathRooted(NomePath) Then Beep() : Exit Sub
         ' verifica se il cambio di drive letter è permesso
         If UCase(MyLeft(NomePath, 3)) <> UCase(CommonDrive) Then
             Beep()
@@ -786,8 +786,9 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox1.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                ' A missing path not in "X:\" form is blanked with a warning rather than created.
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                ' A missing path that is not a full path ("X:\..." on Windows) is blanked with a
+                ' warning rather than created.
+                If Not IO.Path.IsPathRooted(MsgLoc1) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1
@@ -817,7 +818,7 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox3.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                If Not IO.Path.IsPathRooted(MsgLoc1) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1
@@ -845,7 +846,7 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox5.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                If Not IO.Path.IsPathRooted(MsgLoc1) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1
@@ -873,7 +874,7 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox7.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                If Not IO.Path.IsPathRooted(MsgLoc1) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1

@@ -208,11 +208,13 @@ Public Class CalibrationTests
         NewCalibrationUser()
         Automorf1.SalvaAbMagnificationFile()
         Dim Form As New FormUniLabel
-        Using Answers As New DialogAnswerer(Click("YES"), Click("YES"), Click("YES"), Click("YES"))
+        Dim Typed As String = Automorf1.CommonDrive & "DRABEMEX/Typed"
+        Using Answers As New DialogAnswerer(Click("YES"), Click("YES"), Click("YES"), Sub(f) Click(If(Texts(f).Contains("PATH ERROR"), "OK", "YES"))(f))
             Form.Show()
-            For Each DefaultFolder In {Form.Button1, Form.Button3, Form.Button5, Form.Button7}
+            For Each DefaultFolder In {Form.Button3, Form.Button5, Form.Button7}
                 DefaultFolder.PerformClick()
             Next
+            Form.TextBox1.Text = Typed
             Form.RadioButton2.Checked = True
             Form.TextBoxM1.Text = "40"
             Form.TextBoxM3.Text = "2.5"
@@ -220,8 +222,10 @@ Public Class CalibrationTests
             Form.TextBoxC1.Text = "50"
             Form.TextBox15.Text = "ln"
             Form.Button15.PerformClick()
+            Assert.Contains(Answers.Seen, Function(m) m.Contains("DOESN'T EXIST!"))
         End Using
         Assert.False(Form.Visible)
+        Assert.True(Directory.Exists(Typed))
 
         Automorf1.ActiveFileExt = "" : Automorf1.PathFilesRisultati = ""
         Automorf1.CaricaAbMagnificationFile()
