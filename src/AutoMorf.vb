@@ -62,10 +62,10 @@ Partial Public Class AutoMorf
         FlagActivation2 = 253
         FlagActivation3 = 127290
         InstallationKey = ""
-        ActivationKey = ""
+        ActivationKey = New String("0"c, 12)
         FileTmp = PathSetupMyProgram & "\" & NomeFileAttivazione
         ' A missing activation file, or one without an installation key, gets a newly created key
-        ' written to disk.
+        ' written to disk, with the twelve zeros that a later start reads as the activation key.
         If FileExists(FileTmp) Then
             LoadACT(FileTmp)
             If InstallationKey = "" Then

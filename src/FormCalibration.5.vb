@@ -392,8 +392,8 @@ GestioneErrori:
 	End Sub
 
 	''' <summary>
-	''' Activate items follow the calibration data: enabled when both axes are set and that
-	''' magnification is not the active one.
+	''' Activate items follow the calibration data: enabled when both axes and both resolutions
+	''' are set (neither is -96, as Label1_Click asks) and that magnification is not the active one.
 	''' </summary>
 	Private Sub ImpostaAttivazioneMenu()
 		PrimoMenuAttiva.Enabled = MenuAttivaAbilitato(1)
@@ -406,7 +406,7 @@ GestioneErrori:
 
 	Private Function MenuAttivaAbilitato(ByVal IndiceLoc As Integer) As Boolean
 		If Automorf1.FlagCalibrazioneAttiva = IndiceLoc Then Return False
-		Return PixelXCalibrazione(IndiceLoc) <> 0 And PixelYCalibrazione(IndiceLoc) <> 0
+		Return PixelXCalibrazione(IndiceLoc) <> 0 And PixelYCalibrazione(IndiceLoc) <> 0 And Automorf1.ImageHorizontalDPIResolution(IndiceLoc) <> -96 And Automorf1.ImageVerticalDPIResolution(IndiceLoc) <> -96
 	End Function
 
 	Private Sub DisabilitaMenuCambia()

@@ -236,7 +236,7 @@ Partial Friend Class FormProc
             ' cleared straight after the loop, so later errors take the generic message.
             If FlagArchivi = True Then
                 TemporaryString = Trim(UCase(lstFileList1.Items(Counter - 1)))
-                If UCase(MyRight(TemporaryString, Len(TemporaryValue4))) = UCase(TemporaryValue4) Then
+                If UCase(Microsoft.VisualBasic.Right(TemporaryString, Len(TemporaryValue4))) = UCase(TemporaryValue4) Then
                     WBNumeroFileAnalizzati = WBNumeroFileAnalizzati + 1
                     NomeFile(WBNumeroFileAnalizzati) = TemporaryString
                 End If

@@ -295,10 +295,10 @@ Public Class FormSceltaBaseColori
     Private Sub HScrollBar1_ValueChanged(sender As Object, e As EventArgs) Handles HScrollBar1.ValueChanged
         ' Keeps the minimum bar below the maximum bar. Setting Value here raises ValueChanged
         ' again, and it stops because the new value no longer exceeds HScrollBar2. Example:
-        ' HScrollBar2 = 50 and a user move to 80 gives 49. When HScrollBar2 is 0 the two become
-        ' equal instead of going negative.
+        ' HScrollBar2 = 50 and a user move to 80 gives 49. When HScrollBar2 is at HScrollBar1's
+        ' Minimum the two become equal instead of going below it.
         If HScrollBar1.Value > HScrollBar2.Value Then
-            If HScrollBar2.Value > 0 Then
+            If HScrollBar2.Value > HScrollBar1.Minimum Then
                 HScrollBar1.Value = HScrollBar2.Value - 1
             Else
                 HScrollBar1.Value = HScrollBar2.Value
@@ -319,7 +319,7 @@ Public Class FormSceltaBaseColori
     End Sub
     Private Sub HScrollBar3_ValueChanged(sender As Object, e As EventArgs) Handles HScrollBar3.ValueChanged
         If HScrollBar3.Value > HScrollBar4.Value Then
-            If HScrollBar4.Value > 0 Then
+            If HScrollBar4.Value > HScrollBar3.Minimum Then
                 HScrollBar3.Value = HScrollBar4.Value - 1
             Else
                 HScrollBar3.Value = HScrollBar4.Value
@@ -337,7 +337,7 @@ Public Class FormSceltaBaseColori
     End Sub
     Private Sub HScrollBar5_ValueChanged(sender As Object, e As EventArgs) Handles HScrollBar5.ValueChanged
         If HScrollBar5.Value > HScrollBar6.Value Then
-            If HScrollBar6.Value > 0 Then
+            If HScrollBar6.Value > HScrollBar5.Minimum Then
                 HScrollBar5.Value = HScrollBar6.Value - 1
             Else
                 HScrollBar5.Value = HScrollBar6.Value

@@ -179,11 +179,11 @@ Public Class FormUniLabel
         NomePath = MyBrowseForFolder("Capture in progress")
         Me.Visible = True
         If NomePath = "" Then Exit Sub
-        ' Only "X:\..." paths pass; shorter paths and paths without a drive letter are refused
-        ' with a beep. The drive must also match CommonDrive, ignoring case.
+        ' Only paths with CommonDrive's 2nd-3rd characters pass (":\" for "C:\", "D/" for "/D/");
+        ' others are refused with a beep. The drive must also match CommonDrive, ignoring case.
         If Len(NomePath) < 3 Then Beep() : Exit Sub
 
-        If Mid(NomePath, 2, 2) <> ":\" Then Beep() : Exit Sub
+        If Mid(NomePath, 2, 2) <> Mid(CommonDrive, 2, 2) Then Beep() : Exit Sub
         ' verifica se il cambio di drive letter è permesso
         If UCase(MyLeft(NomePath, 3)) <> UCase(CommonDrive) Then
             Beep()
@@ -786,8 +786,8 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox1.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                ' A missing path not in "X:\" form is blanked with a warning rather than created.
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                ' A missing path without CommonDrive's 2nd-3rd characters is blanked with a warning.
+                If Mid(MsgLoc1, 2, 2) <> Mid(CommonDrive, 2, 2) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1
@@ -817,7 +817,7 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox3.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                If Mid(MsgLoc1, 2, 2) <> Mid(CommonDrive, 2, 2) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1
@@ -845,7 +845,7 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox5.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                If Mid(MsgLoc1, 2, 2) <> Mid(CommonDrive, 2, 2) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1
@@ -873,7 +873,7 @@ L1:     IndLoc = 0
         MsgLoc1 = Trim(TextBox7.Text)
         If Trim(MsgLoc1) <> "" Then
             If Not MyDirExists(MsgLoc1) Then
-                If Mid(MsgLoc1, 2, 2) <> ":\" Then
+                If Mid(MsgLoc1, 2, 2) <> Mid(CommonDrive, 2, 2) Then
                     MsgLoc1 = ""
                     MsgFormMessage = "WARNING: PATH ERROR"
                     ButtonsFormMessage = 1

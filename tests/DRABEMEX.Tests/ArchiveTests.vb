@@ -47,12 +47,12 @@ Public Class ArchiveTests
         Automorf1.TipoSelezioneFormProc = Mode
         Automorf1.IdentificativoProgramma = "M"
         Dim F As New FormProc
-        F.Show()
-        Application.DoEvents()
-        For Each Item As ListViewItem In F.ListView1.Items
-            Item.Checked = Cases.Length = 0 OrElse Cases.Contains(Item.Text)
-        Next
         Using Answerer As New DialogAnswerer(Answers)
+            F.Show()
+            Application.DoEvents()
+            For Each Item As ListViewItem In F.ListView1.Items
+                Item.Checked = Cases.Length = 0 OrElse Cases.Contains(Item.Text)
+            Next
             Press(F).PerformClick()
             If Not F.IsDisposed Then F.Close()
             Return Answerer.Seen
@@ -127,6 +127,17 @@ Public Class ArchiveTests
         Assert.Contains("SOME DATA HAVE NOT BEEN RECOVERED", Seen.Single())
         Assert.Equal(Bytes20, File.ReadAllBytes(X20))
         Assert.True(File.Exists(Path.Combine(Captured, "CASE0000002.ARC.DRABEMEX")))
+    End Sub
+
+    <Fact>
+    Public Sub RecoverTakesTheArchivesBesideShortNamedFiles()
+        NewCaseFolders()
+        MakeFile("CASE0000005-CD3-40X.01M.TIF", 1)
+        RunFormProc(4, {Click("OK"), Click("YES")}, Function(f) f.Button7)
+        File.WriteAllBytes(Path.Combine(Captured, "CAM1.JPG"), {1})
+        Dim Seen = RunFormProc(5, {Click("OK"), Click("YES")}, Function(f) f.Button7)
+        Assert.Contains("OK: DATA HAVE BEEN RECOVERED", Seen(0))
+        Assert.True(File.Exists(Path.Combine(Analysis, "CASE0000005-CD3-40X.01M.TIF")))
     End Sub
 
     <Fact>

@@ -160,6 +160,18 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
+    Public Sub ActivateStaysOffForACalibrationWithoutResolution()
+        NewCalibrationUser("10x")
+        Automorf1.PixelXCal1 = 0.2 : Automorf1.PixelYCal1 = 0.2
+        Automorf1.ImageHorizontalDPIResolution(1) = -96 : Automorf1.ImageVerticalDPIResolution(1) = -96
+        Automorf1.SalvaCalibrazione()
+        Dim Form As New FormCalibration
+        Form.Show()
+        Assert.False(Form.PrimoMenuAttiva.Enabled)
+        Form.Close()
+    End Sub
+
+    <Fact>
     Public Sub AZeroLengthLeavesTheAxisUnset()
         Dim Image As String = Micrometer(NewCalibrationUser("10x"), 96)
         Dim Form As New FormCalibration
@@ -172,6 +184,22 @@ Public Class CalibrationTests
 
         Automorf1.CaricaCalibrazione()
         Assert.Equal(0.0, Automorf1.PixelXCal1)
+    End Sub
+
+    ''' <summary>A missing folder typed on the data drive is offered to be made.</summary>
+    <Fact>
+    Public Sub AFolderTypedOnTheDataDriveIsOfferedToBeMade()
+        NewCalibrationUser("10x")
+        Automorf1.SalvaAbMagnificationFile()
+        Dim Folder As String = Automorf1.CommonDrive & "DRABEMEX/New"
+        Dim Form As New FormUniLabel
+        Using Answers As New DialogAnswerer()
+            Form.Show()
+            Form.TextBoxA1.Text = "CD3" : Form.TextBoxC1.Text = "50" : Form.TextBox15.Text = "ln"
+            Form.TextBox1.Text = Folder
+            Form.Button15.PerformClick()
+            Assert.Contains("PATH <" & Folder & "> DOESN'T EXIST!", Answers.Seen(0))
+        End Using
     End Sub
 
     <Fact>

@@ -116,6 +116,20 @@ Public Class HelpTests
         Assert.False(Automorf1.FlagRegistration)
     End Sub
 
+    ''' <summary>Setup > Enable analysis in the start that first writes the activation file.</summary>
+    <Fact>
+    Public Sub EnableAnalysisOpensInTheStartThatWritesTheActivationFile()
+        Global.DRABEMEX.My.MyProject.Forms.AutoMorf.Close()
+        Global.DRABEMEX.My.MyProject.Forms.AutoMorf.Dispose()
+        File.Delete(Path.Combine(SettingsFolder(), "DRABEMEX_ActivationCodes.txt"))
+        Dim Main As AutoMorf = StartedMain()
+        Using Answers As New DialogAnswerer()
+            Main.MenuItem167.PerformClick()
+            Assert.Contains(Answers.Seen, Function(s) s.Contains(" activation | Enter software code:"))
+        End Using
+        Assert.False(Automorf1.FlagRegistration)
+    End Sub
+
     ''' <summary>
     ''' The administrator item asks for the password in FormPassw: OK on an empty entry and Cancel
     ''' both give an empty EnteredPassword, and the administrator items stay hidden.

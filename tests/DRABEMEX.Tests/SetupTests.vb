@@ -151,6 +151,21 @@ Public Class SetupTests
     End Sub
 
     <Fact>
+    Public Sub ASavedPresetLoadsAfterAPresetNeverSaved()
+        Dim f As New FormSceltaBaseColori
+        f.Show()
+        f.Text3.Text = "20" : f.Text5.Text = "20"              ' all three minimums above 1
+        Dim Shown As String = Texts(f.GroupBox1)
+        Using New DialogAnswerer(Type("2"), Click("OK"), Type("4"), Type("2"))
+            f.Button6.PerformClick()                        ' Save preset 2
+            f.Button2.PerformClick()                        ' Load preset 4, never saved: all 1s
+            f.Button2.PerformClick()                        ' Load preset 2
+        End Using
+        Assert.Equal(Shown, Texts(f.GroupBox1))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub ImageAdjustmentsAreSavedAndTheirPresetsKeptInTheirFile()
         Dim Loaded As Integer
         Dim Adjust = Later(Of FormCambiaAttributiImmagine)(
