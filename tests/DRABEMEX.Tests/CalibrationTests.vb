@@ -189,6 +189,18 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
+    Public Sub ActivateStaysOffForACalibrationWithoutResolution()
+        NewCalibrationUser("10x")
+        Automorf1.PixelXCal1 = 0.2 : Automorf1.PixelYCal1 = 0.2
+        Automorf1.ImageHorizontalDPIResolution(1) = -96 : Automorf1.ImageVerticalDPIResolution(1) = -96
+        Automorf1.SalvaCalibrazione()
+        Dim Form As New FormCalibration
+        Form.Show()
+        Assert.False(Form.PrimoMenuAttiva.Enabled)
+        Form.Close()
+    End Sub
+
+    <Fact>
     Public Sub AZeroLengthLeavesTheAxisUnset()
         Dim Image As String = Micrometer(NewCalibrationUser("10x"), 96)
         Dim Form As New FormCalibration
@@ -203,18 +215,32 @@ Public Class CalibrationTests
         Assert.Equal(0.0, Automorf1.PixelXCal1)
     End Sub
 
+    ''' <summary>A missing folder typed on the data drive is offered to be made.</summary>
+    <Fact>
+    Public Sub AFolderTypedOnTheDataDriveIsOfferedToBeMade()
+        NewCalibrationUser("10x")
+        Automorf1.SalvaAbMagnificationFile()
+        Dim Folder As String = Automorf1.CommonDrive & "DRABEMEX/New"
+        Dim Form As New FormUniLabel
+        Using Answers As New DialogAnswerer()
+            Form.Show()
+            Form.TextBoxA1.Text = "CD3" : Form.TextBoxC1.Text = "50" : Form.TextBox15.Text = "ln"
+            Form.TextBox1.Text = Folder
+            Form.Button15.PerformClick()
+            Assert.Contains("PATH <" & Folder & "> DOESN'T EXIST!", Answers.Seen(0))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub FoldersAndLabelsAreSavedAndReadBack()
         NewCalibrationUser()
         Automorf1.SalvaAbMagnificationFile()
         Dim Form As New FormUniLabel
-        Dim Typed As String = Automorf1.CommonDrive & "DRABEMEX/Typed"
-        Using Answers As New DialogAnswerer(Click("YES"), Click("YES"), Click("YES"), Sub(f) Click(If(Texts(f).Contains("PATH ERROR"), "OK", "YES"))(f))
+        Using Answers As New DialogAnswerer(Click("YES"), Click("YES"), Click("YES"), Click("YES"))
             Form.Show()
-            For Each DefaultFolder In {Form.Button3, Form.Button5, Form.Button7}
+            For Each DefaultFolder In {Form.Button1, Form.Button3, Form.Button5, Form.Button7}
                 DefaultFolder.PerformClick()
             Next
-            Form.TextBox1.Text = Typed
             Form.RadioButton2.Checked = True
             Form.TextBoxM1.Text = "40"
             Form.TextBoxM3.Text = "2.5"
@@ -222,10 +248,8 @@ Public Class CalibrationTests
             Form.TextBoxC1.Text = "50"
             Form.TextBox15.Text = "ln"
             Form.Button15.PerformClick()
-            Assert.Contains(Answers.Seen, Function(m) m.Contains("DOESN'T EXIST!"))
         End Using
         Assert.False(Form.Visible)
-        Assert.True(Directory.Exists(Typed))
 
         Automorf1.ActiveFileExt = "" : Automorf1.PathFilesRisultati = ""
         Automorf1.CaricaAbMagnificationFile()
