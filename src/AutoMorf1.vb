@@ -41,7 +41,7 @@ Partial Public Class AutoMorf
 	' Mono's X11 driver raises a NullReferenceException in XplatUIX11.SetCursor on a cursor message
 	' for a window that has just closed: the program goes on past that one. Any other error gets
 	' what Mono gives it without a handler: the error window, or its text and the end.
-	Private Sub ErroreNonGestito(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+	Private Shared Sub ErroreNonGestito(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
 		If TypeOf e.Exception Is NullReferenceException AndAlso e.Exception.StackTrace.Contains("XplatUIX11.SetCursor") Then Exit Sub
 		If SystemInformation.UserInteractive Then
 			Call New ThreadExceptionDialog(e.Exception).ShowDialog()
