@@ -574,11 +574,13 @@ LoopFile:
         Select Case ResponseFormMessage
             Case eMsgResponse.Yes
                 ' PercentageResize is set to 100 and saved before the files are read, so the
-                ' exported setup holds 100 rather than the current screen scaling. The previous
-                ' value is kept in MemoriaPercentageResize, where 0 means it was already 100.
-                MemoriaPercentageResize = 0
+                ' exported setup holds 100 rather than the current screen scaling. The scale and
+                ' the pixel sizes are kept in the Memoria copies that RipristinaCalibrazioniIniziali
+                ' puts back after the export.
+                MemoriaPercentageResize = PercentageResize
+                MemoriaPixelX = PixelX
+                MemoriaPixelY = PixelY
                 If PercentageResize <> 100 Then
-                    MemoriaPercentageResize = PercentageResize
                     PercentageResize = 100
                     SalvaSetup()
                 End If

@@ -234,9 +234,11 @@ Public Class SetupTests
         Directory.CreateDirectory(Folder)
         Automorf1.InputPath = Folder                        ' where the folder dialog opens
         Dim SetupFile As Byte() = File.ReadAllBytes(Path.Combine(SettingsFolder(), "DRABEMEX_Setup.dat"))
+        Automorf1.PixelX = 0.5 : Automorf1.PixelY = 0.4     ' the session's calibration
         Using New DialogAnswerer(Click("YES"), Click("OK"), Click("OK"))
             Main.MenuItem185.PerformClick()                 ' File > Backup setup files
         End Using
+        Assert.Equal({0.5, 0.4, 100.0}, {Automorf1.PixelX, Automorf1.PixelY, Automorf1.PercentageResize})
 
         ' Seven records, each an Integer length and the file's bytes; 0 for a missing file.
         Dim Records As New List(Of Byte())
