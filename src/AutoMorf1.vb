@@ -40,7 +40,12 @@ Partial Public Class AutoMorf
 
 	' Mono's X11 driver raises a NullReferenceException in XplatUIX11.SetCursor on a cursor message
 	' for a window that has just closed: the program goes on past that one. Any other error gets
-	' what Mono gives it without a handler: the error window, or its text and the end.
+	' what Mono gives it without a handler: the error window, or its text and the end. It is added
+	' once, when the main window's class is first used.
+	Shared Sub New()
+		AddHandler System.Windows.Forms.Application.ThreadException, AddressOf ErroreNonGestito
+	End Sub
+
 	Private Shared Sub ErroreNonGestito(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
 		If TypeOf e.Exception Is NullReferenceException AndAlso e.Exception.StackTrace.Contains("XplatUIX11.SetCursor") Then Exit Sub
 		If SystemInformation.UserInteractive Then
@@ -55,7 +60,6 @@ Partial Public Class AutoMorf
 		' Every failure jumps to label0. StepError records which guarded step was running and goes
 		' back to 0 after it, so later errors reach the generic branch.
 		On Error GoTo label0
-		AddHandler System.Windows.Forms.Application.ThreadException, AddressOf ErroreNonGestito
 		'VARIABILI GLOBALI AD 20/10/2010
 
 		AutoMorf1.HueMinRange = 1 'Tonalità minima per filtrazione di Hue
