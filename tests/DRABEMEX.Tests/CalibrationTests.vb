@@ -111,10 +111,7 @@ Public Class CalibrationTests
         Dim Form As New FormCalibration, Pixel As Color
         Dim Load As Action(Of Form) = Sub(f) f.BeginInvoke(Sub()
                                                                Form.PrimoMenuCaricaH.PerformClick()
-                                                               Dim Fine As Date = Now.AddSeconds(1)
-                                                               Do While Now < Fine
-                                                                   Application.DoEvents()
-                                                               Loop
+                                                               DoEventsForASecond()
                                                                Using Shot As New Bitmap(1, 1), G As Graphics = Graphics.FromImage(Shot)
                                                                    G.CopyFromScreen(Form.PictureBox1.PointToScreen(New Point(100, 100)), Point.Empty, Shot.Size)
                                                                    Pixel = Shot.GetPixel(0, 0)

@@ -41,10 +41,7 @@ Public Class CountTests
             Global.DRABEMEX.My.MyProject.Forms.AutoMorf.Close()
             ' Mono still delivers the messages queued for the closed window (they raise
             ' ObjectDisposedException); they are let through here.
-            Dim Fine As Date = Now.AddSeconds(1)
-            Do While Now < Fine
-                Application.DoEvents()
-            Loop
+            DoEventsForASecond()
         End If
     End Sub
 

@@ -56,6 +56,14 @@ Public Module TestSupport
                End Sub
     End Function
 
+    ''' <summary>Lets the windows handle the messages that reach them within one second.</summary>
+    Public Sub DoEventsForASecond()
+        Dim Fine As Date = Now.AddSeconds(1)
+        Do While Now < Fine
+            Application.DoEvents()
+        Loop
+    End Sub
+
     ''' <summary>
     ''' Runs the action from a timer once no routine of the window's class is on the stack, i.e.
     ''' once the window's own work below (its Load, a count) has ended.

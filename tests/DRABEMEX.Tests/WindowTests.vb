@@ -82,10 +82,7 @@ Public Class WindowTests
                                                    e.Cancel = True
                                                End Sub
         AddHandler Main.FormClosing, Tieni
-        Dim Fine As Date = Now.AddSeconds(1)
-        Do While Now < Fine
-            Application.DoEvents()
-        Loop
+        DoEventsForASecond()
         RemoveHandler Main.FormClosing, Tieni
         RemoveHandler Main.Paint, Dipinta
         Assert.True(Lanciata)
