@@ -147,7 +147,7 @@ Partial Public Class AutoMorf
                 Length = Math.Sqrt(OppX ^ 2 + OppY ^ 2)
 
                 'Calcolo nuovo Nsq
-                If (OppX > OppY) Then  'numero di pixel per coordinata X
+                If (Math.Abs(DX) > Math.Abs(DY)) Then  'numero di pixel per coordinata X
 
                     If (Math.Sign(DX) = 1) Then
 
@@ -251,7 +251,7 @@ Partial Public Class AutoMorf
 
                             For Yq = Y1 To Y2 Step -1
                                 Nsq += 1
-                                Xq = X1 - Int((DX * Nsq) / DY) ' DY a Zero
+                                Xq = X1 - Int((DX * Nsq) / Math.Max(DY, 1)) ' DY a Zero
                                 MyBitmapOutput.SetPixel(Xq, Yq, MyColor)
                             Next
 
