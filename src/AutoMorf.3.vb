@@ -136,6 +136,7 @@ Partial Public Class AutoMorf
                     ' Reads records for slots 1 to 7. Each record is an Integer length followed by
                     ' that many bytes. A length of 0 stands for a file that was missing at export,
                     ' and no body follows it.
+                    Try
                     Do Until ValoreCiclo = 8
                         FileGet(FileChan, FileLen)
                         If FileLen > 0 Then
@@ -170,6 +171,10 @@ Partial Public Class AutoMorf
 LoopFile:
                         ValoreCiclo = ValoreCiclo + 1
                     Loop
+                    Catch
+                        FileClose(FileChan)
+                        Throw
+                    End Try
                     FileClose(FileChan)
                     ' End stops the whole process right after the restart message. The lines after
                     ' this If run only when nothing was written.
@@ -557,7 +562,8 @@ LoopFile:
     ''' slot order must stay the same in both places.
     ''' </summary>
     Private Sub ExportBackupSetup()
-        ' Any runtime error jumps to the label at the end and leaves without a message.
+        ' Any runtime error jumps to the label at the end, which closes the transfer file,
+        ' restores the scaling and shows the error.
         On Error GoTo ManageErrorIfTooMuchText
         Dim FileChan As Integer
         Dim BufChan As Integer
@@ -632,13 +638,17 @@ LoopFile:
                 PathIniziale = InputPath
                 NomePath = MyBrowseForFolder("Select output folder")
                 Me.Visible = True
-                If (NomePath = "") Then Exit Sub
+                If (NomePath = "") Then
+                    RipristinaCalibrazioniIniziali()
+                    Exit Sub
+                End If
                 ' do you want to overwrite? 
                 If FileExists(NomePath & Chr(92) & NomeFileTransferSetup) = True Then
                     MsgFormMessage = UCase(ProgramGlobalString) & Chr(32) & "SETUP FILE ALREADY EXISTS IN THIS LOCATION:" & vbLf & vbLf & "DO YOU WANT TO OVERWRITE IT?"
                     ButtonsFormMessage = eMsgButtons.YesNo
                     ApriFormMessage(eMsgType.NotBlockingOpen)
                     If (ResponseFormMessage = eMsgResponse.No) Then
+                        RipristinaCalibrazioniIniziali()
                         Exit Sub
                     Else
                         Kill(NomePath & Chr(92) & NomeFileTransferSetup)
@@ -675,15 +685,20 @@ LoopFile:
                     MsgFormMessage = UCase(ProgramGlobalString) & Chr(32) & "SETUP FILE HAS BEEN SAVED!"
                     ButtonsFormMessage = eMsgButtons.ok
                     ApriFormMessage(eMsgType.NotBlockingOpen)
-                    ' RipristinaCalibrazioniIniziali runs only when at least one file was
-                    ' exported.
-                    RipristinaCalibrazioniIniziali()
                 End If
+                ' RipristinaCalibrazioniIniziali runs after every export.
+                RipristinaCalibrazioniIniziali()
             Case Else
                 Me.Visible = True
         End Select
 Exit Sub
 ManageErrorIfTooMuchText:
+        MsgFormMessage = "WARNING: SETUP FILES EXPORT FAILED" & vbLf & vbLf & Err.Description
+        If FileChan <> 0 Then FileClose(FileChan)
+        RipristinaCalibrazioniIniziali()
+        Me.Visible = True
+        ButtonsFormMessage = eMsgButtons.ok
+        ApriFormMessage(eMsgType.NotBlockingOpen)
     End Sub
 
 
