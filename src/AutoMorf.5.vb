@@ -504,10 +504,12 @@ Partial Public Class AutoMorf
                     End Select
 
                 Else
-                    GoTo Fine
+                    If MyFileName = "" Then GoTo Fine
+                    Exit Do
                 End If
             Else
-                GoTo Fine
+                If MyFileName = "" Then GoTo Fine
+                Exit Do
             End If
 
             ' Closes the stream from OpenFile before the source file is copied.
@@ -529,6 +531,7 @@ Partial Public Class AutoMorf
             Dim MyViewer1 As New Viewer        ' visualizzazione per debugging
             MyDestinationFile = SavedCromogeno
             sourceBitmap = New Bitmap(OpenImageFileDialog1.FileName)
+            sourceBitmap.Dispose()
 
             ' The working copy is now the file that is measured. The file picked in the dialog is
             ' not changed.
