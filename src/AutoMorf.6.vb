@@ -88,6 +88,7 @@ Partial Public Class AutoMorf
 
         Dim FormSlider1 As System.Windows.Forms.Form = New FormSlider
         FormSlider1.ShowDialog()
+        FormSlider1.Dispose()
         Me.Visible = True
 
         ' Only result 1 stores the slider value; result 0 leaves NumeroTilesSort unchanged.
