@@ -447,7 +447,6 @@ CaricaAutomorf_Error:
                     MsgFormMessage = "FILE CHECK HAS BEEN " & Stato
                     ButtonsFormMessage = 1
                     ApriFormMessage(1)
-                    FlagAdministratorEnabled_1 = True
                 Case Keys.F11
                     If Not FlagAdministratorEnabled_2 Then
                         FlagAdministratorEnabled_2 = True
@@ -459,7 +458,6 @@ CaricaAutomorf_Error:
                     MsgFormMessage = "ADMINISTRATOR STATUS HAS BEEN " & Stato
                     ButtonsFormMessage = 1
                     ApriFormMessage(1)
-                    FlagAdministratorEnabled_2 = True
                 ' The full menu is shown only after confirmation and a password entered in
                 ' FormPassw. A wrong password leaves the menu unchanged.
                 Case Keys.F12
