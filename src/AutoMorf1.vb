@@ -150,6 +150,18 @@ Partial Public Class AutoMorf
 		' With NumeroTiles = 3 the second bound is 99 * 3 * 3 = 891, giving a 3 x 892 array.
 		ReDim DensitàCellulePositiveTile(2, 99 * NumeroTiles * NumeroTiles)
 
+		Dim arrayResults() As Process
+
+		arrayResults = Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)
+
+		' The list includes this process, so an upper bound above 0 means at least two processes
+		' share this name.
+		If arrayResults.GetUpperBound(0) > 0 Then
+			MsgFormMessage = "WARNING: AN INSTANCE OF " & ProgramGlobalString & " IS RUNNING ALREADY"
+			MsgBox(MsgFormMessage)
+			End
+		End If
+
 		'PULIZIA DEI FILE TEMPORANEI DEL PROGRAMMA
 		Dim IndiceFile As Integer
 		' Only the top level of the temp folder is scanned. An empty folder gives UBound -1, so
@@ -372,18 +384,6 @@ Partial Public Class AutoMorf
 		DefaultStringaSedeCampionamento3 = "SearchString2:" & Space(20)
 		DefaultStringaSedeCampionamento4 = "SearchString3:" & Space(20)
 
-		Dim arrayResults() As Process
-
-		arrayResults = Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)
-
-		' The list includes this process, so an upper bound above 0 means at least two processes
-		' share this name.
-		If arrayResults.GetUpperBound(0) > 0 Then
-			MsgFormMessage = "WARNING: AN INSTANCE OF " & ProgramGlobalString & " IS RUNNING ALREADY"
-			MsgBox(MsgFormMessage)
-			End
-		End If
-
 		WriteDRABEMEXLog(6)
 
 		DefaultSourceAreaSide = 200 'SIDE RECTANGLE OF SOURCE AREA
@@ -451,9 +451,9 @@ Partial Public Class AutoMorf
 		Exit Sub
 
 label0:
-		' Error 5 is tested before StepError, so it takes this branch whichever guarded step
-		' raised it.
-		If Err.Number = 5 Then
+		' Error 5 is tested before StepError, so it takes this branch for any guarded step except
+		' reading the settings file.
+		If Err.Number = 5 And StepError <> 2 Then
 			Beep()
 			sStart = "THERE IS A PROBLEM: DRABEMEX CANNOT CREATE/ACCESS THE FOLDERS WHERE IT STORES DATA!"
 			MessageTitle = "Does the antivirus prevent the creation of folders?"
