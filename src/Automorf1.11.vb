@@ -315,6 +315,7 @@ Partial Public Module Automorf1
         FileSpec = PathSetupMyProgram & "\" & NomeFileSettingsDriveDatiElaborazioniColore
 
         FileOpen(MyFileNum, FileSpec, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
+        Try
         ReadFileCommonHeader(MyFileNum)
 
         MyStr = MyGet(MyFileNum)
@@ -398,7 +399,9 @@ Partial Public Module Automorf1
         MyStr = MyGet(MyFileNum)
         RGBSumBrownNewA = MyVal(MyStr)
 
-        FileClose(MyFileNum)
+        Finally
+            FileClose(MyFileNum)
+        End Try
 
         ' The brown RGB-sum cutoff is refreshed from the loaded default-brown value, so it follows
         ' whatever the file contained.
