@@ -587,6 +587,7 @@ ErrorHandler:
         Exit Function
 ErrorHandler:
         ' Any failure returns 1; bytes already written stay in the file.
+        If NumFil <> 0 Then FileClose(NumFil)
         WriteGraphicsFilePostHeader = 1
         Exit Function
     End Function
@@ -627,6 +628,7 @@ ErrorHandler:
             ClearNote = 2
             Exit Function
         End If
+        If NumFil <> 0 Then FileClose(NumFil)
         ClearNote = 1
         Exit Function
 
@@ -666,6 +668,7 @@ ErrorHandler:
         Exit Function
 
 ErrorHandler:
+        If NumFil <> 0 Then FileClose(NumFil)
         CheckNote = 0
         Exit Function
 
