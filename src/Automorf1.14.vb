@@ -138,6 +138,7 @@ DecodificaStringaCalibrazioneErr:
         If sk1 Is Nothing Then
             Return False
         Else
+            sk1.Close()
             Return True
         End If
 ' Any registry exception is reported as not installed.
@@ -161,7 +162,20 @@ InizializzaOutputExcelErr:
         Reset()
         TestoMessaggio = UCase(ErrorToString(Err.Number)) & " (Excel_1)"
         rit = DisplayMessaggio(TestoMessaggio, 0)
+        ChiudiExcel()
         End
+    End Sub
+
+    ''' <summary>
+    ''' Quits a running Excel without a save prompt, so an error that ends the program leaves no
+    ''' hidden Excel behind.
+    ''' </summary>
+    Sub ChiudiExcel()
+        If FlagPresenzaInstallazioneExcel = True AndAlso oExcel IsNot Nothing Then
+            oExcel.DisplayAlerts = False
+            oExcel.Quit()
+            oExcel = Nothing
+        End If
     End Sub
 
     Sub InserisciCellaExcel(ByVal Colonna As Integer, ByVal Riga As Integer, ByVal Dato As String, ByVal FormatoDato As Byte)
@@ -208,6 +222,7 @@ InserisciCellaExcelErr:
         Reset()
         TestoMessaggio = UCase(ErrorToString(Err.Number)) & " " & Str(Rit7) & " (Excel_2)"
         rit = DisplayMessaggio(TestoMessaggio, 0)
+        ChiudiExcel()
         End
     End Sub
 
@@ -226,6 +241,7 @@ ImpostaRigaBoldExcelErr:
         Reset()
         TestoMessaggio = UCase(ErrorToString(Err.Number)) & " (Excel_3)"
         rit = DisplayMessaggio(TestoMessaggio, 0)
+        ChiudiExcel()
         End
     End Sub
 
@@ -266,6 +282,7 @@ FormattazioneFinaleWorksheetErr:
         Reset()
         TestoMessaggio = UCase(ErrorToString(Err.Number)) & " (Excel_AF)"
         rit = DisplayMessaggio(TestoMessaggio, 0)
+        ChiudiExcel()
         End
     End Sub
 
@@ -290,9 +307,9 @@ FormattazioneFinaleWorksheetErr:
             Next
             FileClose(FH)
         Else
-            oBook.SaveAs(NomeFile)
-            ' Alerts are turned off after SaveAs so Quit does not stop on a save prompt.
+            ' Alerts are turned off before SaveAs so neither SaveAs nor Quit stops on a prompt.
             oExcel.DisplayAlerts = False
+            oBook.SaveAs(NomeFile)
             oExcel.Quit()
             oExcel = Nothing
         End If
@@ -301,6 +318,7 @@ SalvaFileExcelErr:
         Reset()
         TestoMessaggio = UCase(ErrorToString(Err.Number)) & " (Excel_4)"
         rit = DisplayMessaggio(TestoMessaggio, 0)
+        ChiudiExcel()
         End
     End Sub
 
