@@ -695,6 +695,9 @@ ErrorExit:
                 End If
             Next
         Next
+        glLoc.Dispose()
+        bmLoc.Dispose()
+        myBrush.Dispose()
 
     End Sub
 
