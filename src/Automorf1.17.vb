@@ -29,7 +29,7 @@ End Function
     ''' </summary>
     Public Sub AggiornamentoGeneraleAreaRettangoli(ByRef bit As Bitmap)
         Dim coloreLoc, LocColore As Color
-        Dim LocalBitmap As Bitmap
+        Dim LocalBitmap, MyHalfBitmap As Bitmap
         Dim IsColore, LocPixRed As Byte
         Dim RisArea, ArrayPixPur As Double
 
@@ -69,12 +69,12 @@ End Function
                     ' below still reads it.
                     If ArrayNumeroLinfocitiRettangoloGlob(Indice) = -1 Then Continue For
 
-                    LocPixX1 = CInt(ArrayX1Glob(Indice))
-                    LocPixY1 = CInt(ArrayY1Glob(Indice))
-                    LocPixX2 = CInt(ArrayX2Glob(Indice))
-                    LocPixY2 = CInt(ArrayY2Glob(Indice))
+                    LocPixX1 = Math.Min(CInt(ArrayX1Glob(Indice)), CInt(ArrayX2Glob(Indice)))
+                    LocPixY1 = Math.Min(CInt(ArrayY1Glob(Indice)), CInt(ArrayY2Glob(Indice)))
+                    LocPixX2 = Math.Max(CInt(ArrayX1Glob(Indice)), CInt(ArrayX2Glob(Indice)))
+                    LocPixY2 = Math.Max(CInt(ArrayY1Glob(Indice)), CInt(ArrayY2Glob(Indice)))
 
-                    ' The origin is always the first corner, and width and height are absolute
+                    ' The origin is always the upper-left corner, and width and height are absolute
                     ' differences: X1 10, X2 50 gives width 40. Clone raises an error if the
                     ' rectangle leaves the bitmap, which goes to MyTrap.
                     Dim MyRectangle As Rectangle =
@@ -130,7 +130,6 @@ End Function
                                           LocBitmapWidth,
                                           LocBitmapHeight)
 
-                        Dim MyHalfBitmap As Bitmap
                         ' CommonUpdateRegioni works on this full copy. Its pixels then replace the
                         ' rectangle in bit: local (3,4) in a rectangle at (100,50) lands on
                         ' (103,54).
@@ -163,7 +162,9 @@ End Function
                             MyHalfBitmap.Dispose()
                             RisArea = OttieniAreaTotaleLinfocitiIdentificati()
                         End If
+                        MyHalfBitmap.Dispose()
                     End If
+                    LocalBitmap.Dispose()
                     TotalAreaGlob(Indice) = RisArea
                 Next Indice
         End Select
@@ -212,6 +213,8 @@ End Function
 ' and then ends the whole program.
 MyTrap:
         NumeroRigheContaRegioniGlob = NumeroLinfocitiRettangoloLOC
+        If LocalBitmap IsNot Nothing Then LocalBitmap.Dispose()
+        If MyHalfBitmap IsNot Nothing Then MyHalfBitmap.Dispose()
         If Err.Number = 5 Then
             SalvaFileAreeLinfocitarie(FlagAnalysisType)
             MsgFormMessage = "WARNING: INCOMPLETE OPERATION"
@@ -409,6 +412,7 @@ MyTrap:
         BitmapConSoglia = Bit
         MyBrushBLACK.Dispose()
         MyBrushBLU.Dispose()
+        MyGraphics.Dispose()
         SpessoreLineaProfili = 3
         System.Windows.Forms.Application.DoEvents()
         Exit Sub
