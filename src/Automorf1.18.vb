@@ -502,6 +502,7 @@ Partial Module Automorf1
                 End If
                 Exit Sub
         End Select
+        FileClose(NumFil)
         Exit Sub
 
 GestioneErrore:
