@@ -375,6 +375,7 @@ Partial Public Module Automorf1
                         FlagFoundLoc = 1
                         ArrayYOggetto(contaRegioneLoc, contaPunto1Loc) = 32767
                         ArrayYOggetto(contaRegioneLoc, contaPunto2Loc) = 32767
+                        Exit For
                     End If
                 Next
             Next
@@ -503,7 +504,8 @@ Partial Public Module Automorf1
 
         ' The name runs from character 13 up to the first "-" at or after it. Example: if the
         ' characters from 13 on read "Ag-Tilt.5.tiff", "AG" is compared. Without such a "-" the
-        ' length is negative and Mid throws.
+        ' result is 0.
+        If InStr(13, NomeFileInInput, "-", CompareMethod.Text) = 0 Then Exit Function
         NomeAnticorpoInFileLoc = UCase(Mid(NomeFileInInput, 13, InStr(13, NomeFileInInput, "-", CompareMethod.Text) - 13))
 
         For contaAnticorpoLoc = 1 To 6
