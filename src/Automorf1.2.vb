@@ -192,7 +192,7 @@ Partial Public Module Automorf1
     Public Const MB_SYSTEMMODAL As Integer = &H1000
     Public Const MB_TASKMODAL As Integer = &H2000
     Public Const MB_NOFOCUS As Integer = &H8000
-    Public Const MB_SETFOREGROUND As Integer = &H100000
+    Public Const MB_SETFOREGROUND As Integer = &H10000
     Public Const MB_DEFAULT_DESKTOP_ONLY As Integer = &H20000
 
     ''' <summary>
