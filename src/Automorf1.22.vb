@@ -733,7 +733,7 @@ error_delete:
                         I = K1 + 1
                     End If
 
-                    If Result = 4 Then
+                    If Result = 4 AndAlso K1 <> 0 Then
                         Dim Temp As Integer
                         Temp = K1 - 1
                         RootString = MyLeft(InputFile, Temp)
@@ -775,7 +775,7 @@ error_delete:
 
                     ' Here the root ends before the 3rd "-", so the same input gives "a-b-c-f."
                     ' followed by Ext2GlobalString.
-                    If Result = 3 Then
+                    If Result = 3 AndAlso K1 <> 0 Then
                         Dim Temp As Integer
                         Temp = K1 - 1
                         RootString = MyLeft(InputFile, Temp)
