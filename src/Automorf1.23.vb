@@ -7,6 +7,7 @@ Imports System.Runtime.InteropServices
 Imports VB = Microsoft.VisualBasic
 Imports System.Reflection
 Imports System.Drawing.Drawing2D
+Imports System.Globalization
 
 Partial Public Module Automorf1
 
@@ -78,8 +79,7 @@ Partial Public Module Automorf1
                         ' which is above 5, so it becomes 2.68. "2.125" keeps "5", which equals 5,
                         ' so it stays 2.12.
                         Case Is > DenominatoreAux
-                            ResultSng = MyVal(ResultStr) + 0.01
-                            ResultStr = Trim(Str(ResultSng))
+                            ResultStr = (CDec(MyVal(ResultStr)) + 0.01D * Sign(ResultAux)).ToString("#.00", CultureInfo.InvariantCulture)
 
                     End Select
 
@@ -88,7 +88,7 @@ Partial Public Module Automorf1
         End If
 
         ' Adding 0.01 can carry into a whole number. For example, "2.996" becomes 2.99 + 0.01 = 3,
-        ' and Str drops the point, so ".00" is put back.
+        ' which is formatted as "3.00". A result with no point would get ".00" put back.
         P1 = InStr(ResultStr, CaratterePunto, CompareMethod.Text)
 
         If P1 = 0 Then
@@ -148,12 +148,15 @@ Errore:
             Select Case LenAux
 
                 Case 1
-                    ResultStr = NumeroInput & "0"
+                    ResultStr = NumeroInput & "00"
 
                 Case 2
+                    ResultStr = NumeroInput & "0"
+
+                Case 3
                     ResultStr = NumeroInput
 
-                Case Is > 2
+                Case Is > 3
                     ' Keeps the point plus three digits. The rest is compared below with half its
                     ' scale.
                     ResultStr = MyLeft(NumeroInput, Len(NumeroInput) - (LenAux - 3))
@@ -166,8 +169,7 @@ Errore:
                         Case = DenominatoreAux
 
                         Case Is > DenominatoreAux
-                            ResultSng = MyVal(ResultStr) + 0.01
-                            ResultStr = Trim(Str(ResultSng))
+                            ResultStr = (CDec(MyVal(ResultStr)) + 0.001D).ToString("#.000", CultureInfo.InvariantCulture)
 
                     End Select
 
@@ -212,8 +214,8 @@ Errore:
 
         ' The Mid statement overwrites one character in place, so the length and all other
         ' characters are kept.
-        For Contatore = 1 To Len(StringaInput)
-            If Mid(StringaInput, Contatore, 1) = CarattereVirgola Then
+        For Contatore = 1 To Len(OutputString)
+            If Mid(OutputString, Contatore, 1) = CarattereVirgola Then
                 Mid(OutputString, Contatore, 1) = CaratterePunto
             End If
         Next Contatore
@@ -695,6 +697,7 @@ Errore:
 
         FormIstogramma = New MyHistogramHueForm
         FormIstogramma.ShowDialog()
+        FormIstogramma.Dispose()
 
     End Sub
 
@@ -776,6 +779,7 @@ Errore:
             Dim FormInput As MyInputBox
             FormInput = New MyInputBox
             FormInput.ShowDialog()
+            FormInput.Dispose()
             FromFormQuestion = Trim(MIBOutputValue)
 
             ' Blank input cancels and keeps the previous width.
