@@ -161,6 +161,8 @@ Partial Public Module Automorf1
         GraphObjB.DrawImage(InputBitmap,
                    New Rectangle(0, 0, grBitmap.Width, grBitmap.Height),
                    0, 0, InputBitmap.Width, InputBitmap.Height, GraphicsUnit.Pixel, Attributi)
+        GraphObjB.Dispose()
+        Attributi.Dispose()
         Return grBitmap
 ' Any error shows the message and End then terminates the whole application, so nothing reaches
 ' the caller.
@@ -191,6 +193,8 @@ Errore:
         GraphObj2.DrawImage(grBitmap,
                    New Rectangle(0, 0, grBitmap.Width, grBitmap.Height),
                    0, 0, grBitmap.Width, grBitmap.Height, GraphicsUnit.Pixel, Attributes)
+        GraphObj2.Dispose()
+        Attributes.Dispose()
         Return grBitmap
 Errore:
         TestoMessaggio = ErrorToString(Err.Number) & " (ChangeImageColors)"
