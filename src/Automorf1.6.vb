@@ -309,6 +309,7 @@ ErrorHandler:
                         PuntiDaAggiungere = PuntiDaAggiungere + 1
                         CoordinataAggiunta(Mn, Li) = InizioNuovoAsseA
                         CoordinataAggiunta(Nq, Li) = Vrs
+                        Vrs = Vrs + 1
                     Next K
                 End If
                 VecchiaAggiunta = InizioNuovoAsseB
@@ -365,6 +366,7 @@ ErrorHandler:
                         PuntiDaAggiungere = PuntiDaAggiungere + 1
                         CoordinataAggiunta(Mn, Li) = InizioNuovoAsseA
                         CoordinataAggiunta(Nq, Li) = Vrs
+                        Vrs = Vrs + 1
                     Next K
                 End If
                 VecchiaAggiunta = InizioNuovoAsseB
