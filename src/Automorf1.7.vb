@@ -866,6 +866,7 @@ Gestore:
             ReDim ArrayLimitanteGlob(TestNum)
             ' Values are stored at 1..TestNum; index 0 stays 0.
             For K = 1 To TestNum
+                If EOF(fLocal) Then Exit For
                 At = LineInput(fLocal)
                 ArrayLimitanteGlob(K) = MyVal(At)
             Next
