@@ -292,14 +292,16 @@ Partial Module Automorf1
         ' Min gives PixelMinAssoluto. Example: Min -50, Max 450, range 0..255 and a sum of 200
         ' give 250*255/500 = 127.5, which CType rounds to even, 128.
         N_My_Max = Max * PixelMinAssoluto - Min * PixelMaxAssoluto
-        For R = 0 To LarghezzaImmagineLoc - RaggioKernel
-            For d = 0 To AltezzaImmagineLoc - RaggioKernel
-                c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
-                If c < 0 Then c = 0
-                If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
-                MatriceOriginaleRed(R + Da, d + Da) = CType(c, Byte)
-            Next d
-        Next R
+        If D_Max_Min <> 0 Then
+            For R = 0 To LarghezzaImmagineLoc - RaggioKernel
+                For d = 0 To AltezzaImmagineLoc - RaggioKernel
+                    c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
+                    If c < 0 Then c = 0
+                    If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
+                    MatriceOriginaleRed(R + Da, d + Da) = CType(c, Byte)
+                Next d
+            Next R
+        End If
 
 
         ' Eseguo lo sharpening per GREEN
@@ -326,14 +328,16 @@ Partial Module Automorf1
         D_Max_Min = Max - Min
         D_Pixel = PixelMaxAssoluto - PixelMinAssoluto
         N_My_Max = Max * PixelMinAssoluto - Min * PixelMaxAssoluto
-        For R = 0 To LarghezzaImmagineLoc - RaggioKernel
-            For d = 0 To AltezzaImmagineLoc - RaggioKernel
-                c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
-                If c < 0 Then c = 0
-                If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
-                MatriceOriginaleGreen(R + Da, d + Da) = CType(c, Byte)
-            Next d
-        Next R
+        If D_Max_Min <> 0 Then
+            For R = 0 To LarghezzaImmagineLoc - RaggioKernel
+                For d = 0 To AltezzaImmagineLoc - RaggioKernel
+                    c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
+                    If c < 0 Then c = 0
+                    If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
+                    MatriceOriginaleGreen(R + Da, d + Da) = CType(c, Byte)
+                Next d
+            Next R
+        End If
 
         ' Eseguo lo sharpening per BLUE
         Min = 100000000.0!
@@ -357,14 +361,16 @@ Partial Module Automorf1
         D_Max_Min = Max - Min
         D_Pixel = PixelMaxAssoluto - PixelMinAssoluto
         N_My_Max = Max * PixelMinAssoluto - Min * PixelMaxAssoluto
-        For R = 0 To LarghezzaImmagineLoc - RaggioKernel
-            For d = 0 To AltezzaImmagineLoc - RaggioKernel
-                c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
-                If c < 0 Then c = 0
-                If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
-                MatriceOriginaleBlue(R + Da, d + Da) = CType(c, Byte)
-            Next d
-        Next R
+        If D_Max_Min <> 0 Then
+            For R = 0 To LarghezzaImmagineLoc - RaggioKernel
+                For d = 0 To AltezzaImmagineLoc - RaggioKernel
+                    c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
+                    If c < 0 Then c = 0
+                    If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
+                    MatriceOriginaleBlue(R + Da, d + Da) = CType(c, Byte)
+                Next d
+            Next R
+        End If
 
         Cursor.Current = Cursors.Default
         Application.DoEvents()
@@ -452,8 +458,8 @@ Partial Module Automorf1
             Next H
         Next W
 
-        For W = 0 To LarghezzaImmagineLoc - 1
-            For H = 0 To AltezzaImmagineLoc - 1
+        For W = 0 To Math.Min(LarghezzaImmagineLoc - 1, LarghezzaImmagineLoc - Incutaneo)
+            For H = 0 To Math.Min(AltezzaImmagineLoc - 1, AltezzaImmagineLoc - Incutaneo)
                 MatriceOriginaleRed(W, H) = dBMap(W, H).R
                 MatriceOriginaleGreen(W, H) = dBMap(W, H).G
                 MatriceOriginaleBlue(W, H) = dBMap(W, H).B
