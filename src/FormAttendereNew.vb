@@ -56,8 +56,10 @@ Public Class FormAttendereNew
                 Label1.TextAlign = ContentAlignment.TopLeft
                 Label1.Text = Trim(TestoDaVisualizzare)
                 ' MeasureString returns a Single, and assigning it to an Integer rounds it.
-                Width_In_Pixel = Label1.CreateGraphics().MeasureString(TestoDaVisualizzare, Label1.Font).Width
-                Height_In_Pixel = Label1.CreateGraphics().MeasureString(TestoDaVisualizzare, Label1.Font).Height
+                Using g As System.Drawing.Graphics = Label1.CreateGraphics()
+                    Width_In_Pixel = g.MeasureString(TestoDaVisualizzare, Label1.Font).Width
+                    Height_In_Pixel = g.MeasureString(TestoDaVisualizzare, Label1.Font).Height
+                End Using
                 ' This leaves a 30 px margin each side. For example, text 300 px wide gives a 360
                 ' px form and Label1.Left = 180 - 150 = 30.
                 Me.Width = 30 + Width_In_Pixel + 30
@@ -81,8 +83,10 @@ Public Class FormAttendereNew
                 Label1.AutoSize = True
                 Label1.TextAlign = ContentAlignment.TopLeft
                 Label1.Text = Trim(TestoDaVisualizzare)
-                Width_In_Pixel = Label1.CreateGraphics().MeasureString(TestoDaVisualizzare, Label1.Font).Width
-                Height_In_Pixel = Label1.CreateGraphics().MeasureString(TestoDaVisualizzare, Label1.Font).Height
+                Using g As System.Drawing.Graphics = Label1.CreateGraphics()
+                    Width_In_Pixel = g.MeasureString(TestoDaVisualizzare, Label1.Font).Width
+                    Height_In_Pixel = g.MeasureString(TestoDaVisualizzare, Label1.Font).Height
+                End Using
                 ' The extra 85 px on the right, combined with the -32 shift below, leaves free
                 ' space right of the text. For example, W = 300 gives Width 415 and Left = 208 -
                 ' 150 - 32 = 26, leaving an 89 px right margin.
@@ -106,8 +110,10 @@ Public Class FormAttendereNew
                 Label1.AutoSize = True
                 Label1.TextAlign = ContentAlignment.TopLeft
                 Label1.Text = Trim(TestoDaVisualizzare)
-                Width_In_Pixel = Label1.CreateGraphics().MeasureString(TestoDaVisualizzare, Label1.Font).Width
-                Height_In_Pixel = Label1.CreateGraphics().MeasureString(TestoDaVisualizzare, Label1.Font).Height
+                Using g As System.Drawing.Graphics = Label1.CreateGraphics()
+                    Width_In_Pixel = g.MeasureString(TestoDaVisualizzare, Label1.Font).Width
+                    Height_In_Pixel = g.MeasureString(TestoDaVisualizzare, Label1.Font).Height
+                End Using
                 Me.Width = 30 + Width_In_Pixel + 30
                 Me.Height = 30 + Height_In_Pixel + 34
                 Label1.Width = Width_In_Pixel
