@@ -396,6 +396,7 @@ Partial Public Class FormAutoCount
 
         Dim ColorPickup As New FormDisplayColorMask()
         ColorPickup.ShowDialog()
+        ColorPickup.Dispose()
 
         ' 0 leaves without changes. 99999 rebuilds the current layer with ColorAttivo = 1 and
         ' deletes no mask. Any other value is passed to CancellaUnaMaschera as the mask to delete.
@@ -592,6 +593,7 @@ Partial Public Class FormAutoCount
         ' ShowDialog blocks until the histogram window closes, then focus returns to the image.
         Dim MyHistogramForm As New MyHistogramForm()
         MyHistogramForm.ShowDialog()
+        MyHistogramForm.Dispose()
         ImmagineFormAutoCount.Focus()
 
     End Sub
