@@ -17,6 +17,7 @@ Partial Public Class FormAutoCount
             Automorf1.MIBDefValue = Str(Automorf1.NumeroPaginaAttiva)
             With New MyInputBox
                 .ShowDialog()
+                .Dispose()
             End With
             Automorf1.At = Automorf1.MIBOutputValue
             ' An empty reply cancels the dialog. A number out of range beeps and leaves the
@@ -77,6 +78,7 @@ Partial Public Class FormAutoCount
         Visible = False
         FormSliderLoc = New FormSlider
         FormSliderLoc.ShowDialog()
+        FormSliderLoc.Dispose()
         Visible = True
 
         ' Only flag 1 applies and saves the new size. Flag 0 and any other value leave the size
@@ -630,9 +632,9 @@ Partial Public Class FormAutoCount
         Dim Zoom1 As Integer
 
         DimZoomSquareLoc = Automorf1.ZoomSourceAreaSide
-        ' Integer assignment rounds the division result, so an odd side such as 21 gives a half of
-        ' 10 (banker's rounding of 10.5), and the window below spans 20 pixels, not 21.
-        DimZoomSemiSquareLoc = Automorf1.ZoomSourceAreaSide / 2
+        ' Integer division truncates, so an odd side such as 21 gives a half of 10, and the window
+        ' below spans 20 pixels, not 21.
+        DimZoomSemiSquareLoc = Automorf1.ZoomSourceAreaSide \ 2
         Zoom1 = DimZoomSemiSquareLoc - 1
 
         Automorf1.DisplayBitmapBase = New Bitmap(DimZoomSquareLoc, DimZoomSquareLoc, Imaging.PixelFormat.Format24bppRgb)
