@@ -85,13 +85,13 @@ Partial Public Class FormAutoCount
             Left = X / ModeZoom
             Top = Y / ModeZoom
 
-            ' Keeps Left-Diff1 to Left+Diff1 within 0..XIngrand-1, the magnifier's width. Any
+            ' Keeps Left-Diff1 to Left+Diff1 within 0..Width-1 of DisplayBitmapBase. Any
             ' GetPixel outside DisplayBitmapBase raises an error handled at CheckInputErr.
             If Left - Diff1 < 0 Then Left = Diff1
-            If Left + Diff1 > XIngrand - 1 Then Left = XIngrand - (Diff1 + 1)
+            If Left + Diff1 > Automorf1.DisplayBitmapBase.Width - 1 Then Left = Automorf1.DisplayBitmapBase.Width - (Diff1 + 1)
 
             If Top - Diff1 < 0 Then Top = Diff1
-            If Top + Diff1 > YingrandImm - 1 Then Top = YingrandImm - (Diff1 + 1)
+            If Top + Diff1 > Automorf1.DisplayBitmapBase.Height - 1 Then Top = Automorf1.DisplayBitmapBase.Height - (Diff1 + 1)
 
             NumeroPixelSelezionati = 0
             SommaRed = 0
@@ -200,6 +200,8 @@ Partial Public Class FormAutoCount
             '---------------------------------------------------------------------------------------------------------Disegna quadrato blue
             RedBarsImage = IngrandimentoBase.CreateGraphics
             RedBarsImage.DrawRectangle(mypen, rect)
+            RedBarsImage.Dispose()
+            mypen.Dispose()
 
             ' Rejected samples jump to SkipOtherSelection3, which repaints the square light grey
             ' and then pauses.
@@ -388,6 +390,8 @@ SkipOtherSelection3:
         '---------------------------------------------------------------------------------------------------------Disegna quadrato blue
         RedBarsImage = IngrandimentoBase.CreateGraphics
         RedBarsImage.DrawRectangle(mypen, rect)
+        RedBarsImage.Dispose()
+        mypen.Dispose()
 
 SkipOtherSelection4:
         System.Windows.Forms.Application.DoEvents()
@@ -916,6 +920,7 @@ CheckInputErr:
 
         myfrmsceltamodificacolori = New FormSceltaModificaColori
         myfrmsceltamodificacolori.ShowDialog()
+        myfrmsceltamodificacolori.Dispose()
 
 
         If FlagAdministratorEnabled_2 And FlagAnalysisType = 0 Then
@@ -925,6 +930,7 @@ CheckInputErr:
             Dim MyMyInputBox As MyInputBox = New MyInputBox
             MyMyInputBox.ShowDialog()
             At = MIBOutputValue
+            MyMyInputBox.Dispose()
 
             ' Empty input keeps the current cut-off. Otherwise both the default and the current
             ' cut-off take the new value.
