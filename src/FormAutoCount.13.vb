@@ -499,6 +499,8 @@ FineRicerca1:
             If Automorf1.NumeroVersioneCommonHeader = 0 Then
                 Automorf1.AreaLinfocitariaTotaleVideataAttiva = 0
                 Automorf1.NumeroLinfocitiMisuratiVideataAttiva = 0
+                TotalArea1 = 0
+                NumeroBlob1 = 0
                 FlagFileAperto = 0
             Else
                 FlagFileAperto = 1
@@ -698,8 +700,12 @@ DiagnosticError1:
                 Exit For
             End If
         Next
-        ' The global band always uses the Manual totals, whatever AnalysisTypeLoc is.
-        AreaEffettivaMediaLinfocitiGlobale = Automorf1.AreaLinfocitariaTotaleGlobaleManual / Automorf1.NumeroLinfocitiMisuratiGlobaliManual
+        ' The global band uses the Auto totals for type 0 and the Manual totals otherwise.
+        If AnalysisTypeLoc = 0 Then
+            AreaEffettivaMediaLinfocitiGlobale = Automorf1.AreaLinfocitariaTotaleGlobaleAuto / Automorf1.NumeroLinfocitiMisuratiGlobaliAuto
+        Else
+            AreaEffettivaMediaLinfocitiGlobale = Automorf1.AreaLinfocitariaTotaleGlobaleManual / Automorf1.NumeroLinfocitiMisuratiGlobaliManual
+        End If
         For J = 4 To 0 Step -1
             If AreaEffettivaMediaLinfocitiGlobale >= AreaMinloc(J) Then
                 Automorf1.FlagAutoOutOfRangeGlobal = J
