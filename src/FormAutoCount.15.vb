@@ -180,6 +180,8 @@ Passaggio:
 					If Automorf1.RedBiancoManuale <> -1 Then
 						Automorf1.EseguiBilanciamentoBianco(Automorf1.LarghezzaImmagineFormAutoCount, Automorf1.AltezzaImmagineFormAutoCount, Automorf1.RedBiancoManuale, Automorf1.GreenBiancoManuale, Automorf1.BlueBiancoManuale)
 						Automorf1.CorrezioneBiancoRed = Automorf1.RedBiancoManuale
+						Automorf1.CorrezioneBiancoGreen = Automorf1.GreenBiancoManuale
+						Automorf1.CorrezioneBiancoBlue = Automorf1.BlueBiancoManuale
 					Else
 						
 					End If
@@ -210,7 +212,6 @@ Passaggio:
 			Case 255
 				FlagToggleShowMask = False
 				Dim ImmagineDaTrasformare As New System.Drawing.Bitmap(Automorf1.BitmapWidth, Automorf1.BitmapHeight)
-				Dim g As Graphics = Graphics.FromImage(ImmagineDaTrasformare)
 				MatricePerVerifica = Automorf1.MatriceOriginale
 				ColoreTemporaneo = Automorf1.ColoreAreeTrueColor
 				For x = 0 To Automorf1.BitmapWidth - 1
@@ -238,7 +239,6 @@ Passaggio:
 			Case Is = 0 'pixelnegativi automatici - MASK 1
 				FlagToggleShowMask = True
 				Dim ImmagineDaTrasformare As New System.Drawing.Bitmap(Automorf1.BitmapWidth, Automorf1.BitmapHeight)
-				Dim g As Graphics = Graphics.FromImage(ImmagineDaTrasformare)
 				MatricePerVerifica = Automorf1.MatriceOriginale
 				ColoreTemporaneo = Automorf1.ColoreAreeMyMASK
 				Automorf1.StatisticaRGBPixelImmagine(1, Automorf1.BitmapWidth, Automorf1.BitmapHeight, 0, True)
@@ -318,7 +318,7 @@ Passaggio:
 					LimiteTileX(p) = somma + 1
 					LimiteTileXPiuAlto(p) = (somma + 1) + (LarghezzaTile - 1)
 				Next 
-				If LimiteTileXPiuAlto(Automorf1.NumeroTiles) > Automorf1.BitmapWidth - 1 Then
+				If LimiteTileXPiuAlto(Automorf1.NumeroTiles) <> Automorf1.BitmapWidth - 1 Then
 					LimiteTileXPiuAlto(Automorf1.NumeroTiles) = Automorf1.BitmapWidth - 1
 				End If
 				somma = 0
@@ -329,7 +329,7 @@ Passaggio:
 					LimiteTileY(k) = somma + 1
 					LimiteTileYPiuAlto(k) = (somma + 1) + (AltezzaTile - 1)
 				Next 
-				If LimiteTileYPiuAlto(Automorf1.NumeroTiles) > Automorf1.BitmapHeight - 1 Then
+				If LimiteTileYPiuAlto(Automorf1.NumeroTiles) <> Automorf1.BitmapHeight - 1 Then
 					LimiteTileYPiuAlto(Automorf1.NumeroTiles) = Automorf1.BitmapHeight - 1
 				End If
 				
@@ -348,7 +348,7 @@ Passaggio:
 							
 							For y = LimiteTileY(k) To LimiteTileYPiuAlto(k)
 								SommaPixelPerTile(p, k) = SommaPixelPerTile(p, k) + 1
-								If Automorf1.ArrayMaskElaborazioneAutoCount(x, y) = 255 Or Automorf1.ArrayMaskPixelEliminati(x, y) = 1 Then
+								If Automorf1.ArrayMaskElaborazioneAutoCount(x, y) = 255 Or Automorf1.ArrayMaskPixelEliminati(x, y) = 1 Or Automorf1.ArrayMaskAOIGlobal(x, y) = 1 Then
 									SommaPixelDaNonConsiderarePerTile(p, k) = SommaPixelDaNonConsiderarePerTile(p, k) + 1
 								End If
 								Select Case Automorf1.ArrayMaskElaborazioneAutoCount(x, y)
@@ -406,7 +406,7 @@ Passaggio:
 				
 				For p = 1 To Automorf1.NumeroTiles
 					For k = 1 To Automorf1.NumeroTiles
-						' Pixels coded 255 or marked as eliminated are removed from each tile's
+						' Pixels coded 255, inside an excluding AOI or marked as eliminated are removed from each tile's
 						' total, so SommaPixelPerTile becomes the area used for density.
 						SommaPixelPerTile(p, k) = SommaPixelPerTile(p, k) - SommaPixelDaNonConsiderarePerTile(p, k)
 					Next 
@@ -440,7 +440,7 @@ Passaggio:
 							' 320 per mm2.
 							NumeroCellulePositivePerTile = AreaPositivi / Automorf1.AreaDefaultCelluleAutocount
 							
-							Automorf1.DensitàCellulePositiveTile(1, Automorf1.ContatoreTilesElaborati) = NumeroCellulePositivePerTile / AreaAnalisiPerTile 'aggiornato 18-11-2017
+							Automorf1.DensitàCellulePositiveTile(1, Automorf1.ContatoreTilesElaborati) = If(AreaAnalisiPerTile > 0, NumeroCellulePositivePerTile / AreaAnalisiPerTile, 0) 'aggiornato 18-11-2017
 						End If
 					Next 
 				Next 
@@ -519,7 +519,6 @@ Passaggio:
 				End If
 			Case Is = 8 'Aree bianco automatiche : pixel negativi automatici ma con valore della MASK Full Thickness 
 				Dim ImmagineDaTrasformare As New System.Drawing.Bitmap(Automorf1.BitmapWidth, Automorf1.BitmapHeight)
-				Dim g As Graphics = Graphics.FromImage(ImmagineDaTrasformare)
 				MatricePerVerifica = Automorf1.MatriceOriginale
 				ColoreTemporaneo = Automorf1.ColoreAreeMyMASK
 				Automorf1.StatisticaRGBPixelImmagine(1, Automorf1.BitmapWidth, Automorf1.BitmapHeight, 0, True)
@@ -638,9 +637,9 @@ Passaggio:
 				End If
 				
 				' In the batch case with peripheral filtering, the area goes only to
-				' AreaAutoTotEsclusionePerifericaGlobal. This line then reads whatever value
-				' AreaGlobaleMillimetriQuadratiAutocount already holds for the page.
-				CellularDensity = NumeroCellulePositivePerTile / Automorf1.AreaGlobaleMillimetriQuadratiAutocount(0, Automorf1.NumeroPaginaAttiva)
+				' AreaAutoTotEsclusionePerifericaGlobal, so the density is computed from the
+				' area measured in this pass.
+				CellularDensity = NumeroCellulePositivePerTile / (AreaTotalePerTile / 1000000)
 				OperazioniFinaliAutocount(0, ImmagineDaTrasformare)
 				System.Windows.Forms.Application.DoEvents()
 				
