@@ -146,9 +146,9 @@ Partial Public Class FormAutoCount
 					TT = fHeight
 					RR = TT * P
 				ElseIf U > fHeight And W > fWidth Then
-					' When both sides overflow, the choice rests only on W versus U: a taller
-					' image is pinned by width, anything else by height.
-					If W < U Then
+					' When both sides overflow, the side that overflows by the larger ratio is
+					' pinned: width when W / fWidth is at least U / fHeight, else height.
+					If CDbl(W) * fHeight >= CDbl(U) * fWidth Then
 						P = U / W
 						RR = fWidth
 						TT = RR * P
@@ -602,6 +602,7 @@ Partial Public Class FormAutoCount
 		Me.Visible = False
 		sForm = New FormAOI()
 		sForm.ShowDialog()
+		sForm.Dispose()
 		Me.Visible = True
 		
 		' salva dati AOI
