@@ -229,6 +229,7 @@ Partial Public Class FormAutoCount
 Start:
         FormAutocount = New FormSceltaModificaColoriMini
         FormAutocount.ShowDialog()
+        FormAutocount.Dispose()
 
         If FlagUscitaFormSceltaModificaColoriMini = 0 Then
             Exit Sub
