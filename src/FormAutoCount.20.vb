@@ -68,7 +68,9 @@ Partial Public Class FormAutoCount
         If FlagTestImageFile = True Then
             If RettangoloSelezionato = Nothing Then Exit Sub
             e.Graphics.FillRectangle(ColoreSfondo, RettangoloSelezionato)
-            e.Graphics.DrawRectangle(New Pen(ColoreBordoRettangolo), RettangoloSelezionato)
+            Using PennaBordo As New Pen(ColoreBordoRettangolo)
+                e.Graphics.DrawRectangle(PennaBordo, RettangoloSelezionato)
+            End Using
         End If
     End Sub
 
