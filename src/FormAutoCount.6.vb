@@ -289,6 +289,7 @@ Partial Public Class FormAutoCount
                     MatriceBlueTemp(I, J) = ColorPixel.B
                 Next J
             Next I
+            BitmapTemp.Dispose()
         Else
             ' ANALIZZARE VECCHIA IMMAGINE GIA' CARICATA MA SENZA SOGLIA
             MatriceRedTemp = Automorf1.MatriceOriginaleRed
