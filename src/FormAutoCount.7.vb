@@ -294,7 +294,10 @@ Partial Public Class FormAutoCount
             ContatoreRigheExcel += 1
             IndiceColonnaExcel = 1
             TestoCol1 = PrefissoRiga & "No. of positive cells per mm²"
-            TestoCol2 = Trim(Str(ContatoreGlobaleCellulePositiveAutocount(0, i) / AreaGlobaleMillimetriQuadratiAutocount(0, i)))
+            If AreaGlobaleMillimetriQuadratiAutocount(0, i) > 0 Then
+                TestoCol2 = Trim(Str(ContatoreGlobaleCellulePositiveAutocount(0, i) / AreaGlobaleMillimetriQuadratiAutocount(0, i)))
+            Else : TestoCol2 = "0"
+            End If
             InserisciCellaExcel(IndiceColonnaExcel, ContatoreRigheExcel, TestoCol1, 0)
             ImpostaRigaBoldExcel(1, 1, ContatoreRigheExcel)
             IndiceColonnaExcel += 1
