@@ -201,6 +201,7 @@ Fine:
             FileGet(FreeFileNumber, CorrezioneBiancoGreen)
             FileGet(FreeFileNumber, CorrezioneBiancoBlue)
             FileClose(FreeFileNumber)
+            FlagPresenzaDatiBilanciamentoBianco = True
             Button12.Enabled = True
             ColorAttivo = 1
             ConteggiaAreeTrovate(255)
@@ -492,7 +493,7 @@ Fine:
 
         If ContaAOI > 1 Then
             ''''''''''''''''''''''''''''''''''''''''''''''''''
-            If NumeroAOIAzzeranti = 1 Then
+            If NumeroAOIAzzeranti = 1 And PosizioneAOIAzzerante(1) = ContatoreAOICancellati Then
                 PosizioneAOIAzzerante(1) = 0
                 NumeroAOIAzzeranti = 0
             End If
@@ -507,9 +508,9 @@ Fine:
                 For PuntoContatoreAOI = 1 To NumeroAOIAzzeranti
                     If PosizioneAOIAzzerante(PuntoContatoreAOI) = -99 Then
                         PosizioneAOIAzzerante(PuntoContatoreAOI) = PosizioneAOIAzzerante(NumeroAOIAzzeranti)
+                        NumeroAOIAzzeranti = NumeroAOIAzzeranti - 1
                     End If
                 Next PuntoContatoreAOI
-                NumeroAOIAzzeranti = NumeroAOIAzzeranti - 1
             End If
             ''''''''''''''''''''''''''''''''''''''''''''''''''
             For ContatoreCAOI = ContatoreAOICancellati To ContaAOI - 1
@@ -523,6 +524,11 @@ Fine:
             Next ContatoreCAOI
             NumeroPuntiAOI(ContaAOI) = 0
             ContaAOI = ContaAOI - 1
+            For PuntoContatoreAOI = 1 To NumeroAOIAzzeranti
+                If PosizioneAOIAzzerante(PuntoContatoreAOI) > ContatoreAOICancellati Then
+                    PosizioneAOIAzzerante(PuntoContatoreAOI) = PosizioneAOIAzzerante(PuntoContatoreAOI) - 1
+                End If
+            Next PuntoContatoreAOI
         End If
 
 ' The order matters. The Winimage data is updated first, image data is saved without its leading
