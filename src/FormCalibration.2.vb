@@ -778,7 +778,7 @@ Partial Friend Class FormCalibration
 		Automorf1.PosBarraAlta = 0
 		Automorf1.PosBarraBassa = Automorf1.MyBitmapOutput.Height
 		Automorf1.PosBarraDestra = 0
-		Automorf1.PosBarraBassa = Automorf1.MyBitmapOutput.Width
+		Automorf1.PosBarraDestra = Automorf1.MyBitmapOutput.Width
 		Automorf1.TitoloImmagine = NomeImmagineLoc & "  (MAGNIFICATION = " & Automorf1.TextIngrandimento & ")"
 		MyBase.Text = Automorf1.TitoloImmagine
 		
