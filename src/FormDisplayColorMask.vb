@@ -5,6 +5,7 @@ Public Class FormDisplayColorMask
    Dim RedSelezionato As String = ""
    Dim GreenSelezionato As String = ""
    Dim BlueSelezionato As String = ""
+   Dim IndiceSelezionato As Integer = -1
 
    Private Sub FormDisplayColorMask_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -93,6 +94,7 @@ Public Class FormDisplayColorMask
       RedSelezionato = ListView1.SelectedItems(0).SubItems(1).Text
       GreenSelezionato = ListView1.SelectedItems(0).SubItems(2).Text
       BlueSelezionato = ListView1.SelectedItems(0).SubItems(3).Text
+      IndiceSelezionato = ListView1.SelectedItems(0).Index
 
       ' With a single row, neither delete nor average is allowed.
       If ListView1.Items.Count = 1 Then
@@ -135,10 +137,9 @@ Public Class FormDisplayColorMask
          Green2 = ListView1.Items(i).SubItems(2).Text
          Blue2 = ListView1.Items(i).SubItems(3).Text
 
-         ' Rows are matched on the R, G, B text alone, and red is shown without its sign. If two
-         ' masks show the same values, including an adding and a removing mask, the last match
-         ' wins.
-         If Red2 = RedSelezionato And Green2 = GreenSelezionato And Blue2 = BlueSelezionato Then
+         ' Rows are matched on the R, G, B text and on the clicked row, since red is shown without
+         ' its sign and two masks may show the same values.
+         If i = IndiceSelezionato And Red2 = RedSelezionato And Green2 = GreenSelezionato And Blue2 = BlueSelezionato Then
             ' List rows are 0-based and the mask arrays are 1-based, so the index handed back is i
             ' + 1.
             OutputFormDisplayColorMask = i + 1
@@ -157,6 +158,7 @@ Public Class FormDisplayColorMask
       Else
 
          ' After a refusal, delete stays off until another row is clicked.
+         OutputFormDisplayColorMask = 0
          Button2.Enabled = False
          Exit Sub
 
@@ -228,8 +230,7 @@ Public Class FormDisplayColorMask
       For i = 1 To ContaSelezioniColori
 
          ' Masks with positive red and masks with negative red are averaged separately. A red of
-         ' exactly 0 has sign 0, so it matches neither case and is not carried into the rebuilt
-         ' list.
+         ' exactly 0 has sign 0 and is averaged with the removing masks, as the count treats it.
          Select Case Math.Sign(RedColoreSelezionato(i))
 
             Case = 1
@@ -250,7 +251,7 @@ Public Class FormDisplayColorMask
                SommaS = SommaS + S
                SommaL = SommaL + L
 
-            Case = -1
+            Case -1, 0
 
                ContaP2 = ContaP2 + 1
 
