@@ -53,7 +53,7 @@ Public Class FormIngrandimento
     Private NumeroRettangoliMisuratiLoc As Integer
 
     ''' <summary>
-    ''' Indexes 1 to 200 hold measurements. Index 0 is never written, because the count is raised
+    ''' Indexes from 1 up hold measurements. Index 0 is never written, because the count is raised
     ''' before each store.
     ''' </summary>
     Dim ArrayDiametriOrizzontaliLoc() As Single
@@ -224,6 +224,8 @@ Public Class FormIngrandimento
                     g.CopyFromScreen(pos, New Point(0, 0), New Size(1, 1))
 
                     Dim c As Color = b.GetPixel(0, 0)
+                    g.Dispose()
+                    b.Dispose()
                     Dim sRGB As String = c.ToString()
 
                     ' For an unnamed color, ToString gives text such as "Color [A=255, R=10, G=20,
@@ -364,6 +366,20 @@ Public Class FormIngrandimento
                                 ' Incremented before storing, so the first measurement lands at
                                 ' index 1.
                                 NumeroRettangoliMisuratiLoc = NumeroRettangoliMisuratiLoc + 1
+
+                                If NumeroRettangoliMisuratiLoc > UBound(ArrayDiametriOrizzontaliLoc) Then
+                                    Dim NuovoLimiteLoc As Integer = UBound(ArrayDiametriOrizzontaliLoc) * 2
+                                    ReDim Preserve ArrayDiametriOrizzontaliLoc(NuovoLimiteLoc)
+                                    ReDim Preserve ArrayDiametriVerticaliLoc(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaX1(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaX2(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaX3(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaX4(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaY1(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaY2(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaY3(NuovoLimiteLoc)
+                                    ReDim Preserve AccumulaY4(NuovoLimiteLoc)
+                                End If
 
                                 ArrayDiametriOrizzontaliLoc(NumeroRettangoliMisuratiLoc) = DiametroOrizzontaleLoc
                                 ArrayDiametriVerticaliLoc(NumeroRettangoliMisuratiLoc) = DiametroVerticaleLoc
@@ -584,6 +600,8 @@ Public Class FormIngrandimento
 
         g.DrawLine(p, X1 - 4, Y1, X1 + 4, Y1)
         g.DrawLine(p, X1, Y1 - 4, X1, Y1 + 4)
+        p.Dispose()
+        g.Dispose()
 
 
     End Sub
@@ -595,6 +613,8 @@ Public Class FormIngrandimento
         Dim p As New Pen(ColorLoc, 3)
 
         g.DrawLine(p, X1, Y1, X2, Y2)
+        p.Dispose()
+        g.Dispose()
 
 
     End Sub
@@ -781,8 +801,10 @@ Public Class FormIngrandimento
 
             BrushLoc = New SolidBrush(Color.Yellow)
 
-            ImmagineFormImmagineIngrandita.CreateGraphics().FillEllipse(BrushLoc, _
+            Using gLoc As Graphics = ImmagineFormImmagineIngrandita.CreateGraphics()
+                gLoc.FillEllipse(BrushLoc, _
                             New Rectangle(CInt(X_Ellipse), CInt(Y_Ellipse), CInt(Width_Ellipse), CInt(Height_Ellipse)))
+            End Using
 
             BrushLoc.Dispose()
 
