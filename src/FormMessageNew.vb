@@ -138,10 +138,12 @@ LocalError:
         StringaControllo = Automorf1.GetRowsMaxString(Trim(Automorf1.MsgFormMessage))
         ' Width comes from the longest row only. Height on the next lines is one measured row
         ' times the row count, e.g. 15 px × 4 rows = 60 px.
-        LarghezzaTestoLoc = CInt(Label1.CreateGraphics.MeasureString(StringaControllo, Label1.Font).Width)
+        Using GraficaLoc As System.Drawing.Graphics = Label1.CreateGraphics()
+            LarghezzaTestoLoc = CInt(GraficaLoc.MeasureString(StringaControllo, Label1.Font).Width)
 
-        NumeroRigheMessaggioLoc = Automorf1.GetRowsNumber(Automorf1.MsgFormMessage)
-        AltezzaTestoLoc = CInt(Label1.CreateGraphics.MeasureString(StringaControllo, Label1.Font).Height) * NumeroRigheMessaggioLoc
+            NumeroRigheMessaggioLoc = Automorf1.GetRowsNumber(Automorf1.MsgFormMessage)
+            AltezzaTestoLoc = CInt(GraficaLoc.MeasureString(StringaControllo, Label1.Font).Height) * NumeroRigheMessaggioLoc
+        End Using
 
         LarghezzaFormLoc = (NumSpaziTraBordoSinistroeTesto + LarghezzaTestoLoc + NumSpaziTraTestoeBordoDestro)
         AltezzaFormLoc = (NumSpaziTraBordoAltoeTesto + AltezzaTestoLoc + NumSpaziTraTestoeComandi + AltezzaComandiLoc + NumSpaziTraTestoeBordoBasso)
@@ -357,8 +359,10 @@ LocalError:
         Label1.TextAlign = ContentAlignment.TopLeft
         Label1.Text = Trim(MsgLoc)
 
-        LarghezzaTestoLoc = CInt(Label1.CreateGraphics.MeasureString(MsgLoc, Label1.Font).Width)
-        AltezzaTestoLoc = CInt(Label1.CreateGraphics.MeasureString(MsgLoc, Label1.Font).Height)
+        Using GraficaLoc As System.Drawing.Graphics = Label1.CreateGraphics()
+            LarghezzaTestoLoc = CInt(GraficaLoc.MeasureString(MsgLoc, Label1.Font).Width)
+            AltezzaTestoLoc = CInt(GraficaLoc.MeasureString(MsgLoc, Label1.Font).Height)
+        End Using
 
         ' A 30 px margin on each side and 30/34 px above and below, e.g. text 300×20 gives a
         ' 360×84 form.
@@ -410,7 +414,9 @@ LocalError:
         StringaControllo = Automorf1.GetRowsMaxString(Trim(Automorf1.MsgFormMessage))
 
         'Calcola Larghezza Testo Messaggio
-        LarghezzaTestoLoc = CInt(Label1.CreateGraphics.MeasureString(StringaControllo, Label1.Font).Width)
+        Using GraficaLoc As System.Drawing.Graphics = Label1.CreateGraphics()
+            LarghezzaTestoLoc = CInt(GraficaLoc.MeasureString(StringaControllo, Label1.Font).Width)
+        End Using
 
         Dim Spazio_Larghezza_Loc As Integer
 
@@ -421,7 +427,9 @@ LocalError:
         'Calcola Altezza Testo Messaggio
         NumeroRigheMessaggioLoc = Automorf1.GetRowsNumber(Automorf1.MsgFormMessage) + 1
         ' One row more than the message has, for the same reason, applied to height.
-        AltezzaTestoLoc = CInt(Label1.CreateGraphics.MeasureString(StringaControllo, Label1.Font).Height) * NumeroRigheMessaggioLoc
+        Using GraficaLoc As System.Drawing.Graphics = Label1.CreateGraphics()
+            AltezzaTestoLoc = CInt(GraficaLoc.MeasureString(StringaControllo, Label1.Font).Height) * NumeroRigheMessaggioLoc
+        End Using
 
         Label1.Top = NumSpaziTraBordoAltoeTesto
         Label1.Left = NumSpaziTraBordoSinistroeTesto
