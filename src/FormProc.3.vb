@@ -190,7 +190,7 @@ Partial Friend Class FormProc
                 ' IdentificativoProgramma are kept. With a dot and a three-letter extension,
                 ' that is the last character of the base name: in "AAAAAAAAAAA-BB-CC.03M.TIF"
                 ' position Len-4 is "M".
-                If UCase(Mid(X, Len(X) - 4, 1)) <> UCase(IdentificativoProgramma) Then
+                If Len(X) < 5 OrElse UCase(Mid(X, Len(X) - 4, 1)) <> UCase(IdentificativoProgramma) Then
                     WBLenStringApps1 = 1
                 End If
 
@@ -273,7 +273,7 @@ Partial Friend Class FormProc
                 ' NomeFile. The write index never passes the read index, so overwriting in
                 ' place does not lose unread names.
                 LocationPoint = InStr(SomeString, NotaCaseString, vbTextCompare)
-                If LocationPoint <> 0 Then
+                If LocationPoint > 1 Then
                     If Mid(SomeString, LocationPoint - 1, 1) = "-" Then
                         WBNumeroFileAnalizzati = WBNumeroFileAnalizzati + 1
                         NomeFile(WBNumeroFileAnalizzati) = SomeString
@@ -528,6 +528,8 @@ salta11:
                                 ButtonsFormMessage = 11
                                 ApriFormMessage(1)
                                 If ResponseFormMessage = 2 Then
+                                    RipristinaControlli()
+                                    FormAttendereNew.Close()
                                     Me.Close()
                                     FlagForceEnd = True
                                     Exit Sub
@@ -822,9 +824,11 @@ uscita:
                         ' The antibody is read from character 13 up to the next "-". In
                         ' "AAAAAAAAAAA-BB-CC.03M.TIF" this is "BB", and it must equal the
                         ' configured name exactly.
-                        Radice = UCase(Mid(TemporaryString, 13, InStr(13, TemporaryString, "-", vbTextCompare) - 13))
+                        LocationPoint = InStr(13, TemporaryString, "-", vbTextCompare)
+                        Radice = ""
+                        If LocationPoint > 0 Then Radice = UCase(Mid(TemporaryString, 13, LocationPoint - 13))
 
-                        If Radice = Trim(UCase(Antibody(SiteAntibodyCode))) Then
+                        If LocationPoint > 0 AndAlso Radice = Trim(UCase(Antibody(SiteAntibodyCode))) Then
                             Segnocssdb1 = 1
 
                         End If
