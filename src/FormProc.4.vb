@@ -65,8 +65,8 @@ Partial Friend Class FormProc
         End If
 		
 		
-        ' Upper bound on images per case in FileTrovato. The per-image arrays below use slots 1 to
-        ' 99.
+        ' Upper bound on images per case in FileTrovato and in the arrays of names and downsizing
+        ' below.
         NumeroAbMagnification = 550
 		
         ReDim FileTrovato(NumeroMassimoFilesFolder, NumeroAbMagnification)
@@ -76,9 +76,9 @@ Partial Friend Class FormProc
 
 
         ' The second index is the image slot within a case, in the same order as FileTrovato.
-        ReDim NomeFileSequenzaDiElaborazione(NumeroMassimoFilesFolder, 99)
-        ReDim ArrayPercentualeDownsize(NumeroMassimoFilesFolder, 99)
-        ReDim NomeFileImageDataContatoreAutomatico(NumeroMassimoFilesFolder, 99)
+        ReDim NomeFileSequenzaDiElaborazione(NumeroMassimoFilesFolder, NumeroAbMagnification)
+        ReDim ArrayPercentualeDownsize(NumeroMassimoFilesFolder, NumeroAbMagnification)
+        ReDim NomeFileImageDataContatoreAutomatico(NumeroMassimoFilesFolder, NumeroAbMagnification)
 
         ReDim AreaNucleareVideo(NumeroMassimoFilesFolder, 99)
 
