@@ -458,7 +458,7 @@ Gestione_Errore:
 		Dim NomeFileTempo As String = ""
 		Dim FileSenzaEstensione As String = ""
 		Dim LenNomeFile, LenNomeFileSenzaExt, LoopA, LoopB, NumeroTrovati, LoopC As Integer
-		' Only slots 1 to 10 are used, so no more than ten matching files fit.
+		' Slots start at 1; the array grows when more matching files are found.
 		Dim arrayFileTrovato(10) As String
 		Dim NumeroReale As String
 		
@@ -513,6 +513,7 @@ Gestione_Errore:
 					NomeTempo = MyLeft(NomeFile(LoopA), LenNomeFile - (7 + 1))
 					If FileSenzaEstensione = NomeTempo Then
 						NumeroFileTrovati = NumeroFileTrovati + 1
+						If NumeroFileTrovati > UBound(arrayFileTrovato) Then ReDim Preserve arrayFileTrovato(NumeroFileTrovati)
 						arrayFileTrovato(NumeroFileTrovati) = NomeFile(LoopA)
 					End If
 				Next LoopA
@@ -543,6 +544,7 @@ Gestione_Errore:
 				HSArc = Trim(NomeFileSelezionato(1))
 				HS1Arc = PathFilesImmagini & "\" & HSArc 'PROT .VED PER RISCRITTURA COUNTER NUMERICO SEQUENZIALI
 				'DIRETTIVA DI ATTRIBUZIONE PERCORSI FILES-IMMAGINE DENTRO LA MATRICE
+				If NumeroTrovati > UBound(NomeFileImageDataContatoreAutomatico, 2) Then ReDim Preserve NomeFileImageDataContatoreAutomatico(UBound(NomeFileImageDataContatoreAutomatico, 1), NumeroTrovati)
 				For NumeroFileTrovati = 1 To NumeroTrovati
 					NomeFileImageDataContatoreAutomatico(1, NumeroFileTrovati) = PathFilesImmagini & "\" & arrayFileTrovato(NumeroFileTrovati)
 				Next NumeroFileTrovati
@@ -628,9 +630,8 @@ Gestione_Errore:
 					System.Windows.Forms.Application.DoEvents()
 				End If
 			Case Else
-				' This inverts the check marks of the first ContaFileSelezionati rows. That count
-				' comes from the last selection pass, not from the list size.
-				For Loop1 = 1 To ContaFileSelezionati
+				' This inverts the check marks of every row in the list.
+				For Loop1 = 1 To ListView1.Items.Count
 					If ListView1.Items.Item(Loop1 - 1).Checked = True Then
 						ListView1.Items.Item(Loop1 - 1).Checked = False
 					Else
