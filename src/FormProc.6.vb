@@ -217,6 +217,7 @@ Partial Friend Class FormProc
                             For contatore = 1 To NumeroElaborazioniLimitate
                                 itembase = StringaLimitante(contatore)
                                 For xi = 1 To ContatoreRadiceComuneDeiFILE
+                                    itembase = StringaLimitante(contatore)
                                     'inizializzazione casi
                                     NumeroLinfociTotale = 0
                                     AreaTotale = 0.0
