@@ -311,6 +311,7 @@ FileInesistente:
             ' the dialog, skips every remaining case. Temporary files are deleted after each case,
             ' before that flag is tested.
             MyForm.ShowDialog()
+            MyForm.Dispose()
 
             ResetLightAutomorf()
 
