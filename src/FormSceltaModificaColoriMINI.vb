@@ -6,6 +6,10 @@ Public Class FormSceltaModificaColoriMini
     ''' </summary>
     Dim SommaValoriIniziali As Integer
     ''' <summary>
+    ''' The seven values at load, in the same order as the sum.
+    ''' </summary>
+    Dim ValoriIniziali As Integer()
+    ''' <summary>
     ''' Set only by the hue step buttons. It makes Ok report exit code 2 and, when nothing changed,
     ''' show the "same mask" message. Ok clears it.
     ''' </summary>
@@ -74,6 +78,7 @@ Public Class FormSceltaModificaColoriMini
         HScrollBar7.Value = RGBSumBasic
         ' Same weighting as SommaValoriFinali in Button1_Click; both lines must change together.
         SommaValoriIniziali = HueMinSetup * 2 + HueMaxSetup * 3 + SatMinSetup * 4 + SatMaxSetup * 5 + LitMinSetup * 6 + LitMaxSetup * 7 + RGBSumBasic * 8
+        ValoriIniziali = New Integer() {HueMinSetup, HueMaxSetup, SatMinSetup, SatMaxSetup, LitMinSetup, LitMaxSetup, RGBSumBasic}
         ' Chromogen 1 hides Load and Save preset; 0 and 2 show them. Any other value leaves the
         ' designer visibility.
         Select Case FlagCromogeno
@@ -159,8 +164,8 @@ Public Class FormSceltaModificaColoriMini
         Me.Button1_Click(sender, e)
     End Sub
     ''' <summary>
-    ''' Copies the bars into the shared settings and closes. The exit code is 0 when the weighted
-    ''' sum is unchanged, 1 when it changed, and 2 after a hue step.
+    ''' Copies the bars into the shared settings and closes. The exit code is 0 when no value
+    ''' changed, 1 when one did, and 2 after a hue step.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim SommaValoriFinali As Integer
@@ -172,8 +177,8 @@ Public Class FormSceltaModificaColoriMini
         LitMaxSetup = HScrollBar6.Value
         RGBSumBasic = HScrollBar7.Value
         SommaValoriFinali = HueMinSetup * 2 + HueMaxSetup * 3 + SatMinSetup * 4 + SatMaxSetup * 5 + LitMinSetup * 6 + LitMaxSetup * 7 + RGBSumBasic * 8
-        ' Equal sums are treated as "no change" even if individual fields differ.
-        If SommaValoriFinali = SommaValoriIniziali Then 'non ci sono modifiche
+        ' "No change" needs equal sums and every field equal to its value at load.
+        If SommaValoriFinali = SommaValoriIniziali And ValoriIniziali.SequenceEqual(New Integer() {HueMinSetup, HueMaxSetup, SatMinSetup, SatMaxSetup, LitMinSetup, LitMaxSetup, RGBSumBasic}) Then 'non ci sono modifiche
             If FlagRepetitaIuvant = True Then
                 MsgFormMessage = "INFO: THE CURRENT LAYER MASK IS THE SAME AS THE PREVIOUS ONE"
                 ButtonsFormMessage = 1
@@ -240,10 +245,13 @@ Public Class FormSceltaModificaColoriMini
         End If
         HScrollBar1.Value = HMin
         HScrollBar2.Value = HMax
+        HScrollBar1.Value = HMin
         HScrollBar3.Value = SMin
         HScrollBar4.Value = SMax
+        HScrollBar3.Value = SMin
         HScrollBar5.Value = LMin
         HScrollBar6.Value = LMax
+        HScrollBar5.Value = LMin
         HScrollBar7.Value = MyRGBSumBasic
         ' Pending messages are processed so the new bar values are shown before Ok closes the
         ' form.
