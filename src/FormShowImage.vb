@@ -31,5 +31,6 @@ Friend Class FormShowImage
 
     Private Sub FormShowImage_Closed(sender As Object, e As EventArgs) Handles MyBase.Closed
         CtrlPress = False
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
     End Sub
 End Class
