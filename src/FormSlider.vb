@@ -58,6 +58,7 @@ L1:     '---a step successivo la deve fare buona
         Dim Valore As Integer, k As Double
         ' Val reads the leading number, 0 if none: "12ab" gives 12.
         k = Val(StringaTastierino)
+        If k < Integer.MinValue Or k > Integer.MaxValue Then Exit Sub
         Valore = CInt(k)
         ' Out-of-range text stays as typed; the slider keeps its last valid value.
         If Valore < ValMinFormSlider Or Valore > ValMaxFormSlider Then Exit Sub
