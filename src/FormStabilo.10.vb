@@ -118,7 +118,7 @@ Partial Public Class FormStabilo
 
         ' creazione di una copia della zona di working
 
-        Dim RettCopy As New Rectangle(x0, y0, Math.Abs(x1 - x0), Math.Abs(y1 - y0))
+        Dim RettCopy As New Rectangle(x0, y0, Math.Abs(x1 - x0) + 1, Math.Abs(y1 - y0) + 1)
         Dim FMTCopy As System.Drawing.Imaging.PixelFormat = BitmapConSoglia.PixelFormat
         Dim DisplayBitmapPreClone As Bitmap = BitmapConSoglia.Clone(RettCopy, FMTCopy)
         Dim MaxBitMapWidth As Integer = DisplayBitmapPreClone.Width
@@ -171,6 +171,7 @@ Partial Public Class FormStabilo
             MsgFormMessage = "WARNING: NO CELL FOUND"
             ButtonsFormMessage = 1
             ApriFormMessage(1)
+            DisplayBitmapPreClone.Dispose()
 
             FormAtt.Close()
             Application.DoEvents()
@@ -184,7 +185,13 @@ Partial Public Class FormStabilo
         ' DisplayBitmapBase and DisplayBitmapForClone refer to the same Bitmap object, so the
         ' magnifier (SettaBitmapIngrandimento) shows whatever is later drawn into it.
         Dim DisplayBitmapForClone As Bitmap = DisplayBitmapPreClone.Clone(RegRect1, FMTCopy)
+        DisplayBitmapPreClone.Dispose()
+        Dim DisplayBitmapBasePrec As Image = DisplayBitmapBase
         DisplayBitmapBase = DisplayBitmapForClone
+        If DisplayBitmapBasePrec IsNot Nothing Then
+            If IngrandimentoBase.Image Is DisplayBitmapBasePrec Then IngrandimentoBase.Image = DisplayBitmapBase
+            DisplayBitmapBasePrec.Dispose()
+        End If
         ' updatelista regioni, cringione, e copia  con filtraggio-inversione dei colori dei pixel fuori dall'intervallo analitico.
         NumReg = CommonUpdateRegioni(DisplayBitmapForClone, ColoreLinfocitiTrovati)
         ' controllo numero regioni trovate in uscita
