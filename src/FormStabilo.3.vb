@@ -608,6 +608,7 @@ Partial Public Class FormStabilo
                         MIBDefValue = Str(NumeroPaginaAttiva)
                         Dim objMIBform As New MyInputBox()
                         objMIBform.ShowDialog()
+                        objMIBform.Dispose()
                         Replica = MIBOutputValue
                         If Replica = "" Then Exit Select
                         If Val(Replica) < 1 Or Val(Replica) > ContaVideateMisurate Then
