@@ -173,6 +173,7 @@ Partial Public Class FormStabilo
 
                 Next
             Next
+            Bitmap1.Dispose()
         Else
             MatriceRedFinestra = Automorf1.MatriceOriginaleRed
             MatriceGreenFinestra = Automorf1.MatriceOriginaleGreen
