@@ -171,6 +171,7 @@ Partial Public Class FormStabilo
                     Next Ny
                 Next Nx
                 _Label2_1.Text = "0"
+                g.Dispose()
 
                 OperazioniFinaliStabilo(0, NewBitmap)
                 Application.DoEvents()
@@ -289,6 +290,7 @@ Partial Public Class FormStabilo
                 ContatoreGlobaleAreaCellulePositiveAutocount(0, NumeroPaginaAttiva) = AreaPositivaPixel
                 ContatoreGlobaleCellulePositiveAutocount(0, NumeroPaginaAttiva) = ContatoreCelluleTotali
                 AreaGlobaleMillimetriQuadratiAutocount(0, NumeroPaginaAttiva) = AreaTotalePunteggioMicron
+                g.Dispose()
 
 
                 OperazioniFinaliStabilo(0, NewBitmap)
@@ -383,6 +385,13 @@ Partial Public Class FormStabilo
                             End Select
                         Next Ny
                     Next Nx
+                Else
+                    NumeroPixelPositivi = 0
+                    For Nx = 0 To BitmapWidth - 1
+                        For Ny = 0 To BitmapHeight - 1
+                            If ArrayMaskElaborazioneStabilo(Nx, Ny) = 1 Then NumeroPixelPositivi += 1
+                        Next Ny
+                    Next Nx
                 End If
 
                 AreaPositivaPixel = NumeroPixelPositivi * PixelX * PixelY
@@ -422,6 +431,7 @@ Partial Public Class FormStabilo
                 End If
 
                 _Label2_1.Text = ArrotondaADueCifre(Trim(Str(ContatoreCelluleTotali)))
+                g.Dispose()
 
                 If FlagVisualizzazioneAutocount = True Then
                     OperazioniFinaliStabilo(0, NewBitmap)
@@ -525,6 +535,7 @@ Partial Public Class FormStabilo
 
                     ' Sleep blocks the UI thread so each of the five images stays on screen. With
                     ' Millisecondi = 500 the loop lasts at least 2.5 seconds.
+                    g.Dispose()
                     System.Threading.Thread.Sleep(Millisecondi)
                 Next Contatore4
 
@@ -645,6 +656,7 @@ Partial Public Class FormStabilo
                 ContatoreGlobaleAreaCellulePositiveAutocount(Contatore1, NumeroPaginaAttiva) = AreaPositivaPixel
                 ContatoreGlobaleCellulePositiveAutocount(Contatore1, NumeroPaginaAttiva) = ContatoreCelluleTotali
                 AreaGlobaleMillimetriQuadratiAutocount(Contatore1, NumeroPaginaAttiva) = AreaTotalePunteggioPixel / 1000000
+                g.Dispose()
                 _Label2_1.Text = ArrotondaADueCifre(Trim(Str(ContatoreCelluleTotali)))
 
                 OperazioniFinaliStabilo(0, NewBitmap)
