@@ -313,7 +313,7 @@ ErrUscitaFormStabilo:
             MenuItem5.Checked = False
             MenuItem6.Checked = True
 
-            MenuItem14.Visible = False
+            MenuItem14.Enabled = True
             Automorf1.SalvaSetup()
             Automorf1.SaveImageData(0)
 
