@@ -378,6 +378,8 @@ Partial Public Class FormStabilo
         ' VB "/" divides in floating point. Example: 400 / 150 gives 2.667, not 2.
         FattoreIFraLeDueBitmap = ZoomFinalAreaSide / ZoomSourceAreaSide
 
+        If DisplayBitmapBase IsNot Nothing Then DisplayBitmapBase.Dispose()
+        If DisplayBitmapVuota IsNot Nothing Then DisplayBitmapVuota.Dispose()
         DisplayBitmapBase = New System.Drawing.Bitmap(LatoAreaSorgente, LatoAreaSorgente, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         DisplayBitmapVuota = New System.Drawing.Bitmap(LatoAreaSorgente, LatoAreaSorgente, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
 
