@@ -466,6 +466,7 @@ Partial Public Class FormStabilo
         f.Dispose()
         myBrush.Dispose()
         format.Dispose()
+        gr.Dispose()
         'GRAFFA LA SCRITTA SUL BITMAP
 
 
@@ -497,6 +498,7 @@ ChiudiRettangolo:
         System.Windows.Forms.Application.DoEvents()
         System.Windows.Forms.Cursor.Current = Cursors.Default
         ChiudiFormMessage()
+        If FormAttendereLoc IsNot Nothing Then FormAttendereLoc.Close()
         System.Windows.Forms.Application.DoEvents()
         IngrandimentoBase.Invalidate()
         RettangoloSelezionato = Nothing
@@ -517,7 +519,9 @@ ChiudiRettangolo:
         If Not RettangoloSelezionato = Nothing Then
             Gr = eventArgs.Graphics
             Gr.FillRectangle(ColoreSfondo, RettangoloSelezionato)
-            Gr.DrawRectangle(New Pen(ColoreBordoRettangolo), RettangoloSelezionato)
+            Using PenBordo As New Pen(ColoreBordoRettangolo)
+                Gr.DrawRectangle(PenBordo, RettangoloSelezionato)
+            End Using
         End If
 
 
@@ -1036,6 +1040,7 @@ ChiudiRettangolo:
         BitmapConSoglia = Bit
 
         pSelez.Dispose()
+        SGraph.Dispose()
 
         System.Windows.Forms.Application.DoEvents()
 
