@@ -52,7 +52,7 @@ Public Class FormTestImageFileSimpleDisplay
         If LoadH > AltezzaSchermoGlobale Then ScaleH = True
 
         If ScaleW And ScaleH Then
-            If LoadRatio > 1 Then
+            If LoadRatio <= LarghezzaSchermoGlobale / AltezzaSchermoGlobale Then
                 LoadH = AltezzaSchermoGlobale
                 ' Assigning a Double to an Integer rounds to the nearest whole number, with halves
                 ' going to the even neighbour.
