@@ -617,8 +617,8 @@ L0:     IndLoc = 0 ' aggiusta il caso in cui una label sia vuota e la successiva
             StringaSedeCampionamento2 = StringaSedeCampionamento3
             StringaSedeCampionamento3 = ""
         End If
-        If StringaSedeCampionamento4 <> "" And StringaSedeCampionamento2 = "" Then
-            StringaSedeCampionamento2 = StringaSedeCampionamento4
+        If StringaSedeCampionamento4 <> "" And StringaSedeCampionamento3 = "" Then
+            StringaSedeCampionamento3 = StringaSedeCampionamento4
             StringaSedeCampionamento4 = ""
         End If
 
