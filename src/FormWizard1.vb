@@ -97,6 +97,8 @@ Public Class FormWizard1
             Next
         End If
 
+        On Error GoTo L1
+
         '.........copio files (se ci sono)
         If Not FlagElaborazioneAutomaticaOnTheFlyExecuted And NumeroFilesDaEliminare > 0 Then
             Cursor.Current = Cursors.WaitCursor
@@ -125,7 +127,8 @@ Public Class FormWizard1
                     For n As Integer = 1 To NumeroFilesDaEliminare
                         FlagErrore = 2
                         XT = NomeFileTemporaneo(n)
-                        System.IO.File.Delete(PathImmaginiAcquisite & "\" & XT)
+                        ' A file whose copy failed is kept.
+                        If System.IO.File.Exists(PathFilesImmagini & "\" & XT) Then System.IO.File.Delete(PathImmaginiAcquisite & "\" & XT)
                         FlagErrore = 0
                     Next
                 End If
@@ -178,6 +181,7 @@ L1:
         '.................creo frame3
         Dim FormWizard2 As New FormWizard2()
         FormWizard2.ShowDialog()
+        FormWizard2.Dispose()
 
         '.................fine
         Me.Visible = True
@@ -298,9 +302,9 @@ L1:
     Private Sub Checkatore()
 
         FlagDatiIncompleti = False
-        ' The TextChanged handlers have already set TextPrefix from this function, so the checks
-        ' run a second time here.
-        Dim G0 As String = GeneraTitoloProvvisorioCaso()
+        ' The TextChanged handlers have already set TextPrefix from this function, so its text is
+        ' reused here.
+        Dim G0 As String = TextPrefix.Text
         If G0 = "" Then FlagDatiIncompleti = True : Exit Sub
         If Trim(TextAnno.Text) = "" Then FlagDatiIncompleti = True : Exit Sub
         If Trim(TextFlag.Text) = "" Then FlagDatiIncompleti = True : Exit Sub
@@ -388,7 +392,11 @@ L1:
     Private Sub TextFlag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextFlag.TextChanged
 
         Dim XS As String = UCase(TextFlag.Text)
-        If XS = "" Then Exit Sub
+        If XS = "" Then
+            TextPrefix.Text = GeneraTitoloProvvisorioCaso()
+            Checkatore()
+            Exit Sub
+        End If
         ' Assigning Text raises TextChanged again, so this handler re-enters with the truncated
         ' value. The outer call then goes on using only the first character of XS.
         If Len(XS) > 1 Then TextFlag.Text = MyLeft(TextFlag.Text, 1)
@@ -464,6 +472,7 @@ L1:
             Dim FormRipristina As System.Windows.Forms.Form = New FormHistory()
             Me.Visible = False
             FormRipristina.ShowDialog()
+            FormRipristina.Dispose()
             Me.Visible = True
         End If
         '.................fine
