@@ -102,6 +102,7 @@ Public Class FormWizard2
             Me.Visible = False
             Dim myForm As New FormWizard3
             myForm.ShowDialog()
+            myForm.Dispose()
             Me.Close()
         End If
 
@@ -203,6 +204,7 @@ Public Class FormWizard2
             Dim myForm As New FormHistory
             Me.Visible = False
             myForm.ShowDialog()
+            myForm.Dispose()
             Me.Visible = True
         End If
     End Sub
