@@ -32,8 +32,9 @@ Public Class FormWizard3
         Me.Text = TitoloProgrammaLoc
 
         ' Trovo il file numerico con il numero più alto per il case id corrente
-        ReDim FileDaRinominare(NumeroMassimoFilesFolder)
-        ' The array has NumeroMassimoFilesFolder + 1 slots and GetFiles fills them from index 0
+        ReDim FileDaRinominare(Math.Max(NumeroMassimoFilesFolder, My.Computer.FileSystem.GetFiles(PathFilesImmagini).Count))
+        ' The array has at least NumeroMassimoFilesFolder + 1 slots and at least one slot more
+        ' than the number of files, and GetFiles fills them from index 0
         ' with full paths. Unfilled slots stay Nothing, which equals "" in a VB string comparison,
         ' so the loop below stops at the first unused slot and leaves i equal to the number of
         ' files found.
@@ -354,6 +355,7 @@ Public Class FormWizard3
                     Do While True
                         Dim FormWiz4 As FormWizard4 = New FormWizard4()
                         FormWiz4.ShowDialog()
+                        FormWiz4.Dispose()
                         If (FlagForceReloadForm = False) Then
                             Exit Do
                         End If
@@ -589,6 +591,7 @@ Public Class FormWizard3
             ' Visualizzo la form della tabella
             Me.Visible = False
             HistoryForm.ShowDialog()
+            HistoryForm.Dispose()
             Me.Visible = True
         End If
 
