@@ -96,7 +96,7 @@ Module ModCompr1
         For I = 0 To I2
             Pni(I) = I 'l'inizializza
         Next I
-        Dim gap As Short = I2 \ 2
+        Dim gap As Short = (I2 + 1) \ 2
         Dim j As Short
         Dim Pos As Short
         Dim temp As Short 'solito algoritmo di ordinamento
@@ -313,7 +313,7 @@ L0:
         For I = 0 To I2
             Pni(I) = I 'l'inizializza
         Next I
-        Dim gap As Short = I2 \ 2
+        Dim gap As Short = (I2 + 1) \ 2
 
         Do 'solito algoritmo di ordinamento...
             For I = 0 To I2 - gap
