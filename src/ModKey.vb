@@ -1404,7 +1404,7 @@ MyLoadErrorACT:
 
         lenght123 = UBound(BySour)
 
-        If lenght123 = 0 Then
+        If lenght123 < 0 Then
             StrinDest = ""
             Exit Sub
         End If
