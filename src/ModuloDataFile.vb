@@ -59,6 +59,7 @@ Partial Module ModuloDataFile
 
         'Open the file without locking it, and get the File Times
         FileHandle = CreateFile(FullPathAndFileName, GENERIC_READ, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, 0, 0)
+        If FileHandle = -1 Then Exit Function
         ' The handle is only needed for this one read, so it is closed right after. The
         ' conversions below work on copies.
         retval = GetFileTime(FileHandle, ftCreation, ftLastAccessed, ftLastModified)
@@ -158,14 +159,14 @@ Partial Module ModuloDataFile
         End If
 
         ' Builds the date day first. For example, 5 March 2021 at 15:07:09 gives "#05/03/2021
-        ' 03:07:09 PM#". CDate reads it using the current culture.
+        ' 03:07:09 PM#". The text is kept for the messages below.
         sData = "#" & dayp1 & "/" & daym1 & "/" & yem1 & " " & hourp1 & ":" & minutep1 & ":" & seconde1 & " " & ampm & "#"
 
         'Data is returned to calling function if any error occurs
         flagdmy = 1
-        ' The flag marks that only this conversion is in progress. If CDate fails, the handler
+        ' The flag marks that only this conversion is in progress. If it fails, the handler
         ' retries with day and month swapped instead of ending the program.
-        OttieniDataFile = CDate(sData)
+        OttieniDataFile = New DateTime(yearp, monthp, dayp, st.wHour, minutep, secondp)
         flagdmy = 0
         Exit Function
 
