@@ -39,6 +39,9 @@ Public Class MyFileResize
 
             'free the resources of the graphics object
             NewGraphics.Dispose()
+
+            'free the intermediate bitmap, which is no longer needed
+            OldImage.Dispose()
         Else
 
             'If the current image is already 24bppRgb, then 
