@@ -268,7 +268,7 @@ Public Class MyHistogramHueForm
                 '10 03 2025
                 If ContGeneraleSuiPixel > 0 And RGB_Mag > 0 Then
                     '
-                    GrayMag = CInt(CSng(GrayMag / ContGeneraleSuiPixel))
+                    GrayMag = CInt(CSng(GrayMag / ContCambioBarra))
                     '
                     Red_Mag = CInt(CSng(Red_Mag / ContGeneraleSuiPixel))
                     Green_Mag = CInt(CSng(Green_Mag / ContGeneraleSuiPixel))
