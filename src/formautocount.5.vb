@@ -218,6 +218,11 @@ Loop1:
 
                     AltezzaAttuale = Me.ClientSize.Height
                     LarghezzaRidimensionata = CInt(AltezzaAttuale * RapportoImmagine)
+                    Dim ComandiVisibiliPrec As Boolean = Me.FrameComandi.Visible
+                    Dim LabelsVisibiliPrec As Boolean = Me.FrameLabels.Visible
+                    Dim VScrollVisibilePrec As Boolean = Me.VScroll1.Visible
+                    Dim HScrollVisibilePrec As Boolean = Me.HScroll1.Visible
+                    Dim Command9VisibilePrec As Boolean = Me.Command9.Visible
                     Call DisabilitaTutto()
                     Application.DoEvents()
                     Me.FrameComandi.Visible = False
@@ -251,15 +256,15 @@ Loop1:
                     Application.DoEvents()
                     Threading.Thread.Sleep(1000)
 
-                    ' Restores the previous title and shows the commands, labels, scrollbars and
-                    ' Command9 again, whatever the resize percentage is.
+                    ' Restores the previous title and gives the commands, labels, scrollbars and
+                    ' Command9 back the visibility they had before the preview.
                     Me.Text = TitoloPrec
                     Application.DoEvents()
-                    Me.FrameComandi.Visible = True
-                    Me.FrameLabels.Visible = True
-                    Me.VScroll1.Visible = True
-                    Me.HScroll1.Visible = True
-                    Me.Command9.Visible = True
+                    Me.FrameComandi.Visible = ComandiVisibiliPrec
+                    Me.FrameLabels.Visible = LabelsVisibiliPrec
+                    Me.VScroll1.Visible = VScrollVisibilePrec
+                    Me.HScroll1.Visible = HScrollVisibilePrec
+                    Me.Command9.Visible = Command9VisibilePrec
                     Me.ImmagineSolaVisualizzazione.Visible = False
                     Me.ImmagineFormAutoCount.Visible = True
                     Call RiabilitaTutto()
