@@ -562,6 +562,7 @@ SubSortErr:
         ' at BypassExcel001, where the data, already sorted, go through the internal branch.
         If ErroreExcel = 1 Then
             ErroreExcel = 0
+            ChiudiExcel()
             FlagPresenzaInstallazioneExcel = False
             Resume BypassExcel001
         End If
