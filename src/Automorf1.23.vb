@@ -242,8 +242,8 @@ Errore:
             Return (OutputString)
         End If
 
-        For Contatore = 1 To Len(StringaInput)
-            If Mid(StringaInput, Contatore, 1) = CaratterePunto Then
+        For Contatore = 1 To Len(OutputString)
+            If Mid(OutputString, Contatore, 1) = CaratterePunto Then
                 Mid(OutputString, Contatore, 1) = CarattereVirgola
             End If
         Next Contatore
