@@ -36,7 +36,7 @@ Partial Friend Class FormProc
 					' Case 1 keeps everything before the fourth hyphen as the root. For
 					' A-B-C-D-E-F.x the hyphens sit at 2, 4, 6, 8 and 10, so NomeTemp is
 					' MyLeft(InputFile, 7) and the fifth field E is dropped.
-					If SepPlaceHolder = 4 Then   'PER EVITARE REDUPLICAZIoni
+					If SepPlaceHolder = 4 AndAlso Loop2 <> 0 Then   'PER EVITARE REDUPLICAZIoni
 						NomeTemp = MyLeft(InputFile, Loop2 - 1)
 					End If
 					' IdentifTemp runs from after the fifth hyphen up to the next dot, which gives
@@ -69,7 +69,7 @@ Partial Friend Class FormProc
 					End If
 					' Case 2 cuts at the third hyphen instead. For A-B-C-D-E-F.x, NomeTemp is
 					' MyLeft(InputFile, 5), and both D and E are dropped.
-					If SepPlaceHolder = 3 Then   'PER EVITARE REDUPLICAZIoni
+					If SepPlaceHolder = 3 AndAlso Loop2 <> 0 Then   'PER EVITARE REDUPLICAZIoni
 						NomeTemp = MyLeft(InputFile, Loop2 - 1)
 					End If
 					If SepPlaceHolder = 5 Then
