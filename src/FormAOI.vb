@@ -330,7 +330,7 @@ Public Class FormAOI
                     Button9.Enabled = False
                     SvuotaRidimensionaAOI()
                 ElseIf (ContaAOI > 1) Then
-                    If (NumeroAOIAzzerantiFormAOI = 1) Then
+                    If (NumeroAOIAzzerantiFormAOI = 1 And PosizioneAOIAzzeranteFormAOI(1) = h) Then
                         PosizioneAOIAzzeranteFormAOI(1) = 0
                         NumeroAOIAzzerantiFormAOI = 0
                     End If
@@ -348,10 +348,9 @@ Public Class FormAOI
                         For z = 1 To NumeroAOIAzzerantiFormAOI
                             If (PosizioneAOIAzzeranteFormAOI(z) = -99) Then
                                 PosizioneAOIAzzeranteFormAOI(z) = PosizioneAOIAzzeranteFormAOI(NumeroAOIAzzerantiFormAOI)
+                                NumeroAOIAzzerantiFormAOI = NumeroAOIAzzerantiFormAOI - 1
                             End If
                         Next z
-
-                        NumeroAOIAzzerantiFormAOI = NumeroAOIAzzerantiFormAOI - 1
                     End If
 
                     ' Shifts each later area down one slot, copying only the points within its
@@ -368,6 +367,11 @@ Public Class FormAOI
                     NumeroPuntiAOI(ContaAOI) = 0
 
                     ContaAOI = ContaAOI - 1
+                    For z = 1 To NumeroAOIAzzerantiFormAOI
+                        If (PosizioneAOIAzzeranteFormAOI(z) > h) Then
+                            PosizioneAOIAzzeranteFormAOI(z) = PosizioneAOIAzzeranteFormAOI(z) - 1
+                        End If
+                    Next z
 
                 End If
 
