@@ -64,8 +64,9 @@ Public Class FormWizard1
 
         '.......carico files in NomeFileTemp() e conto
         ReDim NomeFileMyProgramTrovatoWizard(NumeroMassimoFilesFolder)
-        Dim NomeFilesFolder(NumeroMassimoFilesFolder) As String
-        ' CopyTo throws if the folder holds more than NumeroMassimoFilesFolder + 1 files.
+        Dim NomeFilesFolder(Math.Max(NumeroMassimoFilesFolder, My.Computer.FileSystem.GetFiles(PathImmaginiAcquisite).Count)) As String
+        ' The array has at least one slot more than the number of files, so CopyTo fits and the
+        ' count below stops at an empty slot.
         My.Computer.FileSystem.GetFiles(PathImmaginiAcquisite).CopyTo(NomeFilesFolder, 0)
         Dim NumeroFilesTotaliAcquisiti As Integer = 0
         ' Unfilled slots stay Nothing, and VB's string <> treats Nothing as equal to "". Counting
