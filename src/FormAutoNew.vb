@@ -652,11 +652,11 @@ ErrorHandler:
         Dim I1, J1 As Integer
 
         Dim DimLato As Integer = ZoomSourceAreaSide
-        ' The half-side is rounded to Integer half to even; a side of 24 gives X − 12 to X +
-        ' 11, i.e. 24 pixels. Near an edge the window is clamped, so fewer pixels are copied,
+        ' The half-side is truncated; a side of 24 gives X − 12 to X + 11, i.e. 24 pixels, and
+        ' a side of 23 gives 22. Near an edge the window is clamped, so fewer pixels are copied,
         ' the content starts at the bitmap's top-left, and the remaining pixels keep the new
         ' bitmap's initial colour.
-        Dim PuntiMeta As Integer = DimLato / 2
+        Dim PuntiMeta As Integer = DimLato \ 2
         Dim PuntiMetaMenoUno As Integer = PuntiMeta - 1
         DisplayBitmapBase = New Bitmap(DimLato, DimLato, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         i = 0

@@ -372,7 +372,7 @@ Partial Public Class FormStabilo
         Dim MenoUnoMetaSorgente As Integer
 
         LatoAreaSorgente = ZoomSourceAreaSide
-        MetaSorgente = ZoomSourceAreaSide / 2
+        MetaSorgente = ZoomSourceAreaSide \ 2
         MenoUnoMetaSorgente = MetaSorgente - 1
 
         ' VB "/" divides in floating point. Example: 400 / 150 gives 2.667, not 2.
