@@ -403,8 +403,8 @@ SkipOtherSelection4:
 SkipOtherSelection5:
         'VEDIAMO COSA SUCCEDE AL CASINO SELEZIONATO ______
         If Button = 2 And Not Automorf1.AltPress And Automorf1.CtrlPress Then
-            Left = X / ModeZoom
-            Top = Y / ModeZoom '--------------------------------------------------------------------------------coordinata punta
+            Left = Int(X / ModeZoom)
+            Top = Int(Y / ModeZoom) '--------------------------------------------------------------------------------coordinata punta
 
             ColorePiccolo = Automorf1.DisplayBitmapBase.GetPixel(Left, Top)
 
