@@ -2767,7 +2767,11 @@ ErrorHandler:
                 InserisciCellaExcel(IndiceColonnaExcel, ContatoreRigheExcel, StringaPercentualeGenerale, 0)
                 ImpostaRigaBoldExcel(1, 1, ContatoreRigheExcel)
                 IndiceColonnaExcel = IndiceColonnaExcel + 1
-                TestoCella = ArrotondaADueCifre(Trim(MyStr((CSng(ContatoreCellulePositiveBackgroundOFF(NumeroVideataAttuale) / AreaMMQuadratiBackgroundOFF(NumeroVideataAttuale))))))
+                If AreaMMQuadratiBackgroundOFF(NumeroVideataAttuale) > 0 Then
+                    TestoCella = ArrotondaADueCifre(Trim(MyStr((CSng(ContatoreCellulePositiveBackgroundOFF(NumeroVideataAttuale) / AreaMMQuadratiBackgroundOFF(NumeroVideataAttuale))))))
+                Else
+                    TestoCella = "0"
+                End If
                 InserisciCellaExcel(IndiceColonnaExcel, ContatoreRigheExcel, TestoCella, 1)
 
                 If FlagBackgroundAttivo = True Then
