@@ -82,8 +82,10 @@ Public Class AnalysisTests
     Private Shared Function AnalisiAperta() As FormProc
         Automorf1.TipoSelezioneFormProc = 13
         Dim Analisi As New FormProc()
-        Analisi.Show()
-        Application.DoEvents()
+        Using New DialogAnswerer()
+            Analisi.Show()
+            Application.DoEvents()
+        End Using
         Return Analisi
     End Function
 
@@ -141,6 +143,7 @@ Public Class AnalysisTests
         Next
         ImmagineFatta("24-B-000111", "CD8", "B", 1, 5)
         ImmagineFatta("24-B-000111", "CD8", "B", 2, 5)
+        File.WriteAllText(Path.Combine(Automorf1.PathFilesImmagini, "a.db"), "")
         Dim Analisi As FormProc = AnalisiAperta()
         Assert.Equal(11, Analisi.ListView1.Items.Count)
         Assert.Contains("11 cases (No. 12 files)", Analisi.Text)
@@ -234,9 +237,13 @@ Public Class AnalysisTests
             Automorf1.InizializzaOutputExcel()
             Automorf1.InserisciCellaExcel(1, 1, "Density", 0)
             Automorf1.InserisciCellaExcel(1, 2, "12.5", 1)
+            Automorf1.InserisciCellaExcel(2, 1, "Change", 0)
+            Automorf1.InserisciCellaExcel(2, 2, Automorf1.ArrotondaADueCifre("-2.678"), 1)
             Automorf1.SalvaFileExcel(Nome)
-            Assert.Equal("Density" & vbTab & If(Separatore = 1, "12,5", "12.5") & vbTab & vbLf & vbCrLf, File.ReadAllText(Path.ChangeExtension(Nome, "txt")))
+            Assert.Equal("Density" & vbTab & If(Separatore = 1, "12,5", "12.5") & vbTab & vbLf & vbCrLf & "Change" & vbTab & If(Separatore = 1, "-2,68", "-2.68") & vbTab & vbLf & vbCrLf, File.ReadAllText(Path.ChangeExtension(Nome, "txt")))
         Next
+        Assert.Equal("3.123", Automorf1.ArrotondaATreCifre("3.123"))
+        Assert.Equal("3.124", Automorf1.ArrotondaATreCifre("3.1236"))
     End Sub
 
     <Fact>
@@ -265,7 +272,9 @@ Public Class AnalysisTests
     Public Sub ViewNoteSelectionsAndCopyOfTheList()
         NuovoUtenteCalibrato()
         For Caso As Integer = 1 To 4
-            ImmagineFatta("24-B-00010" & Caso, "CD3", "A", 1, 1, If(Caso = 2, "Slide stained twice", ""))
+            For Numero As Integer = 1 To If(Caso = 2, 11, 1)
+                ImmagineFatta("24-B-00010" & Caso, "CD3", "A", Numero, 1, If(Caso = 2, "Slide stained twice", ""))
+            Next
         Next
         Dim Analisi As FormProc = AnalisiAperta()
         Assert.EndsWith("(Note +)", Analisi.ListView1.Items(1).Text)
@@ -285,7 +294,7 @@ Public Class AnalysisTests
         Spunta(Analisi, "24-B-000101", "24-B-000103")
         Analisi.Button6.PerformClick()
         Assert.Equal({True, True, True, False}, Analisi.ListView1.Items.Cast(Of ListViewItem).Select(Function(r) r.Checked).ToArray())
-        Assert.Contains("(3 cases - 3 files selected)", Analisi.Text)
+        Assert.Contains("(3 cases - 13 files selected)", Analisi.Text)
         Analisi.DeselezioneGlobale.PerformClick()
         Assert.DoesNotContain(Analisi.ListView1.Items.Cast(Of ListViewItem), Function(r) r.Checked)
         Analisi.SelezioneGlobale.PerformClick()
