@@ -88,7 +88,16 @@ Public Class CalibrationTests
             Assert.Contains(Answers.Seen, Function(s) s.Contains("1 Pixel = .2 micron"))
         End Using
         Assert.Equal("Click to activate", Form.Label1.Text)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.Label1, {EventArgs.Empty})
         Form.Close()
+
+        ' The main window measures a line on the loaded image: both ends on one spot span a pixel.
+        Dim Main As AutoMorf = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
+        For Each Button In {MouseButtons.Left, MouseButtons.Right}
+            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.PictureBox1, {New MouseEventArgs(Button, 1, 50, 50, 0)})
+        Next
+        Assert.Contains("Line length", Main.Text)
+        Assert.Equal(0.2 * Math.Sqrt(2), Automorf1.LineaTracciata, 6)
 
         Automorf1.PixelXCal1 = 0 : Automorf1.PixelYCal1 = 0
         Automorf1.CaricaCalibrazione()
@@ -243,7 +252,7 @@ Public Class CalibrationTests
             Form.TextBoxM3.Text = "2.5"
             Form.TextBoxA1.Text = "CD3"
             Form.TextBoxC1.Text = "50"
-            Form.TextBox15.Text = "ln"
+            Form.TextBox15.Text = "ln" : Form.TextBox16.Text = "" : Form.TextBox17.Text = "tu" : Form.TextBox18.Text = "st"
             Form.Button15.PerformClick()
         End Using
         Assert.False(Form.Visible)
@@ -255,7 +264,7 @@ Public Class CalibrationTests
         Assert.Equal({"40x", "2_5x", ""}, {Automorf1.Magnification(1), Automorf1.Magnification(2), Automorf1.Magnification(3)})
         Assert.Equal("CD3", Automorf1.Antibody(1))
         Assert.Equal(50.0, Automorf1.CellMeanArea(1))
-        Assert.Equal("LN", Automorf1.StringaSedeCampionamento1)
+        Assert.Equal({"LN", "TU", "ST", ""}, {Automorf1.StringaSedeCampionamento1, Automorf1.StringaSedeCampionamento2, Automorf1.StringaSedeCampionamento3, Automorf1.StringaSedeCampionamento4})
         Assert.Equal("JPG", Automorf1.ActiveFileExt)
         Assert.Equal(Automorf1.CommonDrive & "DRABEMEX\Results", Automorf1.PathFilesRisultati)
         Assert.True(Directory.Exists(Automorf1.PathFilesRisultati))

@@ -239,6 +239,11 @@ Public Class SetupTests
             Main.MenuItem185.PerformClick()                 ' File > Backup setup files
         End Using
         Assert.Equal({0.5, 0.4, 100.0}, {Automorf1.PixelX, Automorf1.PixelY, Automorf1.PercentageResize})
+        Automorf1.PercentageResize = 80                     ' a screen scale, exported as 100 and put back
+        Using New DialogAnswerer(Click("YES"), Click("Cancel"))
+            Main.MenuItem185.PerformClick()                 ' no folder chosen
+        End Using
+        Assert.Equal(80.0, Automorf1.PercentageResize)
 
         ' Seven records, each an Integer length and the file's bytes; 0 for a missing file.
         Dim Records As New List(Of Byte())
