@@ -224,15 +224,39 @@ Public Class RenameTests
     End Sub
 
     <Fact>
-    Public Sub WizardExitCopiesNewlyCapturedFilesIntoImageAnalysis()
+    Public Sub WizardStep3StartsEachSiteAfterItsHighestNumberInImageAnalysis()
+        NewCapture(0)
+        WizardSteps1To3()
+        Automorf1.NumeroMassimoFilesFolder = 2
+        For Each Name In {"TUMOR-20X.01M", "TUMOR-20X.07M", "STROMA-20X.02M"}
+            File.WriteAllBytes(Analysis("24-B-000123-CD3-" & Name & ".JPG"), {0})
+        Next
+        Dim Starts() As String = Nothing
+        Using Answers As New DialogAnswerer(Sub(f)
+                                                Dim w = DirectCast(f, FormWizard3)
+                                                Starts = {w.TextBox5.Text, w.TextBox6.Text}
+                                                Click("BACK")(f)
+                                            End Sub)
+            Call New FormWizard3().ShowDialog()
+        End Using
+        Assert.Equal({"8", "3"}, Starts)
+    End Sub
+
+    ''' <summary>A new user whose Captured images folder holds the given files.</summary>
+    Private Shared Sub NewCapturedImages(ByVal ParamArray Names() As String)
         NewCapture(0)
         Automorf1.PathImmaginiAcquisite = Path.Combine(Path.GetDirectoryName(Automorf1.PathFilesImmagini), "Captured images")
         Directory.CreateDirectory(Automorf1.PathImmaginiAcquisite)
-        Automorf1.NumeroMassimoFilesFolder = 100
+        Automorf1.NumeroMassimoFilesFolder = 1
         Automorf1.FlagElaborazioneAutomaticaOnTheFlyExecuted = False
-        For Each Name In {"new.jpg", "old.jpg", "list.txt"}
+        For Each Name In Names
             File.WriteAllText(Path.Combine(Automorf1.PathImmaginiAcquisite, Name), Name)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub WizardExitCopiesNewlyCapturedFilesIntoImageAnalysis()
+        NewCapturedImages("new.jpg", "old.jpg", "list.txt")
         File.WriteAllText(Analysis("old.jpg"), "analysed")
 
         Using Answers As New DialogAnswerer(Sub(f) Later(f, Click("EXIT")), AddressOf Yes, AddressOf Yes)
@@ -242,6 +266,17 @@ Public Class RenameTests
         Assert.Equal("new.jpg", File.ReadAllText(Analysis("new.jpg")))
         Assert.Equal("analysed", File.ReadAllText(Analysis("old.jpg")))
         Assert.Equal({"list.txt", "old.jpg"}, Directory.GetFiles(Automorf1.PathImmaginiAcquisite).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x))
+    End Sub
+
+    <Fact>
+    Public Sub WizardExitKeepsTheCapturesItCouldNotCopy()
+        NewCapturedImages("new.jpg")
+        Directory.Delete(Automorf1.PathFilesImmagini)
+        Using Answers As New DialogAnswerer(Sub(f) Later(f, Click("EXIT")), AddressOf Yes, Click("OK"), AddressOf Yes)
+            Call New FormWizard1().ShowDialog()
+            Assert.Contains(Answers.Seen, Function(s) s.Contains("FILE COPY ERROR"))
+        End Using
+        Assert.True(File.Exists(Path.Combine(Automorf1.PathImmaginiAcquisite, "new.jpg")))
     End Sub
 
 End Class
