@@ -8,11 +8,13 @@ Public Class AoiTests
 
     ''' <summary>
     ''' Analysis > Visual analysis of a made case; once its count has ended, Switch to Manual Mode,
-    ''' a colour mask as the magnifier stores it, a double click on the image and Exit in FormAOI,
-    ''' then File > Exit. The image's .LMA must still hold the mask.
+    ''' a colour mask and three AOIs (the third clearing) as the window stores them, a double click
+    ''' on the image, AOI 1 deleted and Exit in FormAOI, AOI 1 deleted again by the counting
+    ''' window's own delete, then File > Exit. The image's .LMA must still hold the mask, and each
+    ''' delete keeps the clearing AOI under its new number.
     ''' </summary>
     <Fact>
-    Public Sub AoiWindowKeepsTheManualMasksOfTheImage()
+    Public Sub AoiWindowKeepsTheMasksAndTheClearingAoisOfTheImage()
         AnalysisTests.NuovoUtenteCalibrato()
         AnalysisTests.ImmagineFatta("24-B-000001", "CD3", "A", 1, 3)
         Automorf1.TipoSelezioneFormProc = 13
@@ -21,13 +23,27 @@ Public Class AoiTests
         Application.DoEvents()
         Analisi.ListView1.Items(0).Checked = True
         Dim Maschere As Integer = -1
+        Dim Azzeranti As New List(Of Integer)
         Dim Conta As Action(Of FormAutoCount) =
             Sub(Finestra)
                 Finestra.ButtonSwitchAutoManual.PerformClick()
                 Automorf1.ContaSelezioniColori = 1
                 Automorf1.RedColoreSelezionato(1) = 160 : Automorf1.GreenColoreSelezionato(1) = 120 : Automorf1.BlueColoreSelezionato(1) = 95
+                Automorf1.ContaAOI = 3 : Automorf1.NumeroAOIAzzeranti = 1 : Automorf1.PosizioneAOIAzzerante(1) = 3
+                For a = 1 To 3
+                    Automorf1.NumeroPuntiAOI(a) = 3
+                    Automorf1.MemoXAOI(a, 1) = 80 * a : Automorf1.MemoYAOI(a, 1) = 20
+                    Automorf1.MemoXAOI(a, 2) = 80 * a + 60 : Automorf1.MemoYAOI(a, 2) = 20
+                    Automorf1.MemoXAOI(a, 3) = 80 * a : Automorf1.MemoYAOI(a, 3) = 180
+                Next
+                Automorf1.FlagJumpLetturaParteInizialeFile = True
+                Automorf1.SaveImageData(0)
+                Automorf1.FlagJumpLetturaParteInizialeFile = False
                 Automorf1.SaveImageData(1)
                 GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Finestra.ImmagineFormAutoCount, {EventArgs.Empty})
+                Azzeranti.AddRange({Automorf1.NumeroAOIAzzeranti, Automorf1.PosizioneAOIAzzerante(1)})
+                Finestra.Button9.PerformClick()
+                Azzeranti.AddRange({Automorf1.NumeroAOIAzzeranti, Automorf1.PosizioneAOIAzzerante(1)})
                 Automorf1.ContaSelezioniColori = 0
                 Automorf1.LoadImageData(1)
                 Maschere = Automorf1.ContaSelezioniColori
@@ -37,7 +53,12 @@ Public Class AoiTests
                                               If TypeOf f Is FormAutoCount Then
                                                   WhenFree(f, Sub() Conta(DirectCast(f, FormAutoCount)))
                                               ElseIf TypeOf f Is FormAOI Then
-                                                  Click("Exit")(f)
+                                                  WhenFree(f, Sub()
+                                                                  DirectCast(f, FormAOI).Button9.PerformClick()
+                                                                  Click("Exit")(f)
+                                                              End Sub)
+                                              ElseIf Texts(f).Contains("A.O.I. to delete") Then
+                                                  Type("1")(f)
                                               ElseIf Texts(f).Contains("DO YOU WANT TO EXIT?") Then
                                                   Click("YES")(f)
                                               Else
@@ -49,6 +70,7 @@ Public Class AoiTests
         End Using
         Analisi.Close()
         Assert.Equal(1, Maschere)
+        Assert.Equal({1, 2, 1, 1}, Azzeranti)
     End Sub
 
 End Class

@@ -91,10 +91,11 @@ Public Class CountTests
 
     ''' <summary>
     ''' Runs File > Test of graphics files on the image: the counting window's title is kept, then
-    ''' its File > Exit is answered YES and the question to go on with the test NO. Returns the
-    ''' window's title; Contata is the size of the image the window counted.
+    ''' its File > Exit is answered YES and the question to go on with the test NO (or YES, and
+    ''' the next file dialog cancelled). Returns the window's title; Contata is the size of the
+    ''' image the window counted.
     ''' </summary>
-    Private Function TestOfGraphicsFile(ByVal FilePath As String) As String
+    Private Function TestOfGraphicsFile(ByVal FilePath As String, Optional ByVal GoOnThenCancel As Boolean = False) As String
         Dim Titolo As String = ""
         Dim Main = MainForm()
         ' The window is shown before its count ends; the count is read once the title has it.
@@ -109,7 +110,8 @@ Public Class CountTests
                                                                    End Sub
                                            Attesa.Start()
                                        End Sub
-        Using Answers As New DialogAnswerer(ChooseFile(FilePath), Conta, Click("YES"), Click("NO"))
+        Dim Seguito As Action(Of Form)() = If(GoOnThenCancel, {Click("YES"), Click("Cancel")}, {Click("NO")})
+        Using Answers As New DialogAnswerer({ChooseFile(FilePath), Conta, Click("YES")}.Concat(Seguito).ToArray())
             DirectCast(Main, AutoMorf).MenuItem52.PerformClick()
             Assert.Contains(Answers.Seen, Function(s) s.Contains("DO YOU WANT TO CONTINUE WITH THE TEST?"))
         End Using
@@ -123,15 +125,23 @@ Public Class CountTests
         Return Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture) * PixelContati / 100
     End Function
 
+    ''' <summary>
+    ''' The user goes on with the test and cancels the next file dialog: the file type and the
+    ''' magnification flag that the test changed are put back.
+    ''' </summary>
     <Fact>
     Public Sub TestOfGraphicsFileCountsTheBrownDiscs()
         Dim AreaDisco As Double
         Dim Dischi = Griglia(640, 480, 4, 3)
         Dim FilePath = DiscImage(640, 480, 12, Dischi, AreaDisco)
-        Dim Titolo = TestOfGraphicsFile(FilePath)
+        MainForm()
+        Automorf1.ActiveFileExt = "TIF" : Automorf1.FlagIngrandimentoMinoreDiDieci = False
+        Dim Titolo = TestOfGraphicsFile(FilePath, GoOnThenCancel:=True)
         Assert.Equal(New Size(640, 480), Contata)
         Assert.Equal(Dischi.Length, CInt(Math.Round(PixelPositivi(Titolo, 640 * 480) / AreaDisco)))
         Assert.Contains(Path.GetFileName(FilePath) & " -  Positive pixels = ", Automorf1.ArrayHistoryImageFile(Automorf1.ContaPassaggiTestImageFile))
+        Assert.Equal("TIF", Automorf1.ActiveFileExt)
+        Assert.False(Automorf1.FlagIngrandimentoMinoreDiDieci)
     End Sub
 
     <Fact>

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Job 9, masks and white balance in the counting window: the messages with no buttons that these
 ''' paths show from inside the modal counting window (BLINKING MASK DISPLAY ON on Space, AUTOMATIC
-''' WHITE BALANCE ON, WHITE BALANCE OFF) close by themselves.
+''' WHITE BALANCE ON, WHITE BALANCE OFF) close by themselves; the list of masks deletes the mask
+''' of the row clicked.
 ''' </summary>
 Public Class MasksTests
 
@@ -35,6 +36,28 @@ Public Class MasksTests
         Host.ShowDialog()
         Assert.Same(Host, Active)
         Assert.False(LeftOpen, "the message stayed open")
+    End Sub
+
+    ''' <summary>
+    ''' The counting window's list of masks with an adding mask and a removing mask of one colour,
+    ''' both shown as 100 50 50: a click on the first row, Delete and YES delete mask 1.
+    ''' </summary>
+    <Fact>
+    Public Sub MaskListDeletesTheClickedRow()
+        ReDim Automorf1.RedColoreSelezionato(2), Automorf1.GreenColoreSelezionato(2), Automorf1.BlueColoreSelezionato(2)
+        Automorf1.ContaSelezioniColori = 2
+        Automorf1.RedColoreSelezionato(1) = 100 : Automorf1.GreenColoreSelezionato(1) = 50 : Automorf1.BlueColoreSelezionato(1) = 50
+        Automorf1.RedColoreSelezionato(2) = -100 : Automorf1.GreenColoreSelezionato(2) = 50 : Automorf1.BlueColoreSelezionato(2) = 50
+        Dim Elimina As Action(Of Form) = Sub(f) WhenFree(f, Sub()
+                                                                Dim Lista = DirectCast(f, FormDisplayColorMask).ListView1
+                                                                Lista.Items(0).Selected = True
+                                                                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Lista, {EventArgs.Empty})
+                                                                DirectCast(f, FormDisplayColorMask).Button2.PerformClick()
+                                                            End Sub)
+        Using Answers As New DialogAnswerer(Elimina, Click("YES")), Maschere As New FormDisplayColorMask()
+            Maschere.ShowDialog()
+        End Using
+        Assert.Equal(1, Automorf1.OutputFormDisplayColorMask)
     End Sub
 
 End Class
