@@ -1,5 +1,5 @@
 ''' <summary>
-''' Plain window for debugging views. The test of graphics files creates one (AutoMorf.5.vb) and
+''' Plain window for debugging views. The test of graphics files creates one (AutoMorf.AnalysisMenus.vb) and
 ''' never shows it.
 ''' </summary>
 Public Class Viewer
