@@ -87,9 +87,8 @@ Partial Module Automorf1
         'asse asseY
         g = AsseY
         J = 1
-        ' MB_TYPEMASK is 15, so each probe tests at most 16 pixels in from the edge along the
-        ' central line.
-        I = J + MB_TYPEMASK
+        ' Each probe tests at most 16 pixels in from the edge along the central line.
+        I = J + 15
         For e = J To I
             ColoreBianchiglob = BitmapNuovo.GetPixel(e, g)
             ' A region already filled green was reached by an earlier probe, so the scan stops
@@ -106,7 +105,7 @@ Partial Module Automorf1
             End If
         Next e
         I = LarghezzaBmpClo - 2
-        J = I - MB_TYPEMASK
+        J = I - 15
         For e = J To I
             ColoreBianchiglob = BitmapNuovo.GetPixel(e, g)
             If ColoreBianchiglob.R = VerdeD.R And ColoreBianchiglob.G = VerdeD.G And ColoreBianchiglob.B = VerdeD.B Then
@@ -124,7 +123,7 @@ Partial Module Automorf1
         'asse X
         e = AsseX
         J = 1
-        I = J + MB_TYPEMASK
+        I = J + 15
         For g = J To I
             ColoreBianchiglob = BitmapNuovo.GetPixel(e, g)
             If ColoreBianchiglob.R = VerdeD.R And ColoreBianchiglob.G = VerdeD.G And ColoreBianchiglob.B = VerdeD.B Then
@@ -139,7 +138,7 @@ Partial Module Automorf1
             End If
         Next g
         I = BitmapHeight - 2
-        J = I - MB_TYPEMASK
+        J = I - 15
         For g = J To I
             ColoreBianchiglob = BitmapNuovo.GetPixel(e, g)
             If ColoreBianchiglob.R = VerdeD.R And ColoreBianchiglob.G = VerdeD.G And ColoreBianchiglob.B = VerdeD.B Then
@@ -161,7 +160,7 @@ Partial Module Automorf1
         v = 1
         ' Each pass steps one pixel diagonally from the current corner's start. v counts corners
         ' finished, and OffsetH counts steps since the last corner change. A corner ends when it
-        ' hits green or red, or after MB_TYPEMASK steps.
+        ' hits green or red, or after 15 steps.
         Do
             e = e + 1
             g = g + 1
@@ -178,7 +177,7 @@ Partial Module Automorf1
                 ArArea(o) = ContatorePixelMyFloodFill * PixelX * PixelY
                 v = v + 1
                 OffsetH = 0
-            ElseIf OffsetH = MB_TYPEMASK Then
+            ElseIf OffsetH = 15 Then
                 v = v + 1
                 OffsetH = 0
             Else
@@ -193,13 +192,13 @@ Partial Module Automorf1
                     Exit Do
                 Case 2
                     e = 0
-                    g = BitmapHeight - MB_TYPEMASK - 1
+                    g = BitmapHeight - 15 - 1
                 Case 3
-                    e = BitmapWidth - MB_TYPEMASK - 1
+                    e = BitmapWidth - 15 - 1
                     g = 0
                 Case 4
-                    e = BitmapWidth - MB_TYPEMASK - 1
-                    g = BitmapHeight - MB_TYPEMASK - 1
+                    e = BitmapWidth - 15 - 1
+                    g = BitmapHeight - 15 - 1
                 Case Else
                     Exit Do
             End Select
@@ -583,7 +582,7 @@ chiudi:
                     Msg = "DO YOU WANT TO ERASE SELECTED RECTANGLE?"
                     MsgFormMessage = f & vbLf & vbLf & Msg
                 End If
-                ButtonsFormMessage = xlInsideVertical
+                ButtonsFormMessage = 11
                 Call ApriFormMessage(1)
                 ' The result is True only when a rectangle has been removed.
                 If ResponseFormMessage = 1 Then

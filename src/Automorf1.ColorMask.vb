@@ -603,12 +603,12 @@ Public Function GetRowsMaxString(ByVal M As String) As String
             End If
 
             RangePos3New = 40
-            a2 = xlInsideVertical
+            a2 = 11
 
             Z = 8
-            a3 = xlInsideHorizontal
-            a4 = xlInsideHorizontal
-            a5 = xlInsideHorizontal
+            a3 = 12
+            a4 = 12
+            a5 = 12
 
             FlagSogliaAppartenenza = SOGLIA_ASSENTE
             FlagSogliaMascheraEsclusione = SOGLIA_ASSENTE

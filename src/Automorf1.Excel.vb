@@ -426,9 +426,9 @@ LeggiFileAreeLinfocitarieErr:
         Dim TempString As String
         For i = 1 To Len(InputString)
             TempString = Mid(InputString, i, 1)
-            ' &H30 is 48, the code of "0", so only characters "0" through "9" pass. An empty
-            ' string returns True.
-            If Asc(TempString) < MB_ICONEXCLAMATION Or Asc(TempString) > 57 Then flag = 1 'NON SONO NUMERI
+            ' 48 and 57 are the codes of "0" and "9", so only characters "0" through "9" pass. An
+            ' empty string returns True.
+            If Asc(TempString) < 48 Or Asc(TempString) > 57 Then flag = 1 'NON SONO NUMERI
         Next
         If flag = 0 Then Return True
         Return False

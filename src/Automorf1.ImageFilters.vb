@@ -89,10 +89,10 @@ Partial Module Automorf1
         If OffsetVLoc > 0 Then
             Exit Sub
         ElseIf OffsetVLoc = 0 Then
-            If OffsetRLoc < (MB_TYPEMASK + 1) Then
+            If OffsetRLoc < 16 Then
                 Exit Sub
             Else
-                OffsetBLoc = OffsetRLoc - MB_TYPEMASK
+                OffsetBLoc = OffsetRLoc - 15
             End If
         End If
 

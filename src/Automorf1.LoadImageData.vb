@@ -445,7 +445,7 @@ Partial Module Automorf1
 
                 MsgFormMessage = MsgA & vbLf & vbLf & MsgB & vbLf & vbLf & MsgC & vbLf & vbLf & MsgD4
                 'Dynamic if the form messages have to be horizzonthally or vertically oriented based if the message text is wider than higher or not
-                ButtonsFormMessage = xlInsideVertical
+                ButtonsFormMessage = 11
                 ApriFormMessage(1)
                 ' Response 2 restarts the program, and End stops the process at once.
                 If ResponseFormMessage = 2 Then

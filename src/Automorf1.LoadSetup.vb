@@ -241,10 +241,10 @@ Partial Public Module Automorf1
         ReadSize = 0
         ' Out-of-range values fall back to 6, the middle of the 3–9 range.
         If NumeroTilesSort < 3 Or NumeroTilesSort > 9 Then NumeroTilesSort = 6 '(item 7)
-        ' All six transforms equal to MB_ICONQUESTION is treated as unset, and each is reset to
-        ' 100.
-        If BrightnessTransform = MB_ICONQUESTION And ContrastTransform = MB_ICONQUESTION And GammaTransform = MB_ICONQUESTION And _
-           RedTransform = MB_ICONQUESTION And GreenTransform = MB_ICONQUESTION And BlueTransform = MB_ICONQUESTION Then
+        ' All six transforms equal to 32, the code of a space (the filler of an unwritten setup
+        ' field), is treated as unset, and each is reset to 100.
+        If BrightnessTransform = 32 And ContrastTransform = 32 And GammaTransform = 32 And _
+           RedTransform = 32 And GreenTransform = 32 And BlueTransform = 32 Then
             BrightnessTransform = 100 : ContrastTransform = 100 : GammaTransform = 100 : RedTransform = 100
             GreenTransform = 100 : BlueTransform = 100
         End If

@@ -65,11 +65,11 @@ Partial Public Module Automorf1
 
         utmp2 = BlankTopX
         StrBlankTopX = MKI(utmp2)
-        Mid(MascheraStringaComune, xlEdgeRight, 2) = StrBlankTopX
+        Mid(MascheraStringaComune, 10, 2) = StrBlankTopX
 
         utmp2 = BlankTopY
         StrBlankTopY = MKI(utmp2)
-        Mid(MascheraStringaComune, xlInsideHorizontal, 2) = StrBlankTopY
+        Mid(MascheraStringaComune, 12, 2) = StrBlankTopY
 
         utmp2 = BlankBottomX
         StrBlankBottomX = MKI(utmp2)
@@ -656,10 +656,10 @@ error_delete:
                 ' division below never sees zero.
                 Spazi = LunghezzaMassima - StringaLen
                 PercEff = CInt((Spazi * 100) / LunghezzaMassima)
-                ' Only lines whose shortfall, as a percentage of the longest line, is within
-                ' MB_TYPEMASK are widened. Other lines are left exactly as given, including any
+                ' Only lines whose shortfall, as a percentage of the longest line, is at most
+                ' 15 are widened. Other lines are left exactly as given, including any
                 ' untrimmed spaces.
-                If ((Spazi > 0) And (PercEff <= MB_TYPEMASK)) Then
+                If ((Spazi > 0) And (PercEff <= 15)) Then
                     StringaOutput = ""
                     ' Scanning from the end adds one extra space after each existing space until
                     ' the shortfall is used up, so the rightmost gaps widen first. With a longest

@@ -172,9 +172,9 @@ errHand:
             End If
         End If
 1009:   'QUESTO ATTENDE IL RIAPPARIRE DEI FILE TEMPORANEI.
-        If LockFileBW = xlEdgeRight Or LockFileCOL = xlEdgeRight Then
+        If LockFileBW = 10 Or LockFileCOL = 10 Then
         Else
-            ValorePresenzaFileTmp = xlEdgeRight
+            ValorePresenzaFileTmp = 10
             If File.Exists(FileBmpTmp10) Then
                 Kill(FileBmpTmp10)
                 Return FileBmpTmp10
@@ -184,9 +184,9 @@ errHand:
         End If
 
 1010:   'QUESTO ATTENDE IL RIAPPARIRE DEI FILE TEMPORANEI.
-        If LockFileBW = xlInsideVertical Or LockFileCOL = xlInsideVertical Then
+        If LockFileBW = 11 Or LockFileCOL = 11 Then
         Else
-            ValorePresenzaFileTmp = xlInsideVertical
+            ValorePresenzaFileTmp = 11
             If File.Exists(FileBmpTmp11) Then
                 Kill(FileBmpTmp11)
                 Return FileBmpTmp11
@@ -195,9 +195,9 @@ errHand:
             End If
         End If
 1011:   'QUESTO ATTENDE IL RIAPPARIRE DEI FILE TEMPORANEI.
-        If LockFileBW = xlInsideHorizontal Or LockFileCOL = xlInsideHorizontal Then
+        If LockFileBW = 12 Or LockFileCOL = 12 Then
         Else
-            ValorePresenzaFileTmp = xlInsideHorizontal
+            ValorePresenzaFileTmp = 12
             If File.Exists(FileBmpTmp12) Then
                 Kill(FileBmpTmp12)
                 Return FileBmpTmp12
@@ -228,9 +228,9 @@ errHand:
             End If
         End If
 1014:   'QUESTO ATTENDE IL RIAPPARIRE DEI FILE TEMPORANEI.
-        If LockFileBW = MB_TYPEMASK Or LockFileCOL = MB_TYPEMASK Then
+        If LockFileBW = 15 Or LockFileCOL = 15 Then
         Else
-            ValorePresenzaFileTmp = MB_TYPEMASK
+            ValorePresenzaFileTmp = 15
             If File.Exists(FileBmpTmp15) Then
                 Kill(FileBmpTmp15)
                 Return FileBmpTmp15
@@ -519,9 +519,9 @@ errHand:
         End If
         'verifica parametro border crop
         If FlagLarghezzaCropBordo > 0 Then
-            ' Twice the border width must not exceed each dimension minus xlEdgeRight. Otherwise
+            ' Twice the border width must not exceed each dimension minus 10. Otherwise
             ' the application is ended after the warning.
-            If ((FlagLarghezzaCropBordo * 2 > LocWidth - xlEdgeRight) Or (FlagLarghezzaCropBordo * 2 > LocHeight - xlEdgeRight)) Then
+            If ((FlagLarghezzaCropBordo * 2 > LocWidth - 10) Or (FlagLarghezzaCropBordo * 2 > LocHeight - 10)) Then
                 Beep()
                 MsgBox("Warning: Crop size is too big for the image! You need to restart DRABEMEX.")
                 End
@@ -644,7 +644,7 @@ errHand:
         End If
         'verifica parametro border crop
         If FlagLarghezzaCropBordo > 0 Then
-            If (FlagLarghezzaCropBordo * 2 > LocWidth - xlEdgeRight Or FlagLarghezzaCropBordo * 2 > LocHeight - xlEdgeRight) Then
+            If (FlagLarghezzaCropBordo * 2 > LocWidth - 10 Or FlagLarghezzaCropBordo * 2 > LocHeight - 10) Then
                 Beep()
                 MsgBox("Warning: Crop size is too big for the image! You need to restart DRABEMEX.")
                 End

@@ -368,7 +368,7 @@ Partial Module Automorf1
                     End If
                 Next R
             Case 7, 8, 9 'NEW AREAGRID ANTIBODY DATA, SITE DATA, ANTIBODY-SITE DATA (STRINGA PARZIALE: RADICE E STRINGA DA CERCARE)
-                LeftString = MyLeft(NomeFileShort, xlInsideVertical) 'PRENDO I PRIMI 11 CARATTERI DELL'ELABORATION DATE
+                LeftString = MyLeft(NomeFileShort, 11) 'PRENDO I PRIMI 11 CARATTERI DELL'ELABORATION DATE
                 'CICLO TRA I POSSIBILI CASI
                 For R = 1 To NumeroElaborazioniLimitate
                     LinfocyteNumString = StringaLimitante(R)

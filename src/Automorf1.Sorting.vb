@@ -47,7 +47,7 @@ Partial Public Module Automorf1
         Dim LimiteMax As Short
         Dim LimiteAux As Short = 2
 
-        LimiteMax = MB_DEFBUTTON2
+        LimiteMax = 256
 
         ReDim ArrayValoriIstogrammaGL(LimiteMax)
         ReDim ArrayValoriIstogrammaRed(LimiteMax)

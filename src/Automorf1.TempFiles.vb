@@ -304,12 +304,12 @@ Partial Public Module Automorf1
         ReDim AreaNucleareTotaleCorretta(0 To NumMaxGruppi)
         ReDim AreaCitoplasmaticaTotale(0 To NumMaxGruppi)
         'definizione array arrays somme e medie
-        ReDim SommaMedia1(0 To xlEdgeRight - 1)
-        ReDim SommaMedia2(0 To xlEdgeRight - 1)
-        ReDim ValoreMinimo(0 To NumMaxGruppi, 0 To xlEdgeRight - 1)
-        ReDim ValoreMassimo(0 To NumMaxGruppi, 0 To xlEdgeRight - 1)
-        ReDim Sd(0 To NumMaxGruppi, 0 To xlEdgeRight - 1)
-        ReDim MisuraMedia(0 To NumMaxGruppi, 0 To xlEdgeRight - 1)
+        ReDim SommaMedia1(0 To 9)
+        ReDim SommaMedia2(0 To 9)
+        ReDim ValoreMinimo(0 To NumMaxGruppi, 0 To 9)
+        ReDim ValoreMassimo(0 To NumMaxGruppi, 0 To 9)
+        ReDim Sd(0 To NumMaxGruppi, 0 To 9)
+        ReDim MisuraMedia(0 To NumMaxGruppi, 0 To 9)
     End Sub
 
     ''' <summary>
