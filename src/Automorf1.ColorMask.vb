@@ -647,7 +647,7 @@ Public Function GetRowsMaxString(ByVal M As String) As String
                     G = GreenColoreSelezionato(R2) - RangePos3Dim
                     B = BlueColoreSelezionato(R2) - RangePos3Dim
 
-                    ' Start points are clamped at 0 and each step is capped at SOGLIA_ASSENTE, so
+                    ' Start points are clamped at 0 and each step is capped at 255, so
                     ' a scan near either end repeats the edge value instead of leaving the byte
                     ' range.
                     If a < 0 Then
@@ -680,14 +680,14 @@ Public Function GetRowsMaxString(ByVal M As String) As String
                         G = G + IncrementoAA
                         B = B + IncrementoAA
 
-                        If a > SOGLIA_ASSENTE Then
-                            a = SOGLIA_ASSENTE
+                        If a > 255 Then
+                            a = 255
                         End If
-                        If G > SOGLIA_ASSENTE Then
-                            G = SOGLIA_ASSENTE
+                        If G > 255 Then
+                            G = 255
                         End If
-                        If B > SOGLIA_ASSENTE Then
-                            B = SOGLIA_ASSENTE
+                        If B > 255 Then
+                            B = 255
                         End If
 
                     Next V
@@ -740,14 +740,14 @@ Public Function GetRowsMaxString(ByVal M As String) As String
                         G = G + Z
                         B = B + Z
 
-                        If a > SOGLIA_ASSENTE Then
-                            a = SOGLIA_ASSENTE
+                        If a > 255 Then
+                            a = 255
                         End If
-                        If G > SOGLIA_ASSENTE Then
-                            G = SOGLIA_ASSENTE
+                        If G > 255 Then
+                            G = 255
                         End If
-                        If B > SOGLIA_ASSENTE Then
-                            B = SOGLIA_ASSENTE
+                        If B > 255 Then
+                            B = 255
                         End If
                     Next V
                 End If

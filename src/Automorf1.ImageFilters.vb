@@ -74,13 +74,13 @@ Partial Module Automorf1
         ' OffsetVLoc is the headroom between the brightest value of any channel and 255, and it is
         ' never negative.
         If MaxRLoc >= MaxVLoc And MaxRLoc >= MaxBLoc Then
-            OffsetVLoc = SOGLIA_ASSENTE - MaxRLoc
+            OffsetVLoc = 255 - MaxRLoc
         End If
         If MaxVLoc >= MaxRLoc And MaxVLoc >= MaxBLoc Then
-            OffsetVLoc = SOGLIA_ASSENTE - MaxVLoc
+            OffsetVLoc = 255 - MaxVLoc
         End If
         If MaxBLoc >= MaxRLoc And MaxBLoc >= MaxVLoc Then
-            OffsetVLoc = SOGLIA_ASSENTE - MaxBLoc
+            OffsetVLoc = 255 - MaxBLoc
         End If
 
         ' The shift runs only when some channel already reaches 255 and the darkest value is at
@@ -152,9 +152,9 @@ Partial Module Automorf1
             Next YLoc
         Next XLoc
 
-        CorrezioneBiancoRed = SOGLIA_ASSENTE - CType(MatriceOriginaleRed(NucleoXMaxFoundLoc, NucleoYMaxFoundLoc), Integer)
-        CorrezioneBiancoGreen = SOGLIA_ASSENTE - CType(MatriceOriginaleGreen(NucleoXMaxFoundLoc, NucleoYMaxFoundLoc), Integer)
-        CorrezioneBiancoBlue = SOGLIA_ASSENTE - CType(MatriceOriginaleBlue(NucleoXMaxFoundLoc, NucleoYMaxFoundLoc), Integer)
+        CorrezioneBiancoRed = 255 - CType(MatriceOriginaleRed(NucleoXMaxFoundLoc, NucleoYMaxFoundLoc), Integer)
+        CorrezioneBiancoGreen = 255 - CType(MatriceOriginaleGreen(NucleoXMaxFoundLoc, NucleoYMaxFoundLoc), Integer)
+        CorrezioneBiancoBlue = 255 - CType(MatriceOriginaleBlue(NucleoXMaxFoundLoc, NucleoYMaxFoundLoc), Integer)
 
     End Sub
     ''' <summary>
@@ -171,9 +171,9 @@ Partial Module Automorf1
         Dim DiffSoglia As Integer
         Dim DiffBlu As Integer
 
-        DiffMassima = SOGLIA_ASSENTE - RedBiancoLoc
-        DiffSoglia = SOGLIA_ASSENTE - GreenBiancoLoc
-        DiffBlu = SOGLIA_ASSENTE - BlueBiancoLoc
+        DiffMassima = 255 - RedBiancoLoc
+        DiffSoglia = 255 - GreenBiancoLoc
+        DiffBlu = 255 - BlueBiancoLoc
 
 
         ' Restoring the stored copy first means repeated calls never compound, since each balance
@@ -204,19 +204,19 @@ Partial Module Automorf1
                 BuLoc = MatriceOriginaleBlue(XLoc, YLoc)
 
                 'RED
-                fcalcolo = CType((CType((RLoc * SOGLIA_ASSENTE), Double) / DiffMassima), Double)
+                fcalcolo = CType((CType((RLoc * 255), Double) / DiffMassima), Double)
                 If fcalcolo > 255 Then fcalcolo = 255
                 RisOrfanoLoc = CType(Int(fcalcolo), Byte)
                 MatriceOriginaleRed(XLoc, YLoc) = RisOrfanoLoc
 
                 'GREEN
-                fcalcolo = CType((CType((VLoc * SOGLIA_ASSENTE), Double) / DiffSoglia), Double)
+                fcalcolo = CType((CType((VLoc * 255), Double) / DiffSoglia), Double)
                 If fcalcolo > 255 Then fcalcolo = 255
                 RisOrfanoLoc = CType(Int(fcalcolo), Byte)
                 MatriceOriginaleGreen(XLoc, YLoc) = RisOrfanoLoc
 
                 'BLUE
-                fcalcolo = CType((CType((BuLoc * SOGLIA_ASSENTE), Double) / DiffBlu), Double)
+                fcalcolo = CType((CType((BuLoc * 255), Double) / DiffBlu), Double)
                 If fcalcolo > 255 Then fcalcolo = 255
                 RisOrfanoLoc = CType(Int(fcalcolo), Byte)
                 MatriceOriginaleBlue(XLoc, YLoc) = RisOrfanoLoc
@@ -297,7 +297,7 @@ Partial Module Automorf1
                 For d = 0 To AltezzaImmagineLoc - RaggioKernel
                     c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
                     If c < 0 Then c = 0
-                    If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
+                    If c > 255 Then c = 255
                     MatriceOriginaleRed(R + Da, d + Da) = CType(c, Byte)
                 Next d
             Next R
@@ -333,7 +333,7 @@ Partial Module Automorf1
                 For d = 0 To AltezzaImmagineLoc - RaggioKernel
                     c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
                     If c < 0 Then c = 0
-                    If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
+                    If c > 255 Then c = 255
                     MatriceOriginaleGreen(R + Da, d + Da) = CType(c, Byte)
                 Next d
             Next R
@@ -366,7 +366,7 @@ Partial Module Automorf1
                 For d = 0 To AltezzaImmagineLoc - RaggioKernel
                     c = CType((ImmH(R + Da, d + Da) * D_Pixel + N_My_Max) / D_Max_Min, Integer)
                     If c < 0 Then c = 0
-                    If c > SOGLIA_ASSENTE Then c = SOGLIA_ASSENTE
+                    If c > 255 Then c = 255
                     MatriceOriginaleBlue(R + Da, d + Da) = CType(c, Byte)
                 Next d
             Next R
@@ -445,9 +445,9 @@ Partial Module Automorf1
 
                 ' The clamps must stay ahead of Color.FromArgb, which throws ArgumentException for
                 ' any component outside 0..255.
-                If Rlocale > SOGLIA_ASSENTE Then Rlocale = SOGLIA_ASSENTE
-                If Glocale > SOGLIA_ASSENTE Then Glocale = SOGLIA_ASSENTE
-                If Blocale > SOGLIA_ASSENTE Then Blocale = SOGLIA_ASSENTE
+                If Rlocale > 255 Then Rlocale = 255
+                If Glocale > 255 Then Glocale = 255
+                If Blocale > 255 Then Blocale = 255
 
                 ' Resituisce il colore che verrà poi usato come colore
                 ' del pixel finale nell'immagine

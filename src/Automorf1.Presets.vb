@@ -283,13 +283,13 @@ errore_scrittura:
         Dim GreenLoc As Integer
         Dim BlueLoc As Integer
 
-        Dim MinRedLoc As Integer = SOGLIA_ASSENTE
+        Dim MinRedLoc As Integer = 255
         Dim MaxRedLoc As Integer = 0
 
-        Dim MinGreenLoc As Integer = SOGLIA_ASSENTE
+        Dim MinGreenLoc As Integer = 255
         Dim MaxGreenLoc As Integer = 0
 
-        Dim MinBlueLoc As Integer = SOGLIA_ASSENTE
+        Dim MinBlueLoc As Integer = 255
         Dim MaxBlueLoc As Integer = 0
 
         UpdWhiteCountLoc = 0
@@ -411,7 +411,7 @@ errore_scrittura:
 
         End Select
 
-        ' When no pixel is counted, the minima stay at SOGLIA_ASSENTE and the maxima at 0.
+        ' When no pixel is counted, the minima stay at 255 and the maxima at 0.
         MinRed = CByte(MinRedLoc)
         MaxRed = CByte(MaxRedLoc)
         MinGreen = CByte(MinGreenLoc)
@@ -849,7 +849,7 @@ error_delete:
 
         '-PASSAGGIO AL GRAYSCALE-------------------------------------
         Grayscale = (0.3 * r + 0.59 * g + 0.11 * b)
-        If Grayscale > SOGLIA_ASSENTE Then Grayscale = SOGLIA_ASSENTE
+        If Grayscale > 255 Then Grayscale = 255
         r = Grayscale
         g = Grayscale
         b = Grayscale
@@ -858,9 +858,9 @@ error_delete:
         r = CSng(r * pm / 100) + CSng(R2 * (100 - pm) / 100)
         g = CSng(g * pm / 100) + CSng(G2 * (100 - pm) / 100)
         b = CSng(b * pm / 100) + CSng(B2 * (100 - pm) / 100)
-        If r > SOGLIA_ASSENTE Then r = SOGLIA_ASSENTE
-        If g > SOGLIA_ASSENTE Then g = SOGLIA_ASSENTE
-        If b > SOGLIA_ASSENTE Then b = SOGLIA_ASSENTE
+        If r > 255 Then r = 255
+        If g > 255 Then g = 255
+        If b > 255 Then b = 255
 
         ' The clamps only cover the top end. A percentage outside 0-100 can push a channel below
         ' 0, and CByte then raises OverflowException.

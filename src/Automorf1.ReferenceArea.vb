@@ -688,7 +688,7 @@ ErrorExit:
             For Y = 0 To ImageHeight - 1 '27.06.19 9
                 ColoreLetto = bmLoc.GetPixel(X, Y)
                 ' 255 on all three channels is the white brush colour, i.e. inside the polygon.
-                If ColoreLetto.R = SOGLIA_ASSENTE And ColoreLetto.G = SOGLIA_ASSENTE And ColoreLetto.B = SOGLIA_ASSENTE Then
+                If ColoreLetto.R = 255 And ColoreLetto.G = 255 And ColoreLetto.B = 255 Then
                     'MANTIENE IL COLORE ORIGINALE
                 Else
                     ArrayLoc(X, Y) = MonoColor
