@@ -464,7 +464,6 @@ Partial Module Automorf1
     ''' </summary>
     Function MyPercentile(ByVal ListNumber As Integer, ByVal ArrayLoc() As Double, ByVal Percentual As Single) As Double
 
-        Const LengthListNumberPari As Boolean = True
         Dim PercentileNumber As Double
         Dim PercentileOrderNr As Double
         Dim Int1 As Integer
@@ -476,7 +475,7 @@ Partial Module Automorf1
             DecimalDifference = PercentileOrderNr - Int1
             PercentileNumber = (DecimalDifference * (ArrayLoc(Int1 + 1) - ArrayLoc(Int1))) + ArrayLoc(Int1)
         Else
-            If MyIntero(PercentileOrderNr) = LengthListNumberPari Then
+            If MyIntero(PercentileOrderNr) = True Then
                 PercentileNumber = ArrayLoc(CInt(PercentileOrderNr))
             End If
         End If
