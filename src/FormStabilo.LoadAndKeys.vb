@@ -380,9 +380,9 @@ Partial Public Class FormStabilo
         ' just read.
         SalvaInMemoriaMatriciOriginali(LarghezzaImmagineFormAutoCount, AltezzaImmagineFormAutoCount)
 
-        ' LoadImageData runs twice: with OFF before the AOI flags are refreshed, and with ON
+        ' LoadImageData runs twice: with 0 before the AOI flags are refreshed, and with 1
         ' after the pointer setup, before the colour flags are set.
-        LoadImageData(OFF)
+        LoadImageData(0)
         SetAOIFlags()
         FlagSelezioneAOIInCorso = False
         ' Button9 is usable only when at least one AOI exists.
@@ -406,7 +406,7 @@ Partial Public Class FormStabilo
         Button14.Enabled = False
 
 
-        LoadImageData([ON])
+        LoadImageData(1)
         SetColorFlags()
 
 
@@ -583,7 +583,7 @@ Partial Public Class FormStabilo
                     MsgFormMessage = "DO YOU WANT TO DELETE ALL (CELLS AND RECTANGLES)?"
                     ButtonsFormMessage = 11
 
-                    ApriFormMessage([ON])
+                    ApriFormMessage(1)
                     If ResponseFormMessage = 1 Then
                         NumeroLinfocitiMisuratiVideataAttiva = 0
                         NumeroRettangoliMisuratiGlob = 0
