@@ -38,8 +38,6 @@ Partial Public Class FormAutoCount
         Dim NumRegMax As Integer
         Dim MemoNumRegMaxLoopIdx As Integer
 
-        Dim MY_VALUE_LOC As Byte = 1
-
         MemoLoopIdx = 0
         MemoNumRegMaxLoopIdx = 0
         TipoFormAttendere = 3
@@ -72,7 +70,7 @@ LoopOnlyLightness:
         ReDim BinaryArray((BitmapWidthLoc), (BitmapHeightLoc))
         ' LoadImageData is called at the start of every trial, before that trial's thresholds are
         ' set.
-        Call LoadImageData(MY_VALUE_LOC)
+        Call LoadImageData(1)
 
         LitMaxSetup = IndexLightMaxGlob(MemoLoopIdx)
         CutOffRGBSum = RGBSumGlob(MemoLoopIdx)
@@ -90,7 +88,7 @@ LoopOnlyLightness:
                 ColGreen = MatriceOriginaleGreen(x, y)
                 ColBlue = MatriceOriginaleBlue(x, y)
 
-                If SetMyMASK(ColRed, ColGreen, ColBlue) = MY_VALUE_LOC Then
+                If SetMyMASK(ColRed, ColGreen, ColBlue) = 1 Then
                     BinaryArray(x, y) = 1
                 Else
                     BinaryArray(x, y) = 0
@@ -136,7 +134,7 @@ LoopOnlyLightness:
                 Or DensitàRegione > CutOffDensitàMassimaCelluleTrovate Then
                 LitMaxSetup = LightnessMaxBasic
                 CutOffRGBSum = RGBSumBasic
-                SaveImageData(MY_VALUE_LOC)
+                SaveImageData(1)
                 GoTo CloseControlloContaluci
             End If
         End If
@@ -270,7 +268,7 @@ ExitStep:
 
         ' Whichever settings were chosen are saved here. The early density exit saves on its own
         ' path.
-        SaveImageData(MY_VALUE_LOC)
+        SaveImageData(1)
 
 CloseControlloContaluci:
 
@@ -321,8 +319,6 @@ ErrStep:
         Dim NumRegMax As Integer
         Dim MemoNumRegMaxLoopIdx As Integer
 
-        Dim MY_VALUE_LOC As Byte = 1
-
         MemoLoopIdx = 0
         MemoNumRegMaxLoopIdx = 0
         TipoFormAttendere = 3
@@ -350,7 +346,7 @@ LoopHueSaturationLightness:
 
         Dim BinaryArray(,) As Byte
         ReDim BinaryArray((BitmapWidthLoc), (BitmapHeightLoc))
-        Call LoadImageData(MY_VALUE_LOC)
+        Call LoadImageData(1)
 
         HueMinSetup = IndexHueSaturation1MaxGlob(MemoLoopIdx)
         HueMaxSetup = IndexHueSaturation2MaxGlob(MemoLoopIdx)
@@ -370,7 +366,7 @@ LoopHueSaturationLightness:
                 ColGreen = MatriceOriginaleGreen(x, y)
                 ColBlue = MatriceOriginaleBlue(x, y)
 
-                If SetMyMASK(ColRed, ColGreen, ColBlue) = MY_VALUE_LOC Then
+                If SetMyMASK(ColRed, ColGreen, ColBlue) = 1 Then
                     BinaryArray(x, y) = 1
                 Else
                     BinaryArray(x, y) = 0
@@ -409,7 +405,7 @@ LoopHueSaturationLightness:
                 HueMaxSetup = HueMaxBasic
                 SatMaxSetup = SaturationMaxBasic
                 CutOffRGBSum = RGBSumBasic
-                SaveImageData(MY_VALUE_LOC)
+                SaveImageData(1)
                 GoTo CloseControlloContaluci
             End If
         End If
@@ -535,7 +531,7 @@ ExitStep:
             CutOffRGBSum = RGBSumBasic
         End If
 
-        SaveImageData(MY_VALUE_LOC)
+        SaveImageData(1)
 
 CloseControlloContaluci:
 
