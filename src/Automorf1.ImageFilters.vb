@@ -204,19 +204,19 @@ Partial Module Automorf1
                 BuLoc = MatriceOriginaleBlue(XLoc, YLoc)
 
                 'RED
-                fcalcolo = CType((CType((RLoc * 255), Double) / DiffMassima), Double)
+                fcalcolo = CType((RLoc * 255), Double) / DiffMassima
                 If fcalcolo > 255 Then fcalcolo = 255
                 RisOrfanoLoc = CType(Int(fcalcolo), Byte)
                 MatriceOriginaleRed(XLoc, YLoc) = RisOrfanoLoc
 
                 'GREEN
-                fcalcolo = CType((CType((VLoc * 255), Double) / DiffSoglia), Double)
+                fcalcolo = CType((VLoc * 255), Double) / DiffSoglia
                 If fcalcolo > 255 Then fcalcolo = 255
                 RisOrfanoLoc = CType(Int(fcalcolo), Byte)
                 MatriceOriginaleGreen(XLoc, YLoc) = RisOrfanoLoc
 
                 'BLUE
-                fcalcolo = CType((CType((BuLoc * 255), Double) / DiffBlu), Double)
+                fcalcolo = CType((BuLoc * 255), Double) / DiffBlu
                 If fcalcolo > 255 Then fcalcolo = 255
                 RisOrfanoLoc = CType(Int(fcalcolo), Byte)
                 MatriceOriginaleBlue(XLoc, YLoc) = RisOrfanoLoc
