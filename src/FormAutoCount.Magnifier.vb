@@ -526,7 +526,7 @@ CheckInputErr:
     ''' nothing once PrimoPuntoLineaX is nonzero, or while the form is minimized.
     ''' </summary>
     Private Sub InizializzaScrollImmagine(ByVal NumeroPixelXImmagine As Integer, ByVal NumeroPixelYImmagine As Integer)
-        Dim vv As Short, WidthDesFrame As Integer, HeightDesFrame As Integer, XEmme As Integer, YEmme As Integer, paramet34 As Integer
+        Dim vv As Short, WidthDesFrame As Integer, HeightDesFrame As Integer, XEmme As Integer, YEmme As Integer, TopImmagine As Integer
         Dim X1ScrollBar As Integer, Y1ScrollBar As Integer, Width1, Height1, X0Img As Integer, Y0Img As Integer, sust As Integer
 
         If PrimoPuntoLineaX <> 0 Then Exit Sub
@@ -630,10 +630,10 @@ CheckInputErr:
             ' each gets one FrameLabels width.
             FrameLabels.Left = FrameComandi.Left + (sust / 2)
 
-            paramet34 = ImmagineFormAutoCount.Top
+            TopImmagine = ImmagineFormAutoCount.Top
 
-            FrameLabels.Top = paramet34
-            FrameComandi.Top = paramet34
+            FrameLabels.Top = TopImmagine
+            FrameComandi.Top = TopImmagine
 
             ImmagineFormAutoCount.Width = Width1 'flag
             ComandoFrecciaSu.Visible = True

@@ -236,7 +236,7 @@ Partial Friend Class FormCalibration
 		Dim TestoOutput2 As String
 		Dim lngAns As Short
 		Dim PosizioneW As Integer
-		Dim Magn10 As Integer
+		Dim PassoSpostamento As Integer
 		
 		lngAns = Automorf1.CommonKeyManagement(eventArgs.KeyCode)
 		
@@ -253,18 +253,18 @@ Partial Friend Class FormCalibration
 		
 		' Nudge step in bitmap pixels per key press: 5 at 20%, falling to 1 from 80% up, so the
 		' step is larger when the image is shown smaller. Any other ZoomLoc keeps 1.
-		Magn10 = 1
+		PassoSpostamento = 1
 		Select Case ZoomLoc
 			Case 20
-				Magn10 = 5
+				PassoSpostamento = 5
 			Case 30, 40
-				Magn10 = 4
+				PassoSpostamento = 4
 			Case 50
-				Magn10 = 3
+				PassoSpostamento = 3
 			Case 60, 70
-				Magn10 = 2
+				PassoSpostamento = 2
 			Case 80, 90, 100
-				Magn10 = 1
+				PassoSpostamento = 1
 		End Select
 		
 		' Cuts the title at its first "(" to drop the old zoom suffix before a new one is added.
@@ -399,9 +399,9 @@ Partial Friend Class FormCalibration
 			If ContatorePuntiSegnati = 2 Then
 				If FlagDirezione = 1 Then
 					' These limits keep marker 1 before marker 2, with a gap of about BorderShift.
-					If MemX1 < MemX2 - BorderShift Then MemX1 = MemX1 + Magn10
+					If MemX1 < MemX2 - BorderShift Then MemX1 = MemX1 + PassoSpostamento
 				ElseIf FlagDirezione = 2 Then 
-					If MemY1 < MemY2 - BorderShift Then MemY1 = MemY1 + Magn10
+					If MemY1 < MemY2 - BorderShift Then MemY1 = MemY1 + PassoSpostamento
 				End If
 				AggiornaMarkersFormCalibration()
 			End If
@@ -413,11 +413,11 @@ Partial Friend Class FormCalibration
 			If ContatorePuntiSegnati = 2 Then
 				If FlagDirezione = 1 Then
 					' Bounds are tested before the step, so a marker can pass the limit by up to
-					' Magn10 - 1 pixels. For example, with BorderShift 36 and Magn10 5, MemX1 37
-					' moves to 32.
-					If MemX1 > BorderShift Then MemX1 = MemX1 - Magn10
+					' PassoSpostamento - 1 pixels. For example, with BorderShift 36 and PassoSpostamento
+					' 5, MemX1 37 moves to 32.
+					If MemX1 > BorderShift Then MemX1 = MemX1 - PassoSpostamento
 				ElseIf FlagDirezione = 2 Then 
-					If MemY1 > BorderShift Then MemY1 = MemY1 - Magn10
+					If MemY1 > BorderShift Then MemY1 = MemY1 - PassoSpostamento
 				End If
 				AggiornaMarkersFormCalibration()
 			End If
@@ -428,9 +428,9 @@ Partial Friend Class FormCalibration
 		If lngAns = 51 Then
 			If ContatorePuntiSegnati = 2 Then
 				If FlagDirezione = 1 Then
-					If MemX2 < Automorf1.MyBitmapOutput.Width() - BorderShift Then MemX2 = MemX2 + Magn10
+					If MemX2 < Automorf1.MyBitmapOutput.Width() - BorderShift Then MemX2 = MemX2 + PassoSpostamento
 				ElseIf FlagDirezione = 2 Then 
-					If MemY2 < Automorf1.MyBitmapOutput.Height() - BorderShift Then MemY2 = MemY2 + Magn10
+					If MemY2 < Automorf1.MyBitmapOutput.Height() - BorderShift Then MemY2 = MemY2 + PassoSpostamento
 				End If
 				AggiornaMarkersFormCalibration()
 			End If
@@ -441,9 +441,9 @@ Partial Friend Class FormCalibration
 		If lngAns = 50 Then
 			If ContatorePuntiSegnati = 2 Then
 				If FlagDirezione = 1 Then
-					If MemX2 > MemX1 + BorderShift Then MemX2 = MemX2 - Magn10
+					If MemX2 > MemX1 + BorderShift Then MemX2 = MemX2 - PassoSpostamento
 				ElseIf FlagDirezione = 2 Then 
-					If MemY2 > MemY1 + BorderShift Then MemY2 = MemY2 - Magn10
+					If MemY2 > MemY1 + BorderShift Then MemY2 = MemY2 - PassoSpostamento
 				End If
 				AggiornaMarkersFormCalibration()
 			End If

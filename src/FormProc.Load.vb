@@ -20,13 +20,13 @@ Partial Friend Class FormProc
         ReDim NomeFileArchivi(NumeroMassimoFilesFolder)
 
         Dim Radice As String
-        Dim Segnocssdb1 As Short
+        Dim Trovato As Short
         ' ContaFileArcivi is only a 0/1 "already listed" flag for one name. ContaFileArchivi,
         ' with an extra h, is the running count of distinct case keys. Mixing them up breaks
         ' deduplication.
         Dim ContaFileArcivi As Byte
         Dim WBNumeroFileAnalizzati, NumeroFileTrovatiIcs, NumeroFileTrovatiNotIcs, NumeroFileTrovatiImmagine, NumeroFileAnalizzati As Integer
-        Dim WBPercentualeFile, WBLenStringApps1 As Byte
+        Dim WBPercentualeFile, FileEscluso As Byte
         Dim FlagArchivi As Boolean = False
         Dim NotaCaseString As String
         Dim NumeroFileElaborati As Integer = 0
@@ -185,16 +185,16 @@ Partial Friend Class FormProc
 
             For Counter = 1 To NumeroFileslstFileList1
                 X = OttieniNomeFile(Trim(UCase(lstFileList0.Items(Counter - 1))))
-                WBLenStringApps1 = 0
+                FileEscluso = 0
                 ' Outside mode 5, only names whose fifth character from the end equals
                 ' IdentificativoProgramma are kept. With a dot and a three-letter extension,
                 ' that is the last character of the base name: in "AAAAAAAAAAA-BB-CC.03M.TIF"
                 ' position Len-4 is "M".
                 If Len(X) < 5 OrElse UCase(Mid(X, Len(X) - 4, 1)) <> UCase(IdentificativoProgramma) Then
-                    WBLenStringApps1 = 1
+                    FileEscluso = 1
                 End If
 
-                If WBLenStringApps1 = 0 Then
+                If FileEscluso = 0 Then
                     WBNumeroFileAnalizzati = WBNumeroFileAnalizzati + 1
 
                     lstFileList1.Items.Add(X)
@@ -315,19 +315,19 @@ Partial Friend Class FormProc
                 ' 1..99 are not grouped.
                 X = MyRight(NomeFile(Counter), 7)
                 SiteAntibodyCode = MyVal(MyLeft(X, 2))
-                ' The duplicate search is linear. Segnocssdb1 keeps the index of the last
+                ' The duplicate search is linear. Trovato keeps the index of the last
                 ' match, and 0 means the root is new, so each root is stored once.
                 If SiteAntibodyCode >= 1 And SiteAntibodyCode <= 99 Then
                     X = MyLeft(NomeFile(Counter), Len(NomeFile(Counter)) - 8)
-                    Segnocssdb1 = 0
+                    Trovato = 0
                     For Counter3 = 1 To ContatoreRadiceComuneDeiFILE
                         Y = RadiceComuneDeiFILE(Counter3)
                         If X = Y Then
-                            Segnocssdb1 = Counter3
+                            Trovato = Counter3
                         End If
                     Next Counter3
 
-                    If Segnocssdb1 = 0 Then
+                    If Trovato = 0 Then
                         ContatoreRadiceComuneDeiFILE = ContatoreRadiceComuneDeiFILE + 1
                         RadiceComuneDeiFILE(ContatoreRadiceComuneDeiFILE) = X
 
@@ -340,15 +340,15 @@ salta11:
                 ' A case is the first 11 characters of a file root, so all roots sharing those
                 ' characters collapse into one case entry.
                 X = MyLeft(RadiceComuneDeiFILE(Counter), 11)
-                Segnocssdb1 = 0
+                Trovato = 0
                 For Counter3 = 1 To ContatoreRadiceComuneDeiCASI
                     Y = RadiceComuneDeiCASI(Counter3)
                     If X = Y Then
-                        Segnocssdb1 = Counter3
+                        Trovato = Counter3
                     End If
                 Next Counter3
 
-                If Segnocssdb1 = 0 Then
+                If Trovato = 0 Then
                     ContatoreRadiceComuneDeiCASI = ContatoreRadiceComuneDeiCASI + 1
                     RadiceComuneDeiCASI(ContatoreRadiceComuneDeiCASI) = X
 
@@ -398,15 +398,15 @@ salta11:
                     ' ContaFileSelezionati is above 0 whenever NumeroTotaleFile is.
                     Appoggio = MyLeft(NomeFile(Counter), Len(NomeFile(Counter)) - 8)
 
-                    Segnocssdb1 = 0
+                    Trovato = 0
                     For Counter3 = 1 To ContaFileSelezionati
                         Y = NomeFileSelezionato(Counter3)
                         If Appoggio = Y Then
-                            Segnocssdb1 = Counter3
+                            Trovato = Counter3
                         End If
                     Next Counter3
 
-                    If Segnocssdb1 = 0 Then
+                    If Trovato = 0 Then
                         ContaFileSelezionati = ContaFileSelezionati + 1
                         NomeFileSelezionato(ContaFileSelezionati) = Appoggio
                     End If
@@ -794,18 +794,18 @@ uscita:
 
             For SiteAntibodyCode = 1 To 4
                 If GlobalSiteString(SiteAntibodyCode) <> "" Then
-                    Segnocssdb1 = 0
+                    Trovato = 0
                     For Counter4 = 1 To NumeroFileslstFileList1
 
                         TemporaryString = Trim(UCase(lstFileList1.Items(Counter4 - 1)))
                         ' The site text may appear anywhere in a file name; one match is
                         ' enough to keep that site.
                         If InStr(TemporaryString, GlobalSiteString(SiteAntibodyCode), vbTextCompare) <> 0 Then
-                            Segnocssdb1 = 1
+                            Trovato = 1
 
                         End If
                     Next Counter4
-                    If Segnocssdb1 = 1 Then
+                    If Trovato = 1 Then
                         GlobalSiteNum = GlobalSiteNum + 1
                         GlobalSiteString(GlobalSiteNum) = GlobalSiteString(SiteAntibodyCode)
 
@@ -816,7 +816,7 @@ uscita:
 
             For SiteAntibodyCode = 1 To 6
                 If Antibody(SiteAntibodyCode) <> "" Then
-                    Segnocssdb1 = 0
+                    Trovato = 0
                     For Counter4 = 1 To NumeroFileslstFileList1
 
                         TemporaryString = Trim(UCase(lstFileList1.Items(Counter4 - 1)))
@@ -829,11 +829,11 @@ uscita:
                         If LocationPoint > 0 Then Radice = UCase(Mid(TemporaryString, 13, LocationPoint - 13))
 
                         If LocationPoint > 0 AndAlso Radice = Trim(UCase(Antibody(SiteAntibodyCode))) Then
-                            Segnocssdb1 = 1
+                            Trovato = 1
 
                         End If
                     Next Counter4
-                    If Segnocssdb1 = 1 Then
+                    If Trovato = 1 Then
                         GlobalAntibodyNum = GlobalAntibodyNum + 1
                         GlobalAntibodyString(GlobalAntibodyNum) = Antibody(SiteAntibodyCode)
 
