@@ -190,15 +190,10 @@ errore:
 
         On Error GoTo errore
 
-        ' This is the MouseButtons.Left value. Integer division gives 1 only for the left button,
-        ' while Right and Middle give 2 and 4.
-        Const PrimoBottnPremuto As Integer = 1048576
-
         Dim testo As String
         Dim indice As Integer
         Dim eflag As Byte = 1
         Dim TestoMsgMouse As String
-        Dim Risp As Integer
 
         testo = ListBox1.SelectedItem.ToString
         ' eflag is cleared once SelectedItem is read. Only a missing selection (error 91) shows
@@ -211,9 +206,7 @@ errore:
             Exit Sub
         End If
 
-        Risp = e.Button \ PrimoBottnPremuto
-
-        If Risp = 1 Then
+        If e.Button = MouseButtons.Left Then
             MoveUp.Visible = True
             MoveDown.Visible = True
             ' The move buttons stay hidden until this is set, so they never act on -1.
