@@ -101,11 +101,11 @@ Partial Public Class FormStabilo
         ' add the sampling origin. With factor 4, origin 100 and X1 = 41, 41 / 4 = 10.25 rounds to
         ' 10, giving 110. CInt rounds halves to even, so 42 / 4 = 10.5 also gives 110. A factor of
         ' 0 gives infinity, and CInt then overflows into ChiudiRettangolo.
-        X1OriginalBmp = PixelInizioCampionamentoX + CInt(CDbl(X1 / FattoreIFraLeDueBitmap))
-        Y1OriginalBmp = PixelInizioCampionamentoY + CInt(CDbl(Y1 / FattoreIFraLeDueBitmap))
+        X1OriginalBmp = PixelInizioCampionamentoX + CInt(X1 / FattoreIFraLeDueBitmap)
+        Y1OriginalBmp = PixelInizioCampionamentoY + CInt(Y1 / FattoreIFraLeDueBitmap)
 
-        x2OriginalBmp = PixelInizioCampionamentoX + CInt(CDbl(x2 / FattoreIFraLeDueBitmap))
-        y2OriginalBmp = PixelInizioCampionamentoY + CInt(CDbl(y2 / FattoreIFraLeDueBitmap))
+        x2OriginalBmp = PixelInizioCampionamentoX + CInt(x2 / FattoreIFraLeDueBitmap)
+        y2OriginalBmp = PixelInizioCampionamentoY + CInt(y2 / FattoreIFraLeDueBitmap)
 
         ' This is the frame's offset from the sampling origin, in unscaled pixels. The crop is
         ' pasted back into DisplayBitmapBase at this offset, since DisplayBitmapBase uses the same
@@ -358,11 +358,11 @@ Partial Public Class FormStabilo
 
         ' These corners are stored in original-bitmap pixels, the same space
         ' CheckRettangoliSovrappostiLocal compares against.
-        XMinOriginal = PixelInizioCampionamentoX + CInt(CDbl(X1 / FattoreIFraLeDueBitmap))
-        YMinOriginal = PixelInizioCampionamentoY + CInt(CDbl(Y1 / FattoreIFraLeDueBitmap))
+        XMinOriginal = PixelInizioCampionamentoX + CInt(X1 / FattoreIFraLeDueBitmap)
+        YMinOriginal = PixelInizioCampionamentoY + CInt(Y1 / FattoreIFraLeDueBitmap)
 
-        XMaxOriginal = PixelInizioCampionamentoX + CInt(CDbl(x2 / FattoreIFraLeDueBitmap))
-        YMaxOriginal = PixelInizioCampionamentoY + CInt(CDbl(y2 / FattoreIFraLeDueBitmap))
+        XMaxOriginal = PixelInizioCampionamentoX + CInt(x2 / FattoreIFraLeDueBitmap)
+        YMaxOriginal = PixelInizioCampionamentoY + CInt(y2 / FattoreIFraLeDueBitmap)
 
         ArrayX1Loc(NumeroRettangoliMisuratiLoc) = XMinOriginal
         ArrayY1Loc(NumeroRettangoliMisuratiLoc) = YMinOriginal
@@ -374,10 +374,10 @@ Partial Public Class FormStabilo
 
 
         'RIQUADRI NELL'IMMAGINE
-        X1 = CInt(CDbl(X1 / FattoreIFraLeDueBitmap))
-        Y1 = CInt(CDbl(Y1 / FattoreIFraLeDueBitmap))
-        x2 = CInt(CDbl(x2 / FattoreIFraLeDueBitmap))
-        y2 = CInt(CDbl(y2 / FattoreIFraLeDueBitmap))
+        X1 = CInt(X1 / FattoreIFraLeDueBitmap)
+        Y1 = CInt(Y1 / FattoreIFraLeDueBitmap)
+        x2 = CInt(x2 / FattoreIFraLeDueBitmap)
+        y2 = CInt(y2 / FattoreIFraLeDueBitmap)
 
         'NON DOVRA' MAI USCIRE A SINISTRA PERCHE COSTRETTO DA CLICK
         'SE LO FA ALLORA NON CONSIDERA I LINFOCITI CHE ESCONO A DESTRA ED A SINISTRA
