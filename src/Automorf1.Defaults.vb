@@ -139,13 +139,8 @@ Partial Public Module Automorf1
         ' hex or in the surrogate range, and nothing here catches either. "41" returns "A". Values
         ' above FFFF return a two-char surrogate pair.
         Dim Zi As Integer = Integer.Parse(InputHexString, System.Globalization.NumberStyles.HexNumber)
-        Dim Zt1 As String
-        Dim Zt As String
 
-        Zt1 = Char.ConvertFromUtf32(Zi).ToString()
-
-        Zt = Zt1
-        Return Zt
+        Return Char.ConvertFromUtf32(Zi)
     End Function
 
     <SuppressMessage("Microsoft.Usage", "CA2202:Non eliminare gli oggetti più volte")>
