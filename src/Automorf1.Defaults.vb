@@ -896,10 +896,7 @@ L0:
 
     Private Function AumentaDoubleDiUnaPercentuale(ByVal DoubleInput As Double, ByVal PercentualeLoc As Single) As Double
 
-        Dim Ztf10 As Double
-
-        Ztf10 = 100 / PercentualeLoc
-        AumentaDoubleDiUnaPercentuale = DoubleInput * Ztf10
+        AumentaDoubleDiUnaPercentuale = DoubleInput * (100 / PercentualeLoc)
 
     End Function
 
