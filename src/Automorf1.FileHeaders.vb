@@ -150,11 +150,9 @@ Partial Module Automorf1
     ''' Returns "s" only for values above 1, so 0 and negatives read as singular.
     ''' </summary>
     Public Function Plural(ByRef NumberLoc As Integer) As String
-        Dim PluralString As String
 
-        PluralString = ""
-        If NumberLoc > 1 Then PluralString = "s"
-        Plural = PluralString
+        Plural = ""
+        If NumberLoc > 1 Then Plural = "s"
 
     End Function
 

@@ -3,9 +3,7 @@ Module Automorf2
     'ATTENZIONE: CAMBIANDO QUESTA PREFERENCIA, LA SI DEVE SINCRONIZZARE in modPreferenzaLocale.bas
     Public Function AssegnaStringaPreferenzaLocale() As String
         ' Always returns an empty string.
-        Dim StringaPreferenzaLoc As String
-        StringaPreferenzaLoc = ""
-        AssegnaStringaPreferenzaLocale = StringaPreferenzaLoc
+        AssegnaStringaPreferenzaLocale = ""
     End Function
     ''' <summary>
     ''' Always returns False; no preference is read.
