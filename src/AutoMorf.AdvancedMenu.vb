@@ -383,7 +383,7 @@ Partial Public Class AutoMorf
 
         Visible = False
         ' This is the same reload loop as in FullClassicRenameFiles: each pass shows a new
-        ' FormRenamingWizard while FlagForceReloadForm comes back True.
+        ' FormWizard1 while FlagForceReloadForm comes back True.
         Do
             Dim FormCorrente As New FormWizard1
 
