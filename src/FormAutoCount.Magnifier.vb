@@ -20,7 +20,6 @@ Partial Public Class FormAutoCount
         Dim FlagError As Boolean = True
         Dim rect As Rectangle, mypen As System.Drawing.Pen, RedBarsImage As System.Drawing.Graphics '------blu lato mysquare
         Dim ColorePiccolo As Color
-        Dim XIngrand As Integer, YingrandImm As Integer
         Dim Diff1 As Integer
         Dim SideSquare As Integer
         Dim ModeZoom As Single
@@ -71,9 +70,6 @@ Partial Public Class FormAutoCount
         'AltPress momentaneamente messo falso: non prevediamo commandi da tastiera sull' IngrandimentoBase
 
         ColoreSelez = Automorf1.ImpostaColoreLinfocitiTrovati()
-
-        XIngrand = IngrandimentoBase.Width
-        YingrandImm = IngrandimentoBase.Height
 
         'Selezione improvvisata - maschere ----------------------------------------------------
 
