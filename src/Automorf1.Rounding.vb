@@ -20,7 +20,6 @@ Partial Public Module Automorf1
         On Error GoTo Errore
         Dim P1 As Integer
         Dim LenAux As Integer
-        Dim ResultSng As Single
         Dim NumeratoreAux As ULong
         Dim DenominatoreAux As ULong
         Dim DecimaliAux As String
@@ -115,7 +114,6 @@ Errore:
         On Error GoTo Errore
         Dim P1 As Integer
         Dim LenAux As Integer
-        Dim ResultSng As Single
         Dim NumeratoreAux As ULong
         Dim DenominatoreAux As ULong
         Dim DecimaliAux As String
