@@ -62,18 +62,18 @@ Partial Public Class AutoMorf
 		On Error GoTo label0
 		'VARIABILI GLOBALI AD 20/10/2010
 
-		AutoMorf1.HueMinRange = 1 'Tonalità minima per filtrazione di Hue
-		AutoMorf1.HueMaxRange = 240 'Tonalità massima per filtrazione di Hue
+		Automorf1.HueMinRange = 1 'Tonalità minima per filtrazione di Hue
+		Automorf1.HueMaxRange = 240 'Tonalità massima per filtrazione di Hue
 
-		AutoMorf1.SatMinRange = 1 'Saturazione minima per filtrazione di Hue
-		AutoMorf1.SatMaxRange = 240 'Saturazione massima per filtrazione di Hue
+		Automorf1.SatMinRange = 1 'Saturazione minima per filtrazione di Hue
+		Automorf1.SatMaxRange = 240 'Saturazione massima per filtrazione di Hue
 
-		AutoMorf1.LitMinRange = 1 'Luminanza minima per filtrazione di Hue
-		AutoMorf1.LitMaxRange = 240 'Luminanza massima per filtrazione di Hue
+		Automorf1.LitMinRange = 1 'Luminanza minima per filtrazione di Hue
+		Automorf1.LitMaxRange = 240 'Luminanza massima per filtrazione di Hue
 
-		AutoMorf1.SatLitMaxRange = 240 'Saturazione e Luminanza massima per filtrazione di Hue
+		Automorf1.SatLitMaxRange = 240 'Saturazione e Luminanza massima per filtrazione di Hue
 
-		AutoMorf1.RGBMaxRange = 255
+		Automorf1.RGBMaxRange = 255
 
 		'PER OGNI COLORE DI RIFERIMENTO CHE DEVE ESSERE RICONOSCIUTO VANNO INSERITE LE COSTANTI
 		'DI HUE, SATURAZIONE E LUMINANZA MASSIMA E MINIMA, E LA COSTANTE RGB MASSIMA CHE HA UN
@@ -81,50 +81,50 @@ Partial Public Class AutoMorf
 
 		'VARIABILI GLOBALI PER IL RICONOSCIMENTO DEL COLORE BROWN (OCRA)
 
-		AutoMorf1.BROWN1HueMinGlobal = 22
-		AutoMorf1.BROWN1HueMaxGlobal = 196
+		Automorf1.BROWN1HueMinGlobal = 22
+		Automorf1.BROWN1HueMaxGlobal = 196
 		' The lower saturation and lightness bounds are tied to the range minimums, so changing
 		' SatMinRange or LitMinRange also moves them.
-		AutoMorf1.BROWN1SatMinGlobal = AutoMorf1.SatMinRange
-		AutoMorf1.BROWN1SatMaxGlobal = 170
-		AutoMorf1.BROWN1LitMinGlobal = AutoMorf1.LitMinRange
-		AutoMorf1.BROWN1LitMaxGlobal = 170
-		AutoMorf1.BROWN1RGBMaxGlobal = 325
+		Automorf1.BROWN1SatMinGlobal = Automorf1.SatMinRange
+		Automorf1.BROWN1SatMaxGlobal = 170
+		Automorf1.BROWN1LitMinGlobal = Automorf1.LitMinRange
+		Automorf1.BROWN1LitMaxGlobal = 170
+		Automorf1.BROWN1RGBMaxGlobal = 325
 
-		AutoMorf1.BROWN2HueMinGlobal = 30
-		AutoMorf1.BROWN2HueMaxGlobal = 170
+		Automorf1.BROWN2HueMinGlobal = 30
+		Automorf1.BROWN2HueMaxGlobal = 170
 
-		AutoMorf1.BROWN2SatMinGlobal = AutoMorf1.SatMinRange
-		AutoMorf1.BROWN2SatMaxGlobal = 180
+		Automorf1.BROWN2SatMinGlobal = Automorf1.SatMinRange
+		Automorf1.BROWN2SatMaxGlobal = 180
 
-		AutoMorf1.BROWN2LitMinGlobal = AutoMorf1.LitMinRange
-		AutoMorf1.BROWN2LitMaxGlobal = 180
-		AutoMorf1.BROWN2RGBMaxGlobal = 500
+		Automorf1.BROWN2LitMinGlobal = Automorf1.LitMinRange
+		Automorf1.BROWN2LitMaxGlobal = 180
+		Automorf1.BROWN2RGBMaxGlobal = 500
 
 		'VARIABILI GLOBALI PER IL RICONOSCIMENTO DEL COLORE RED (ROSSO)
 
-		AutoMorf1.REDHueMinGlobal = 20
-		AutoMorf1.REDHueMaxGlobal = 180
+		Automorf1.REDHueMinGlobal = 20
+		Automorf1.REDHueMaxGlobal = 180
 
 		' For red, saturation and lightness accept the full configured range. Only hue and the RGB
 		' limit narrow the match.
-		AutoMorf1.REDSatMinGlobal = AutoMorf1.SatMinRange
-		AutoMorf1.REDSatMaxGlobal = AutoMorf1.SatMaxRange
+		Automorf1.REDSatMinGlobal = Automorf1.SatMinRange
+		Automorf1.REDSatMaxGlobal = Automorf1.SatMaxRange
 
-		AutoMorf1.REDLitMinGlobal = AutoMorf1.LitMinRange
-		AutoMorf1.REDLitMaxGlobal = AutoMorf1.LitMaxRange
-		AutoMorf1.REDRGBMaxGlobal = 550
+		Automorf1.REDLitMinGlobal = Automorf1.LitMinRange
+		Automorf1.REDLitMaxGlobal = Automorf1.LitMaxRange
+		Automorf1.REDRGBMaxGlobal = 550
 
 		'VARIABILI GLOBALI COLORI FORM
-		AutoMorf1.BackFormLight1 = RGB(143, 174, 182)
-		AutoMorf1.ForeColorLight1 = RGB(0, 0, 0)
-		AutoMorf1.BackFormDark1 = RGB(32, 42, 68)
-		AutoMorf1.ForeColorDark1 = RGB(255, 255, 255)
+		Automorf1.BackFormLight1 = RGB(143, 174, 182)
+		Automorf1.ForeColorLight1 = RGB(0, 0, 0)
+		Automorf1.BackFormDark1 = RGB(32, 42, 68)
+		Automorf1.ForeColorDark1 = RGB(255, 255, 255)
 
-		AutoMorf1.BackFormLight2 = RGB(194, 210, 189)
-		AutoMorf1.ForeColorLight2 = RGB(0, 0, 0)
-		AutoMorf1.BackFormDark2 = RGB(0, 50, 0)
-		AutoMorf1.ForeColorDark2 = RGB(57, 255, 20) 'NEON GREEN
+		Automorf1.BackFormLight2 = RGB(194, 210, 189)
+		Automorf1.ForeColorLight2 = RGB(0, 0, 0)
+		Automorf1.BackFormDark2 = RGB(0, 50, 0)
+		Automorf1.ForeColorDark2 = RGB(57, 255, 20) 'NEON GREEN
 
 		Dim sStart, MessageTitle, MessageInstruction, MessageInfo As String
 		Dim StepError As Byte = 0
