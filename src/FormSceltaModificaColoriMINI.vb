@@ -1,12 +1,7 @@
 Public Class FormSceltaModificaColoriMini
     ''' <summary>
-    ''' Fingerprint of the seven values at load. Ok compares it with the same sum at exit to decide
-    ''' whether anything changed. The weights 2 to 8 keep a swap between two fields from giving the
-    ''' same total, e.g. hue 10..50 gives 10*2 + 50*3 = 170, but hue 50..10 gives 130.
-    ''' </summary>
-    Dim SommaValoriIniziali As Integer
-    ''' <summary>
-    ''' The seven values at load, in the same order as the sum.
+    ''' The seven values at load. Ok compares them with the values at exit to decide whether
+    ''' anything changed.
     ''' </summary>
     Dim ValoriIniziali As Integer()
     ''' <summary>
@@ -76,8 +71,6 @@ Public Class FormSceltaModificaColoriMini
         ' 765 is 3 * 255, the largest sum of three 8-bit channels.
         HScrollBar7.Maximum = 765
         HScrollBar7.Value = RGBSumBasic
-        ' Same weighting as SommaValoriFinali in Button1_Click; both lines must change together.
-        SommaValoriIniziali = HueMinSetup * 2 + HueMaxSetup * 3 + SatMinSetup * 4 + SatMaxSetup * 5 + LitMinSetup * 6 + LitMaxSetup * 7 + RGBSumBasic * 8
         ValoriIniziali = New Integer() {HueMinSetup, HueMaxSetup, SatMinSetup, SatMaxSetup, LitMinSetup, LitMaxSetup, RGBSumBasic}
         ' Chromogen 1 hides Load and Save preset; 0 and 2 show them. Any other value leaves the
         ' designer visibility.
@@ -168,7 +161,6 @@ Public Class FormSceltaModificaColoriMini
     ''' changed, 1 when one did, and 2 after a hue step.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim SommaValoriFinali As Integer
         HueMinSetup = HScrollBar1.Value
         HueMaxSetup = HScrollBar2.Value
         SatMinSetup = HScrollBar3.Value
@@ -176,9 +168,8 @@ Public Class FormSceltaModificaColoriMini
         LitMinSetup = HScrollBar5.Value
         LitMaxSetup = HScrollBar6.Value
         RGBSumBasic = HScrollBar7.Value
-        SommaValoriFinali = HueMinSetup * 2 + HueMaxSetup * 3 + SatMinSetup * 4 + SatMaxSetup * 5 + LitMinSetup * 6 + LitMaxSetup * 7 + RGBSumBasic * 8
-        ' "No change" needs equal sums and every field equal to its value at load.
-        If SommaValoriFinali = SommaValoriIniziali And ValoriIniziali.SequenceEqual(New Integer() {HueMinSetup, HueMaxSetup, SatMinSetup, SatMaxSetup, LitMinSetup, LitMaxSetup, RGBSumBasic}) Then 'non ci sono modifiche
+        ' "No change" needs every field equal to its value at load.
+        If ValoriIniziali.SequenceEqual(New Integer() {HueMinSetup, HueMaxSetup, SatMinSetup, SatMaxSetup, LitMinSetup, LitMaxSetup, RGBSumBasic}) Then 'non ci sono modifiche
             If FlagRepetitaIuvant = True Then
                 MsgFormMessage = "INFO: THE CURRENT LAYER MASK IS THE SAME AS THE PREVIOUS ONE"
                 ButtonsFormMessage = 1
