@@ -527,11 +527,8 @@ Partial Public Class AutoMorf
             FileIO.FileSystem.CopyFile(MyDestinationFile, SavedCromogeno)
             FlagDeleted = 0
 
-            Dim sourceBitmap As Bitmap
             Dim MyViewer1 As New Viewer        ' visualizzazione per debugging
             MyDestinationFile = SavedCromogeno
-            sourceBitmap = New Bitmap(OpenImageFileDialog1.FileName)
-            sourceBitmap.Dispose()
 
             ' The working copy is now the file that is measured. The file picked in the dialog is
             ' not changed.
