@@ -158,8 +158,6 @@ End Function
                                 Next YLoc
                             Next XLoc
                             'Modifiche DRABEMEX Rel.4.7.3
-                            LocalBitmap.Dispose()
-                            MyHalfBitmap.Dispose()
                             RisArea = OttieniAreaTotaleLinfocitiIdentificati()
                         End If
                         MyHalfBitmap.Dispose()
