@@ -215,7 +215,6 @@ Partial Friend Class FormProc
                             Next contatore
                         Case Else
                             For contatore = 1 To NumeroElaborazioniLimitate
-                                itembase = StringaLimitante(contatore)
                                 For xi = 1 To ContatoreRadiceComuneDeiFILE
                                     itembase = StringaLimitante(contatore)
                                     'inizializzazione casi
