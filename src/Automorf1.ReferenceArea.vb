@@ -475,7 +475,7 @@ Partial Module Automorf1
             DecimalDifference = PercentileOrderNr - Int1
             PercentileNumber = (DecimalDifference * (ArrayLoc(Int1 + 1) - ArrayLoc(Int1))) + ArrayLoc(Int1)
         Else
-            If MyIntero(PercentileOrderNr) = True Then
+            If MyIntero(PercentileOrderNr) Then
                 PercentileNumber = ArrayLoc(CInt(PercentileOrderNr))
             End If
         End If
