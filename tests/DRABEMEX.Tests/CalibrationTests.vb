@@ -64,18 +64,18 @@ Public Class CalibrationTests
                End Sub
     End Function
 
-    ''' <summary>A mouse button pressed on the form's picture at image point X, Y (zoom 100%).</summary>
-    Private Shared Sub Press(ByVal Form As FormCalibration, ByVal Button As MouseButtons, ByVal X As Integer, ByVal Y As Integer)
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.PictureBox1, {New MouseEventArgs(Button, 1, X, Y, 0)})
+    ''' <summary>A mouse button pressed on a window's picture at image point X, Y (zoom 100%).</summary>
+    Private Shared Sub Press(ByVal Picture As PictureBox, ByVal Button As MouseButtons, ByVal X As Integer, ByVal Y As Integer)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Picture, {New MouseEventArgs(Button, 1, X, Y, 0)})
     End Sub
 
     ''' <summary>Loads the image for the horizontal calibration of 10x and traces its 500 pixel line.</summary>
     Private Shared Sub TraceHorizontalLine(ByVal Form As FormCalibration)
         Form.Show()
         Form.PrimoMenuCaricaH.PerformClick()
-        Press(Form, MouseButtons.Left, 250, 400)
-        Press(Form, MouseButtons.Left, 750, 400)
-        Press(Form, MouseButtons.Right, 500, 400)
+        Press(Form.PictureBox1, MouseButtons.Left, 250, 400)
+        Press(Form.PictureBox1, MouseButtons.Left, 750, 400)
+        Press(Form.PictureBox1, MouseButtons.Right, 500, 400)
     End Sub
 
     <Fact>
@@ -94,7 +94,7 @@ Public Class CalibrationTests
         ' The main window measures a line on the loaded image: both ends on one spot span a pixel.
         Dim Main As AutoMorf = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
         For Each Button In {MouseButtons.Left, MouseButtons.Right}
-            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.PictureBox1, {New MouseEventArgs(Button, 1, 50, 50, 0)})
+            Press(Main.PictureBox1, Button, 50, 50)
         Next
         Assert.Contains("Line length", Main.Text)
         Assert.Equal(0.2 * Math.Sqrt(2), Automorf1.LineaTracciata, 6)
