@@ -606,14 +606,15 @@ chiudi:
 
                     End If
                     NumeroRettangoliMisuratiGlob = NumeroRettangoliMisuratiGlob - 1
-                    ' When no rectangles remain, the file is deleted instead of being rewritten
-                    ' empty. The totals are then recomputed from what is left.
+                    ' The totals are recomputed from what is left before the file is saved with
+                    ' them. When no rectangles remain, the file is deleted instead of being
+                    ' rewritten empty.
+                    Call OttieniTotaliRettangoliVideataAttiva()
                     If NumeroRettangoliMisuratiGlob = 0 Then
                         Call OnlyKill(1, NomeFileAreaLinfocitaria)
                     Else
                         Call SalvaFileAreeLinfocitarie(FlagAnalysisType)
                     End If
-                    Call OttieniTotaliRettangoliVideataAttiva()
                     Errore = True
                 End If
 

@@ -538,8 +538,8 @@ ByVal p2 As Point) _
 
                     If BB < NumeroRettangoliMisuratiGlob Then
 
-                        ' Moves later count, centroid and corner entries down one slot to close
-                        ' the gap. Deleting the last entry needs no move.
+                        ' Moves later count, centroid, corner and area entries down one slot to
+                        ' close the gap. Deleting the last entry needs no move.
                         For AA = BB To NumeroRettangoliMisuratiGlob - 1
 
                             ArrayNumeroLinfocitiRettangoloGlob(AA) = ArrayNumeroLinfocitiRettangoloGlob(AA + 1)
@@ -550,6 +550,7 @@ ByVal p2 As Point) _
                             ArrayY1Glob(AA) = ArrayY1Glob(AA + 1)
                             ArrayX2Glob(AA) = ArrayX2Glob(AA + 1)
                             ArrayY2Glob(AA) = ArrayY2Glob(AA + 1)
+                            TotalAreaGlob(AA) = TotalAreaGlob(AA + 1)
 
                         Next
 
@@ -558,6 +559,8 @@ ByVal p2 As Point) _
                     End If
 
                     NumeroRettangoliMisuratiGlob = NumeroRettangoliMisuratiGlob - 1
+
+                    OttieniTotaliRettangoliVideataAttiva()
 
                     ' With no entries left, the area file is removed instead of saved.
                     If NumeroRettangoliMisuratiGlob = 0 Then
@@ -571,8 +574,6 @@ ByVal p2 As Point) _
                     End If
 
                     DisplayImmagineFormStabilo(0)
-
-                    OttieniTotaliRettangoliVideataAttiva()
 
                     AggiornaTitoloFormStabilo()
 

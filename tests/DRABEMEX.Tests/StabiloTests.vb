@@ -99,6 +99,21 @@ Public Class StabiloTests
     ''' Returns what the modal windows said: the area window's, then FormNumeroLinfociti's.
     ''' </summary>
     Private Shared Function FrameThreeCells(ByVal Answer As Action(Of Form)) As List(Of String)
+        Return AreaWindow(Sub(Area)
+                              Mouse(Area.ImmagineFormStabilo, "Down", MouseButtons.Right, 100, 100)
+                              ' The view shows 200 x 200 image pixels at 400 x 400: frame 20..120, 20..180.
+                              Mouse(Area.IngrandimentoBase, "Down", MouseButtons.Left, 40, 40)
+                              Mouse(Area.IngrandimentoBase, "Move", MouseButtons.Left, 240, 360)
+                              Mouse(Area.IngrandimentoBase, "Up", MouseButtons.Left, 240, 360)
+                              Area.ButtonCloseWindow.PerformClick()
+                          End Sub, Answer)
+    End Function
+
+    ''' <summary>
+    ''' Opens the area window as FormAutoCount's Area window button does, takes the user's Steps
+    ''' once it is shown, then goes back to the masks window. Returns what the modal windows said.
+    ''' </summary>
+    Private Shared Function AreaWindow(ByVal Steps As Action(Of FormStabilo), ByVal Answer As Action(Of Form)) As List(Of String)
         Automorf1.NumeroPaginaAttivaGlob = Automorf1.NumeroPaginaAttiva
         Automorf1.FlagStabiloIsCalledByAutomorf = True
         Automorf1.FlagAnalysisType = 1
@@ -107,12 +122,7 @@ Public Class StabiloTests
         AddHandler Area.Shown,
             Sub() Area.BeginInvoke(New MethodInvoker(
                 Sub()
-                    Mouse(Area.ImmagineFormStabilo, "Down", MouseButtons.Right, 100, 100)
-                    ' The view shows 200 x 200 image pixels at 400 x 400: frame 20..120, 20..180.
-                    Mouse(Area.IngrandimentoBase, "Down", MouseButtons.Left, 40, 40)
-                    Mouse(Area.IngrandimentoBase, "Move", MouseButtons.Left, 240, 360)
-                    Mouse(Area.IngrandimentoBase, "Up", MouseButtons.Left, 240, 360)
-                    Area.ButtonCloseWindow.PerformClick()
+                    Steps(Area)
                     Area.Button6.PerformClick()
                 End Sub))
         Using Answers As New DialogAnswerer(Sub(f)
@@ -121,6 +131,30 @@ Public Class StabiloTests
             Return Answers.Seen
         End Using
     End Function
+
+    ''' <summary>
+    ''' Earlier measures saved in the .ARE file: the disc outside the frame (one cell), then, with
+    ''' Frame, the frame of the three discs.
+    ''' </summary>
+    Private Shared Sub EarlierMeasures(ByVal PixelDisco As Integer, ByVal Frame As Boolean)
+        Dim n As Integer = If(Frame, 2, 1)
+        Automorf1.NomeFileAreaLinfocitaria = FileAree()
+        ReDim Automorf1.ArrayNumeroLinfocitiRettangoloGlob(n), Automorf1.ArrayCentroideXGlob(n), Automorf1.ArrayCentroideYGlob(n), Automorf1.TotalAreaGlob(n)
+        ReDim Automorf1.ArrayX1Glob(n), Automorf1.ArrayY1Glob(n), Automorf1.ArrayX2Glob(n), Automorf1.ArrayY2Glob(n)
+        Automorf1.NumeroRettangoliMisuratiGlob = n
+        Automorf1.ArrayNumeroLinfocitiRettangoloGlob(1) = 1
+        Automorf1.ArrayX1Glob(1) = 155 : Automorf1.ArrayY1Glob(1) = 155
+        Automorf1.ArrayX2Glob(1) = 185 : Automorf1.ArrayY2Glob(1) = 185
+        Automorf1.TotalAreaGlob(1) = PixelDisco * 0.25
+        If Frame Then
+            Automorf1.ArrayNumeroLinfocitiRettangoloGlob(2) = 3
+            Automorf1.ArrayX1Glob(2) = 20 : Automorf1.ArrayY1Glob(2) = 20
+            Automorf1.ArrayX2Glob(2) = 120 : Automorf1.ArrayY2Glob(2) = 180
+            Automorf1.TotalAreaGlob(2) = 3 * PixelDisco * 0.25
+        End If
+        Automorf1.OttieniTotaliRettangoliVideataAttiva()
+        Automorf1.SalvaFileAreeLinfocitarie(1)
+    End Sub
 
     Private Shared Function FileAree() As String
         Return Automorf1.PathFilesImmagini & "\24-B-000123-CD3-CT-40X.01M." & Automorf1.Ext2GlobalString
@@ -153,21 +187,35 @@ Public Class StabiloTests
         StartProgram()
         Dim PixelDisco As Integer = MakeImage()
         ' An earlier measure: the disc outside the frame, one cell.
-        Automorf1.NomeFileAreaLinfocitaria = FileAree()
-        ReDim Automorf1.ArrayNumeroLinfocitiRettangoloGlob(1), Automorf1.ArrayCentroideXGlob(1), Automorf1.ArrayCentroideYGlob(1), Automorf1.TotalAreaGlob(1)
-        ReDim Automorf1.ArrayX1Glob(1), Automorf1.ArrayY1Glob(1), Automorf1.ArrayX2Glob(1), Automorf1.ArrayY2Glob(1)
-        Automorf1.NumeroRettangoliMisuratiGlob = 1
-        Automorf1.ArrayNumeroLinfocitiRettangoloGlob(1) = 1
-        Automorf1.ArrayX1Glob(1) = 155 : Automorf1.ArrayY1Glob(1) = 155
-        Automorf1.ArrayX2Glob(1) = 185 : Automorf1.ArrayY2Glob(1) = 185
-        Automorf1.TotalAreaGlob(1) = PixelDisco * 0.25
-        Automorf1.OttieniTotaliRettangoliVideataAttiva()
-        Automorf1.SalvaFileAreeLinfocitarie(1)
+        EarlierMeasures(PixelDisco, False)
         Dim Prima() As Byte = File.ReadAllBytes(FileAree())
 
         Dim Seen As List(Of String) = FrameThreeCells(Click("Cancel"))
         Assert.Equal(2, Seen.Count)
         Assert.Equal(Prima, File.ReadAllBytes(FileAree()))
+    End Sub
+
+    ''' <summary>
+    ''' Two measures, the disc outside the frame (one cell) and the frame (three cells); a click on
+    ''' the first in the area window and YES erase it. The .ARE file, as the erase leaves it,
+    ''' keeps the totals of the frame alone.
+    ''' </summary>
+    <Fact>
+    Public Sub ErasingAMeasureSavesTheTotalsOfTheOthers()
+        StartProgram()
+        Dim PixelDisco As Integer = MakeImage()
+        EarlierMeasures(PixelDisco, True)
+        Dim Seen As List(Of String) = AreaWindow(Sub(Area)
+                                                     Mouse(Area.ImmagineFormStabilo, "Down", MouseButtons.Left, 170, 170)
+                                                     File.Copy(FileAree(), FileAree() & ".erased")
+                                                 End Sub, Click("YES"))
+        Assert.Contains("ERASE SELECTED RECTANGLE", Seen(1))
+
+        Automorf1.NomeFileAreaLinfocitaria = FileAree() & ".erased"
+        Automorf1.CaricaFileAreeLinfocitarie(1)
+        Assert.Equal(1, Automorf1.NumeroRettangoliMisuratiGlob)
+        Assert.Equal(3, Automorf1.NumeroLinfocitiMisuratiVideataAttiva)
+        Assert.Equal(3 * PixelDisco * 0.25, Automorf1.AreaLinfocitariaTotaleVideataAttiva, 3)
     End Sub
 
 End Class
