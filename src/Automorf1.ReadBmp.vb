@@ -14,10 +14,8 @@ Partial Module Automorf1
         Dim valoreR, valoreG, valoreB As Integer
         Dim ValorePixel As Integer
         Dim NewPixColor As Drawing.Color
-        ' Width and height are swapped relative to the matrices, and SetPixel takes (y, x), so
-        ' matrix index x becomes the bitmap row. Both swaps must change together or SetPixel goes
-        ' out of range.
-        Dim FileBitmapTmp As New System.Drawing.Bitmap(LocHeight, LocWidth, Imaging.PixelFormat.Format24bppRgb)
+        ' The matrices are indexed (x, y) over LocWidth by LocHeight, as the bitmap is.
+        Dim FileBitmapTmp As New System.Drawing.Bitmap(LocWidth, LocHeight, Imaging.PixelFormat.Format24bppRgb)
         'copia immagine temporanea
         For x = 0 To LocWidth - 1
             For y = 0 To LocHeight - 1
@@ -27,7 +25,7 @@ Partial Module Automorf1
                 'dopo le correzioni
                 If valoreR = ValorePixelRedSfondoDef And valoreG = ValorePixelGreenSfondoDef And valoreB = ValorePixelBlueSfondoDef Then
                     NewPixColor = Color.FromArgb(valoreR, valoreG, valoreB)
-                    FileBitmapTmp.SetPixel(y, x, NewPixColor)
+                    FileBitmapTmp.SetPixel(x, y, NewPixColor)
                     ' DoEvents runs once per pixel, so the window keeps responding during the slow
                     ' SetPixel loop. Other event handlers may run in between.
                     Application.DoEvents()
@@ -36,7 +34,7 @@ Partial Module Automorf1
                     ' = 34 and 34/3 = 11.33, so 11 is stored, while 100+101+101 = 302 gives 101.
                     ValorePixel = CInt((valoreR + valoreG + valoreB) / 3)
                     NewPixColor = Color.FromArgb(ValorePixel, ValorePixel, ValorePixel)
-                    FileBitmapTmp.SetPixel(y, x, NewPixColor)
+                    FileBitmapTmp.SetPixel(x, y, NewPixColor)
                     Application.DoEvents()
                 End If
             Next y
@@ -731,9 +729,9 @@ errHand:
             Next y
         Next x
         RimappaInBassoMatriciColore(LocWidth, LocHeight)
-        ' These forced settings stay in effect after the call, and the menu ticks are changed
-        ' along with them.
-        FlagEnhance = 1 : FlagKernel = 6 : RaggioKernel = 3
+        ' These forced settings, with kernel 6 itself, stay in effect after the call, and the menu
+        ' ticks are changed along with them.
+        FlagEnhance = 1 : FlagKernel = 6 : RaggioKernel = 3 : ImpostaKernel(FlagKernel)
         AutoMorf.MenuItem173.Checked = False
         AutoMorf.MenuItem176.Checked = False
         AutoMorf.MenuItem177.Checked = False

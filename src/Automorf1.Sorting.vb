@@ -846,17 +846,18 @@ AncoraLoop:
         Dim RRed, GGreen, BBlue As Integer
 
         Dim ErroreLoc As Byte
+        Dim Riprovato As Boolean = False
 
         ErroreLoc = 0
 
         ' ErroreLoc tells the handler which stage failed: at 1 the program ends with a message,
-        ' and at 2 (saving) the save is retried under a temporary file name.
+        ' and at 2 (saving) the save is retried once under a temporary file name.
         ErroreLoc = 1
 
-        ' The bitmap is LocHeight pixels wide and LocWidth pixels tall: the first matrix index is
-        ' the row (y) and the second the column (x). Each matrix must span at least 0..LocWidth-1
+        ' The bitmap is LocWidth pixels wide and LocHeight pixels tall: the first matrix index is
+        ' the column (x) and the second the row (y). Each matrix must span at least 0..LocWidth-1
         ' by 0..LocHeight-1.
-        bmp = New Bitmap(LocHeight, LocWidth, Imaging.PixelFormat.Format24bppRgb)
+        bmp = New Bitmap(LocWidth, LocHeight, Imaging.PixelFormat.Format24bppRgb)
         For Cntx = 0 To LocWidth - 1
             For CntY = 0 To LocHeight - 1
                 RRed = MatriceRedInInput(Cntx, CntY)
@@ -865,7 +866,7 @@ AncoraLoop:
                 ' Byte inputs keep each channel in 0..255, and three-argument FromArgb gives an
                 ' opaque colour.
                 TmpBit = Color.FromArgb(RRed, GGreen, BBlue)
-                bmp.SetPixel(CntY, Cntx, TmpBit)
+                bmp.SetPixel(Cntx, CntY, TmpBit)
                 ' DoEvents runs once per pixel so the window keeps responding while large images
                 ' are built.
                 Application.DoEvents()
@@ -904,9 +905,10 @@ GotoSaveDirectly:
 
 SaveBMPRGBColorErr:
 
-        ' A failed save is retried under the name from SelezionaFileTemporaneoAttivo, which is
-        ' also stored in FileBmpTmpAttivo.
-        If ErroreLoc = 2 Then
+        ' A failed save is retried once under the name from SelezionaFileTemporaneoAttivo, which
+        ' is also stored in FileBmpTmpAttivo. A second failure ends with the message below.
+        If ErroreLoc = 2 And Not Riprovato Then
+            Riprovato = True
             OutputFileName = SelezionaFileTemporaneoAttivo()
             FileBmpTmpAttivo = OutputFileName
             Resume GotoSaveDirectly
