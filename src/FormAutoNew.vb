@@ -1693,10 +1693,6 @@ ErrorHandler:
                         NumeroTotaleCelluleAutomatico = AreaPositivaTotale / AreaDefaultCelluleAutocount
                         DensitàCurrent = NumeroTotaleCelluleAutomatico / AreaTile
 
-                        ContatoreAreaCellulePositiveBackgrounfOFF(NumeroPaginaAttiva) = AreaPositivaTotale
-                        ContatoreCellulePositiveBackgroundOFF(NumeroPaginaAttiva) = NumeroTotaleCelluleAutomatico
-
-
                         AreaMMQuadratiBackgroundON(NumeroPaginaAttiva) = AreaTile
                         AreaMMQuadratiBackgroundON(NumeroPaginaAttiva) = AreaTotale / 1000000 'da µm² a mm²
 
