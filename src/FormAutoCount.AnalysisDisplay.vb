@@ -258,7 +258,8 @@ ErrDiAu1:
         If Automorf1.FlagElaborazioneBatch = False Then
             ' II. fase
             Automorf1.ChiudiFormMessage()
-            fa.Close()
+            ' An error before the wait form was made leaves it unassigned.
+            If Not fa Is Nothing Then fa.Close()
         End If
         MsgBox("ERROR (1). PRESS A KEY TO CONTINUE.")
         VisualizzaImmagineElaborazioneAutomatica = False
