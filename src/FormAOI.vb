@@ -90,7 +90,8 @@ Public Class FormAOI
             AltezzaRidottaImmagineFormAOI = AreaClientSetupLibera
             LarghezzaRidottaImmagineFormAOI = AltezzaRidottaImmagineFormAOI * FattoreProporzionalita
         ElseIf (AltezzaTmp > AreaClientSetupLibera And LarghezzaTmp > LarghezzaAreaClientSetupLibera) Then
-            If (BitmapFormAOI.Width >= BitmapFormAOI.Height) Then
+            ' The height fills the free area when the bitmap is no wider, in proportion, than it.
+            If (BitmapFormAOI.Width / BitmapFormAOI.Height <= LarghezzaAreaClientSetupLibera / AreaClientSetupLibera) Then
                 FattoreProporzionalita = BitmapFormAOI.Width / BitmapFormAOI.Height
                 AltezzaRidottaImmagineFormAOI = AreaClientSetupLibera
                 LarghezzaRidottaImmagineFormAOI = AltezzaRidottaImmagineFormAOI * FattoreProporzionalita
@@ -336,8 +337,9 @@ Public Class FormAOI
                     End If
 
                     ' Removal without keeping order. The entry for h is marked -99 and overwritten
-                    ' by the last entry, and the count then drops by one. For example, {2,5,7}
-                    ' with h=5 becomes {2,-99,7}, then {2,7,7}, and with count 2 reads {2,7}.
+                    ' by the last entry, whose slot is emptied, and the count then drops by one.
+                    ' For example, {2,5,7} with h=5 becomes {2,-99,7}, then {2,7,0}, and with
+                    ' count 2 reads {2,7}.
                     If (NumeroAOIAzzerantiFormAOI > 1) Then
                         For z = 1 To NumeroAOIAzzerantiFormAOI
                             If (PosizioneAOIAzzeranteFormAOI(z) = h) Then
@@ -348,6 +350,7 @@ Public Class FormAOI
                         For z = 1 To NumeroAOIAzzerantiFormAOI
                             If (PosizioneAOIAzzeranteFormAOI(z) = -99) Then
                                 PosizioneAOIAzzeranteFormAOI(z) = PosizioneAOIAzzeranteFormAOI(NumeroAOIAzzerantiFormAOI)
+                                PosizioneAOIAzzeranteFormAOI(NumeroAOIAzzerantiFormAOI) = 0
                                 NumeroAOIAzzerantiFormAOI = NumeroAOIAzzerantiFormAOI - 1
                             End If
                         Next z
@@ -749,6 +752,7 @@ Public Class FormAOI
                                 End If
                             Next J
 
+                            PosizioneAOIAzzeranteFormAOI(NumeroAOIAzzerantiFormAOI) = 0
                             NumeroAOIAzzerantiFormAOI = NumeroAOIAzzerantiFormAOI - 1
                             TracciaTutteLeAOIFormAOI()
                             ImmagineAOI.Image = BitmapFormAOI

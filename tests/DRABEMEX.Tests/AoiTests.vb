@@ -8,10 +8,10 @@ Public Class AoiTests
 
     ''' <summary>
     ''' Analysis > Visual analysis of a made case; once its count has ended, Switch to Manual Mode,
-    ''' a colour mask and three AOIs (the third clearing) as the window stores them, a double click
-    ''' on the image, AOI 1 deleted and Exit in FormAOI, AOI 1 deleted again by the counting
+    ''' a colour mask and three AOIs (the second and third clearing) as the window stores them, a
+    ''' double click on the image, AOI 2 deleted and Exit in FormAOI, AOI 1 deleted by the counting
     ''' window's own delete, then File > Exit. The image's .LMA must still hold the mask, and each
-    ''' delete keeps the clearing AOI under its new number.
+    ''' delete keeps the one clearing AOI left under its new number.
     ''' </summary>
     <Fact>
     Public Sub AoiWindowKeepsTheMasksAndTheClearingAoisOfTheImage()
@@ -24,12 +24,13 @@ Public Class AoiTests
         Analisi.ListView1.Items(0).Checked = True
         Dim Maschere As Integer = -1
         Dim Azzeranti As New List(Of Integer)
+        Dim Cancellate As Integer = 0
         Dim Conta As Action(Of FormAutoCount) =
             Sub(Finestra)
                 Finestra.ButtonSwitchAutoManual.PerformClick()
                 Automorf1.ContaSelezioniColori = 1
                 Automorf1.RedColoreSelezionato(1) = 160 : Automorf1.GreenColoreSelezionato(1) = 120 : Automorf1.BlueColoreSelezionato(1) = 95
-                Automorf1.ContaAOI = 3 : Automorf1.NumeroAOIAzzeranti = 1 : Automorf1.PosizioneAOIAzzerante(1) = 3
+                Automorf1.ContaAOI = 3 : Automorf1.NumeroAOIAzzeranti = 2 : Automorf1.PosizioneAOIAzzerante(1) = 2 : Automorf1.PosizioneAOIAzzerante(2) = 3
                 For a = 1 To 3
                     Automorf1.NumeroPuntiAOI(a) = 3
                     Automorf1.MemoXAOI(a, 1) = 80 * a : Automorf1.MemoYAOI(a, 1) = 20
@@ -58,7 +59,8 @@ Public Class AoiTests
                                                                   Click("Exit")(f)
                                                               End Sub)
                                               ElseIf Texts(f).Contains("A.O.I. to delete") Then
-                                                  Type("1")(f)
+                                                  Cancellate += 1
+                                                  Type(If(Cancellate = 1, "2", "1"))(f)
                                               ElseIf Texts(f).Contains("DO YOU WANT TO EXIT?") Then
                                                   Click("YES")(f)
                                               Else
@@ -71,6 +73,32 @@ Public Class AoiTests
         Analisi.Close()
         Assert.Equal(1, Maschere)
         Assert.Equal({1, 2, 1, 1}, Azzeranti)
+    End Sub
+
+    ''' <summary>
+    ''' An image wider, in proportion, than the free area of FormAOI and larger than it both ways
+    ''' is shown whole beside the button column.
+    ''' </summary>
+    <Fact>
+    Public Sub AoiWindowFitsAWideImageBesideItsButtons()
+        AnalysisTests.NuovoUtenteCalibrato()
+        Automorf1.NomeImmagineContatoreAutomatico = AnalysisTests.ImmagineFatta("24-B-000001", "CD3", "A", 1, 3)
+        Using Larga As New Bitmap(4000, 1200)
+            Larga.Save(Automorf1.NomeImmagineContatoreAutomatico, Imaging.ImageFormat.Bmp)
+        End Using
+        Automorf1.ContaAOI = 0
+        Dim Immagine, Pulsanti As Rectangle
+        Using New DialogAnswerer(Sub(f)
+                                     Immagine = DirectCast(f, FormAOI).ImmagineAOI.Bounds
+                                     Pulsanti = DirectCast(f, FormAOI).GroupBoxAOI.Bounds
+                                     Click("Exit")(f)
+                                 End Sub)
+            Dim Finestra As New FormAOI()
+            Finestra.ShowDialog()
+            Finestra.Dispose()
+        End Using
+        Assert.True(Immagine.Right <= Pulsanti.Left, Immagine.ToString() & " " & Pulsanti.ToString())
+        Assert.Equal(4000 / 1200, Immagine.Width / Immagine.Height, 1)
     End Sub
 
 End Class
