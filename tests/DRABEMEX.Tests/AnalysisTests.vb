@@ -57,14 +57,16 @@ Public Class AnalysisTests
 
     ''' <summary>
     ''' Writes image nn of a case in the Image analysis folder, named as the program names them,
-    ''' with Cellule brown 10 x 10 squares on white, and the trailer the program's renaming writes.
+    ''' with Cellule brown 10 x 10 squares on white (and a dark brown band FondoScuro pixels wide
+    ''' along the left edge), and the trailer the program's renaming writes.
     ''' </summary>
-    Friend Shared Function ImmagineFatta(ByVal Caso As String, ByVal Anticorpo As String, ByVal Sito As String, ByVal Numero As Integer, ByVal Cellule As Integer, Optional ByVal Nota As String = "") As String
+    Friend Shared Function ImmagineFatta(ByVal Caso As String, ByVal Anticorpo As String, ByVal Sito As String, ByVal Numero As Integer, ByVal Cellule As Integer, Optional ByVal Nota As String = "", Optional ByVal FondoScuro As Integer = 0) As String
         Dim Nome As String = Path.Combine(Automorf1.PathFilesImmagini, Caso & "-" & Anticorpo & "-" & Sito & "-20X." & Numero.ToString("00") & "M.BMP")
         Using Immagine As New Bitmap(Larghezza, Altezza, Imaging.PixelFormat.Format24bppRgb)
             Immagine.SetResolution(96, 96)
             Using g As Graphics = Graphics.FromImage(Immagine)
                 g.Clear(Color.White)
+                g.FillRectangle(New SolidBrush(Color.FromArgb(90, 55, 35)), 0, 0, FondoScuro, Altezza)
                 For c = 0 To Cellule - 1
                     g.FillRectangle(New SolidBrush(Color.FromArgb(160, 120, 95)), 20 + (c Mod 10) * 25, 20 + (c \ 10) * 25, Lato, Lato)
                 Next
@@ -199,6 +201,30 @@ Public Class AnalysisTests
         Dim Totale() As String = Risultato(Dati, "Overall CD3-A ").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal(2, Totale.Length)
         Assert.StartsWith("24-B-000101-CD3-A-20X" & vbTab & "2" & vbTab & ".12" & vbTab & "150" & vbTab, Totale(1))
+    End Sub
+
+    ''' <summary>
+    ''' Setup > Advanced > Options > Remove peripheral black background, on a case whose image has
+    ''' a dark brown band of 120 pixels along its left edge: the background-OFF columns keep the band
+    ''' (24000 µm², 240 cells in 0.06 mm²), the background-ON columns leave most of it out.
+    ''' </summary>
+    <Fact>
+    Public Sub BatchWithBlackBackgroundRemovalKeepsTheBackgroundOffDensity()
+        Dim Dati As String = NuovoUtenteCalibrato()
+        Automorf1.FlagPresenzaInstallazioneExcel = False
+        Automorf1.SeparatoreNumerico = 0
+        ImmagineFatta("24-B-000101", "CD3", "A", 1, 0, FondoScuro:=120)
+        Dim Main As AutoMorf = Global.DRABEMEX.My.MyProject.Forms.AutoMorf
+        Main.MenuPeripheralBlackBackground.PerformClick()
+        Dim Analisi As FormProc = AnalisiAperta()
+        Spunta(Analisi, "24-B-000101")
+        Batch(Analisi.Button3, Click("OK"), Click("YES"), Click("OK"))
+        Main.MenuPeripheralBlackBackground.PerformClick()
+
+        Dim Colonne() As String = Risultato(Dati, "Overall CD3-A ").Split({vbLf & vbCrLf}, StringSplitOptions.None)
+        Assert.Equal("Overall cellular" & vbLf & "density per mm²" & vbLf & "(removal of  black" & vbLf & "background: OFF)" & vbTab & "4000" & vbTab, Colonne(3))
+        Assert.StartsWith("Overall cellular" & vbLf & "density per mm²" & vbLf & "(removal of  black" & vbLf & "background: ON)", Colonne(7))
+        Assert.DoesNotContain(vbTab & "4000" & vbTab, Colonne(7))
     End Sub
 
     ''' <summary>
