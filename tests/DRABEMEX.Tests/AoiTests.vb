@@ -88,12 +88,13 @@ Public Class AoiTests
         End Using
         Automorf1.ContaAOI = 0
         Dim Immagine, Pulsanti As Rectangle
-        Using New DialogAnswerer(Sub(f)
-                                     Immagine = DirectCast(f, FormAOI).ImmagineAOI.Bounds
-                                     Pulsanti = DirectCast(f, FormAOI).GroupBoxAOI.Bounds
-                                     Click("Exit")(f)
-                                 End Sub)
+        Using New DialogAnswerer(Click("Exit"))
             Dim Finestra As New FormAOI()
+            ' As its Load has laid the window out.
+            AddHandler Finestra.Load, Sub()
+                                          Immagine = Finestra.ImmagineAOI.Bounds
+                                          Pulsanti = Finestra.GroupBoxAOI.Bounds
+                                      End Sub
             Finestra.ShowDialog()
             Finestra.Dispose()
         End Using
