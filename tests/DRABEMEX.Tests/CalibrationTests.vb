@@ -158,7 +158,9 @@ Public Class CalibrationTests
         NewCalibrationUser()
         Dim Form As New FormCalibration, Warning As String = "", StayedOpen As Boolean = False
         ' The form is modal and visible while its Load warns, so the message is picked by type.
-        Using Ticker As New Timer With {.Interval = 150}
+        ' The warning is answered after a second, as a user would: an answer while Mono is still
+        ' mapping the form, whose Load shows the warning, leaves ShowDialog failing.
+        Using Ticker As New Timer With {.Interval = 1000}
             AddHandler Ticker.Tick, Sub()
                                         Dim Message As Form = Application.OpenForms.OfType(Of FormMessageNew)().FirstOrDefault()
                                         If Message IsNot Nothing Then
