@@ -82,7 +82,7 @@ Public Class AoiTests
     <Fact>
     Public Sub AoiWindowFitsAWideImageBesideItsButtons()
         AnalysisTests.NuovoUtenteCalibrato()
-        Automorf1.NomeImmagineContatoreAutomatico = AnalysisTests.ImmagineFatta("24-B-000001", "CD3", "A", 1, 3)
+        Automorf1.NomeImmagineContatoreAutomatico = IO.Path.Combine(Automorf1.PathFilesImmagini, "LARGA.BMP")
         Using Larga As New Bitmap(4000, 1200)
             Larga.Save(Automorf1.NomeImmagineContatoreAutomatico, Imaging.ImageFormat.Bmp)
         End Using
